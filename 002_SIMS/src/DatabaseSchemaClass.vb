@@ -1,0 +1,140 @@
+Imports System.Data
+Imports System.Text
+''' <summary>
+''' Describes a database layout. GetCreateSQL joins one CREATE TABLE script per table.
+''' </summary>
+Public Class DatabaseSchemaClass
+    Public DatabaseName As String
+    Public Tables As List(Of table)
+
+    Public Sub New(ByVal name As String)
+        DatabaseName = name
+        Tables = New List(Of table)
+    End Sub
+
+    Enum ColumnType
+        [Boolean]
+        VARCHAR
+        INT
+        [Double]
+        [Date] = 3
+        DateTime
+    End Enum
+
+    Public Class Column
+        Sub New(name As String)
+            ' This overrides the field initializers, so a new column is NOT NULL unless changed.
+            Nullable = False
+            Unique = False
+            ColumnName = name
+        End Sub
+        Public ColumnName As String
+        Public Type As String = ""
+        Public Dtype As DbType
+        Public Nullable As Boolean = True
+        Public DefaultValue As String = ""
+        Public AutoNumber As Boolean = False
+        Public PrimaryKey As Boolean = False
+        Public Unique As Boolean = False
+        Public size As String = ""
+    End Class
+
+    Public Class table
+        Public TableName As String
+        Public columns As List(Of Column)
+
+        Public Sub New(ByVal name As String)
+            TableName = name
+            columns = New List(Of Column)
+        End Sub
+
+
+    End Class
+
+    ''' <summary>
+    ''' Type 0 leaves out column types and sizes. Type 3 leaves out AUTO_INCREMENT.
+    ''' </summary>
+    Public Function GetCreateSQL(Optional type As Integer = 4) As String
+        Dim retval As New StringBuilder
+        For i As Integer = 0 To Tables.Count - 1
+            retval.Append(GetTableSchema(Tables(i), type))
+        Next
+        Return retval.ToString
+    End Function
+
+    Public Function NumberOfKeys(t As table) As Integer
+        Dim retval As Integer = 0
+        For i As Integer = 0 To t.columns.Count - 1
+            If t.columns(i).PrimaryKey Then retval += 1
+        Next
+        Return retval
+    End Function
+
+    Public Function GetTableSchema(tbl As table, Optional type As Integer = 4) As String
+        Dim retval As New StringBuilder
+        Dim keys As String = ""
+        retval.AppendLine("CREATE TABLE " & tbl.TableName & "(")
+        For i As Integer = 0 To tbl.columns.Count - 1
+            Try
+
+                If i > 0 Then
+                    retval.AppendLine(", ")
+                End If
+                Dim c As Column = tbl.columns(i)
+                retval.Append("   " & c.ColumnName & " ")
+                If type <> 0 Then
+                    retval.Append(c.Type.ToUpper)
+                    ' For example, type varchar with size "50" gives VARCHAR(50).
+                    If c.size.Length() > 0 Then
+                        retval.Append("(" & c.size & ")")
+                    End If
+                End If
+                If c.Nullable Then
+                Else
+                    retval.Append(" NOT NULL")
+                End If
+                ' A lone INT or INTEGER key becomes auto-numbered. This sets the flag on the
+                ' column object itself, so it stays set after the call.
+                If c.PrimaryKey AndAlso (c.Type.ToUpper() = "INTEGER" Or c.Type.ToUpper = "INT") AndAlso NumberOfKeys(tbl) = 1 Then
+                    c.AutoNumber = True
+                End If
+                If c.AutoNumber AndAlso type <> 3 Then
+                    retval.Append(" AUTO_INCREMENT")
+                End If
+
+                ' A single key is marked inline. Composite keys are collected, so keys a and b end
+                ' as PRIMARY KEY (a, b).
+                If c.PrimaryKey And NumberOfKeys(tbl) = 1 Then
+                    retval.Append(" PRIMARY KEY")
+                ElseIf c.PrimaryKey Then
+                    If keys.Length > 0 Then
+                        keys += ", "
+                    End If
+                    keys += c.ColumnName
+                End If
+                ' The default is added as written, so text defaults must carry their own quotes.
+                If c.DefaultValue.Length > 0 Then
+                    retval.Append(" DEFAULT " & c.DefaultValue)
+                End If
+                If c.Unique Then
+                    retval.Append(" UNIQUE")
+                End If
+            Catch ex As Exception
+                ' The error is shown and the loop goes on with the next column.
+                MessageBox.Show(ex.Message, "Error getting create script")
+            End Try
+
+        Next
+        If NumberOfKeys(tbl) > 1 Then
+            retval.Append(", ")
+            retval.AppendLine()
+            retval.Append("   PRIMARY KEY (" & keys & ")")
+        End If
+
+        retval.AppendLine()
+        retval.AppendLine(");")
+        retval.AppendLine()
+        Return retval.ToString
+
+    End Function
+End Class

@@ -1,0 +1,13 @@
+Imports System.ComponentModel
+''' <summary>
+''' Read-only in the grid; it shows the stored degree value.
+''' </summary>
+Public Class LineShape
+    Inherits Shape
+    <Category("Layout")>
+    Public ReadOnly Property Angle As Integer
+        Get
+            Return degree
+        End Get
+    End Property
+End Class

@@ -1,0 +1,46 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+
+Public Module NetworkPictures
+    Dim th As Thread
+    Dim listenInterface As IPAddress = IPAddress.Any
+    ''' <summary>
+    ''' Listens on every local interface at port 51041.
+    ''' </summary>
+    Dim listenPort As Integer = 51041
+	
+	
+	Public Sub StartReceivingPhotos()
+		If Not th Is Nothing Then
+			
+		End If
+	End Sub
+	Public Sub AbortReceivingPhotos()
+		Try
+			
+		Catch ex As Exception
+			
+		End Try
+	End Sub
+	Public Sub AcceptFiles()
+		Dim ServerSocket As TcpListener = New TcpListener(listenInterface, listenPort)
+		Try
+			ServerSocket.Start()
+			Dim counter = 0
+			' AcceptTcpClient blocks, so _exit is only checked after each connection arrives.
+			Do While Not _exit
+				counter = counter + 1
+				Dim clientSocket As TcpClient = ServerSocket.AcceptTcpClient()
+				' Each client gets the next sequence number as its identifier.
+				Dim csEx = New ClientHandler()
+				csEx.startClient(clientSocket, Convert.ToString(counter))
+			Loop
+		Catch ex As Exception
+	
+		Finally
+
+		End Try
+	End Sub
+	
+End Module
