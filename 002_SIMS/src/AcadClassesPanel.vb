@@ -149,8 +149,6 @@ Partial Public Class AcadClassesPanel
     ''' cannot be told apart from a field that was never set, so code that treats 0 as a valid value
     ''' needs its own way to know a value was assigned.
     ''' </summary>
-    Private ser As Integer
-    Private strm As Integer
 
 #Region "Object and variable declaration area"
     ''' <summary>

@@ -6,9 +6,6 @@ Partial Public Class Printting
 
         '/////////////////////////////////////////////////////////////////////////
         '/////////////////////////////////////////////////////////////////////////
-        Public ae As String ' amount executed
-        Public pe As String ' %execution
-        Public ar As String ' amount remaining
 
         Public Sub PrintSheet(Optional type As String = "")
             If type = "" Then

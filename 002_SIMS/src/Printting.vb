@@ -348,7 +348,7 @@ Partial Public Class Printting
         Private pm As Integer
         Private curSt As Integer = 0
         Private pg As Integer = 1 ' current page
-        Private PR As Drawing.RectangleF
+        Private PR As RectangleF
         Public longname As Boolean = True
         Private printDocument1 As New Printing.PrintDocument
         Private printPreviewDialog1 As New PrintPreviewDialog
@@ -618,7 +618,6 @@ Partial Public Class Printting
 
         Public datafont As Font
         Public watermark As Image
-        Private _seqName As String ' Used in footer and middle
         Private _width As Integer
         Private _length As Integer
         Private _m As Integer
@@ -632,7 +631,7 @@ Partial Public Class Printting
         Private scoef2 As Double
         Private scoef As Double
         Private cf, sm, av As Double
-        Private PR As Drawing.RectangleF
+        Private PR As RectangleF
         Private subjfont As Font
 
     End Class
