@@ -151,7 +151,7 @@ Public Partial Class Marks_Messaging
             nv.Add("tm", tm)
             nv.Add("data", data)
             Try
-                Dim response As String = System.Text.Encoding.ASCII.GetString(client.UploadValues("https://api.example/api2/index.php", "POST", nv))
+                Dim response As String = System.Text.Encoding.ASCII.GetString(client.UploadValues(SaveSettings.GetSetting("phone_url", "https://api.example/api2/index.php"), "POST", nv))
                 Dim json = New JSON3()
                 Dim obj = json.Decode(response)
                 If obj IsNot Nothing Then

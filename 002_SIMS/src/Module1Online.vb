@@ -57,9 +57,36 @@ Public Module Module1Online
             End If
             downloading = False
             WebConnected = False
+            If GlobalOnline IsNot Nothing Then
+                For Each engine As OnlineClass In GlobalOnline.Values
+                    engine.Close()
+                Next
+                GlobalOnline.Clear()
+            End If
         Catch ex As Exception
 
         End Try
+    End Sub
+    ''' <summary>
+    ''' Starts the online part once the database is chosen: the status table, this computer's id,
+    ''' the current database's portal address and code, and one sync engine per school database
+    ''' activated online (setting 76). Databases already running keep their engine.
+    ''' </summary>
+    Public Sub StartOnlineSync()
+        If OnlineStatus Is Nothing Then OnlineStatus = Hashtable.Synchronized(New Hashtable)
+        If ServerID Is Nothing Then ServerID = cpuID()
+        If GlobalOnline Is Nothing Then GlobalOnline = New Dictionary(Of String, OnlineClass)
+        Dim oc As Hashtable = getOnlineCode()
+        OnlineCode = oc("code")
+        Webaddress = oc("address")
+        Dim dbs As DataTable = getdatatable("SELECT schema_name FROM information_schema.schemata WHERE lcase(schema_name) LIKE '%simsdb%' AND lcase(schema_name) NOT LIKE '%_pictures'", "", False, 0)
+        For Each r As DataRow In dbs.Rows
+            Dim d As String = r(0).ToString
+            If Not GlobalOnline.ContainsKey(d) AndAlso getdatatable("SELECT val FROM settings WHERE id=76", d, False, 0).Rows.Count > 0 Then
+                GlobalOnline.Add(d, New OnlineClass(d))
+                GlobalOnline(d).Start()
+            End If
+        Next
     End Sub
     Function API_Encode(ByVal json_data As String) As String
         Try

@@ -37,6 +37,12 @@ Public Class OnlineClass
     Private th As Thread
     Private th2 As Thread
     Private th3 As Thread
+    ''' <summary>The engine of one school database: its connection string and the status slots of the summary.</summary>
+    Public Sub New(ByVal dbName As String)
+        myDB = dbName
+        MyConnStr = "server=" & server & ";uid=" & uid & ";pwd=" & pwd & ";database=" & dbName & ";CharSet=utf8;convertzerodatetime=true;"
+        ReDim myonline(2) : ReDim myreceived(2) : ReDim mytotal(2) : ReDim myonlineExam(2)
+    End Sub
     ''' <summary>
     ''' Loads the portal address and school code from setting 76 and the dynamic-exam switch from
     ''' setting 93. It then starts the connection thread and the sync thread.
@@ -178,7 +184,7 @@ Public Class OnlineClass
                         Dim myping As New Ping
                         ' An exception from the ping leaves myGoogle at its previous value. Only
                         ' an unavailable network sets it to False directly.
-                        myGoogle = IIf(myping.Send("www.google.com").Status = IPStatus.Success, True, False)
+                        myGoogle = IIf(myping.Send(SaveSettings.GetSetting("ping_host", "www.google.com")).Status = IPStatus.Success, True, False)
                     Catch ex As Exception
                         If db = myDB Then
                             OnlineStatus("readprofile") = ""
@@ -389,6 +395,7 @@ Public Class OnlineClass
                     schName = oL.DataReader("sch_name").ToString
                     myCurrentAcadYear = oL.DataReader("currentyear")
                     myCurrentTerm = oL.DataReader("currentterm")
+                    MyOnlineReadOnly = Conv2bool(oL.DataReader("online_read_only").ToString)
                 End If
                 oL.DataReader.Close()
                 oL.CloseConnection()
@@ -1917,9 +1924,9 @@ Public Class OnlineClass
             Try
                 ' Only the current academic year is read. Without all, only rows with upd set are
                 ' included.
-                Dim sql As String = "SELECT yy, mm, dd, students_snum, ay, seq, present, '" & MyOnlineCode & "' as school, 0 as del FROM attendance WHERE upd = true AND ay=" & myCurrentAcadYear
+                Dim sql As String = "SELECT yy, mm, dd, p, students_snum, ay, seq, present, '" & MyOnlineCode & "' as school, 0 as del FROM attendance WHERE upd = true AND ay=" & myCurrentAcadYear
                 If all Then
-                    sql = "SELECT yy, mm, dd, students_snum, ay, seq, present, '" & MyOnlineCode & "' as school, 0 as del FROM" &
+                    sql = "SELECT yy, mm, dd, p, students_snum, ay, seq, present, '" & MyOnlineCode & "' as school, 0 as del FROM" &
                         " attendance WHERE ay=" & myCurrentAcadYear
                 End If
 

@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 
 Public Partial Class OnlineRegistration
-	Dim url As String = "https://registry.example/admin/api.php"
+	Dim url As String = SaveSettings.GetSetting("registry_url", "https://registry.example/admin/api.php")
 	Dim th As System.Threading.Thread
 	dim complete As boolean = false
 	Dim succ As Boolean = False
@@ -66,7 +66,7 @@ Public Partial Class OnlineRegistration
 		cmd = cmd.Replace("$fee","0")
 		cmd = cmd.Replace("$cpu",ServerID)
 		cmd = API_Encode(cmd)
-		smscreds = "https://www.messaging3.example/"
+		smscreds = SaveSettings.GetSetting("portal_url", "https://www.messaging3.example/")
 		Using client As New Net.WebClient
 			Dim response
 			Dim responsestring As String
@@ -86,13 +86,17 @@ Public Partial Class OnlineRegistration
 						creds = LicCrypt.Encrypt(creds, "abcdefgh")
 						DB_Structure.DBSQL("INSERT INTO settings (id, val) VALUES (76, '" & creds.Replace("'", "''") & "') ON DUPLICATE KEY UPDATE val = '" & creds.Replace("'", "''") & "';", "", True)
 						OnlineCode = ID
+						Webaddress = smscreds
 						succ = True
-						Dim p As New ClassListProgress
-						p.BackColor = Me.BackColor
-						p.listMode = "profile"
-						p.ShowDialog(FindForm())
-						p.Dispose
-						msgbox("Online registration Successful")
+						' The dialogs belong to the window's thread, not to this worker.
+						Me.Invoke(Sub()
+							Dim p As New ClassListProgress
+							p.BackColor = Me.BackColor
+							p.listMode = "profile"
+							p.ShowDialog(FindForm())
+							p.Dispose
+							msgbox("Online registration Successful")
+						End Sub)
 					Else
 						MessageBox.Show(response("Message"), "Server Error Initializing")
 					End If

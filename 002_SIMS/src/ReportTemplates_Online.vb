@@ -58,7 +58,7 @@ Partial Public Class ReportTemplates_Online
 	Public Sub LoadList()
 		Try
 			Using client As WebClient = New WebClient()
-				Dim url As String = "https://api3.templates.example/"
+				Dim url As String = SaveSettings.GetSetting("templates_url", "https://api3.templates.example/")
 				Try
 					' If TLS 1.2 cannot be selected, the plain http address is used instead.
 					System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
@@ -184,7 +184,7 @@ Partial Public Class ReportTemplates_Online
 			Loading = True
 			Try
 				Using client As WebClient = New WebClient()
-					Dim url As String = "https://api3.templates.example/"
+					Dim url As String = SaveSettings.GetSetting("templates_url", "https://api3.templates.example/")
 					Try
 						System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 					Catch ex As Exception

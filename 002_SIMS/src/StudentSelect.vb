@@ -142,6 +142,7 @@ Public Class StudentSelect
 
             If OnlineCode.Length > 3 Then
                 button9.Visible = True
+                button9.Enabled = True
             End If
 
             ReportID = CurrentSeq
@@ -1872,6 +1873,7 @@ Public Class StudentSelect
         outFile = mainDir & fileName & "_data.json"
 
         upload = New UploadReportCards
+        upload.cls = cls : upload.ser = ser : upload.strm = strm
         If comboBox2.SelectedIndex = 1 Then
             upload.cseq = 0
         Else

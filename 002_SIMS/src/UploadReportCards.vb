@@ -50,10 +50,12 @@ Public Partial Class UploadReportCards
             gdate = mdata("gdate")
             If mdata.ContainsKey("seq") Then cseq = mdata("seq")
             ' Resuming is offered only for an unfinished upload with a recorded position.
-            If mdata.ContainsKey("upos") AndAlso mdata("complete") = 0 Then
-                If MsgBox("Do you want to resume from the previous position?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    prevpos = mdata("upos")
-                End If
+            If mdata.ContainsKey("upos") AndAlso mdata("complete") = 0 AndAlso MsgBox("Do you want to resume from the previous position?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                prevpos = mdata("upos")
+            ElseIf mdata.ContainsKey("upos") Then
+                ' Starting over: UploadData reads its start from upos.
+                mdata("upos") = 1
+                System.IO.File.WriteAllText(mfn, (New JSON3).Encode(mdata, 3, False))
             End If
 
             label1.Text = "Uploading"
@@ -107,10 +109,10 @@ Public Partial Class UploadReportCards
                             blist.Add(mspace(ii))
                         Next
                         builder.AddBytes("report", blist.ToArray)
-                        Dim url As String = "www.api.example/upload_report_cards.php"
+                        Dim url As String = SaveSettings.GetSetting("reportcards_url", "www.api.example/upload_report_cards.php")
                         Using client As New WebClientExt
                             Try
-                                url = "https://" + url
+                                If Not url.Contains("://") Then url = "https://" + url
                                 ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
                             Catch ex As Exception
                                 url = "http://" + url

@@ -11,6 +11,28 @@ Public Class WebServer
     Private tcpListener1 As TcpListener
     Private httpSession1 As HTTPSession
     Private serverThread1 As Thread
+    Public Shared Running As WebServer
+
+    ''' <summary>
+    ''' Starts the server on every local interface at the port of setting "webserver_port". The code
+    ''' names no port, so with the setting unset nothing starts.
+    ''' </summary>
+    Public Shared Sub Start()
+        Dim port As Integer = CInt(Val(SaveSettings.GetSetting("webserver_port", "0")))
+        If port <= 0 OrElse SIMS_server_running Then Exit Sub
+        If ClientList Is Nothing Then ClientList = New List(Of ClientInfo)
+        Running = New WebServer
+        With Running
+            .Portnum = port
+            .tcpListener1 = New TcpListener(IPAddress.Any, port)
+            .tcpListener1.Start()
+            .httpSession1 = New HTTPSession(.tcpListener1)
+            .serverThread1 = New Thread(AddressOf .httpSession1.ProcessThread)
+            .serverThread1.IsBackground = True
+            .serverThread1.Start()
+        End With
+        SIMS_server_running = True
+    End Sub
 
     Public Class HTTPSession
 

@@ -17,7 +17,7 @@ Partial Public Class marks_downloader
         Me.BackColor = clor
         FormStyle(Me, "")
         label1.Text = ""
-        WebAddress = "http://www.schoolapi.example/api2/index.php"
+        WebAddress = SaveSettings.GetSetting("marks_api_url", "http://www.schoolapi.example/api2/index.php")
         tables.Add("competency")
         tables.Add("result_competency")
         tables.Add("student_mark")
