@@ -86,7 +86,7 @@ Public Partial Class subject_types
                 ' failure message as a failed query.
                 dw.ShowDialog()
                 If dw.ok Then
-                    If RunQuery("DELETE FROM subject_types WHERE id=" & id & "; ", False, False) Then
+                    If RunQuery("DELETE FROM subject_type WHERE id=" & id & "; ", False, False) Then
                         ' Keeps the form disabled while the message shows and the list reloads.
                         Me.enabled = False
                         XMessagebox("Subject type deleted successfully!", 2, Nothing)
