@@ -194,12 +194,11 @@ Public Partial Class SyllabusCoverage
 						
 						Using Lcon As New TalneVel
 							Try
-								' An exam is stored as the term followed by "0" (term 2 gives seq
-								' 20). Button4Click builds the same key, so the two must stay in
-								' step or saved figures will not load back.
+								' An exam is stored as the term followed by "3" (term 2 gives seq
+								' 23), the key the subjects panel and the report read.
 								Dim cseq As String = CurrentSeq
 								If exm Then
-									cseq = currentTerm & "0"
+									cseq = currentTerm & "3"
 								End If
 								' The inner join means planned and taught figures appear only when
 								' both a coverage row and a yearly plan row exist for this class.
@@ -519,7 +518,7 @@ Public Partial Class SyllabusCoverage
 				EnterConn.InitializeTransaction()
 				Dim col as String = CurrentSeq
 				If exm Then
-					col = currentTerm & "0"
+					col = currentTerm & "3"
 				End If
 				' Every control in panel2 must be a coverage row. Any other control fails the
 				' cast, and the whole save is rolled back.

@@ -1,21 +1,10 @@
 ' TEMPORARY: empty placeholders for classes this area has not written yet. Delete a line when its class is written; delete the file when empty.
-Public Class AddSubSubject : Inherits Form : End Class
-Public Class AddSubjects : Inherits Form : End Class
 Public Class Add_Period : Inherits Form : End Class
 Public Class Carte_Scolaire_Class : Inherits Form : End Class
 Public Class Carte_scolaire_classMaps : Inherits Form : End Class
-Public Class Class_coverage : Inherits Form : End Class
 Public Class ClearNames : Inherits Form : End Class
-Public Class CopySubjectsFrom : Inherits Form : End Class
-Public Class Departments : Inherits Form : End Class
 Public Class Direct_Streams : Inherits Form : End Class
-Public Class ExamClasses : Inherits Form : End Class
 Public Class Show_Hide_Classes : Inherits Form : End Class
 Public Class Staff : Inherits Form : End Class
 Public Class Staff_off_periods : Inherits Form : End Class
-Public Class Subject_List : Inherits Form : End Class
-Public Class SyllCoverageForm : Inherits Form : End Class
-Public Class SyllabusCoverageMarks : Inherits Form : End Class
 Public Class TimeTableControl : Inherits UserControl : End Class
-Public Class coverage : Inherits Form : End Class
-Public Class newCoverageOptions : Inherits Form : End Class
