@@ -209,7 +209,7 @@ Partial Public Class AcadClassesPanel
         End If
     End Function
     Sub Label1Click(sender As Object, e As EventArgs)
-        HideShowClassesToolStripMenuItemClick(Nothing, Nothing)
+        ShowHideClassesToolStripMenuItemClick(Nothing, Nothing)
     End Sub
 
     Sub AddStreamToolStripMenuItemClick(sender As Object, e As EventArgs)

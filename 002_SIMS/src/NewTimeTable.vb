@@ -111,7 +111,7 @@ Public Class NewTimeTable
         Dim processedBlocks As Integer = 0
 
         ' Main scheduling loop
-        For Each className In ShuffleDictionaryKeys(classSubjects)
+        For Each className As String In ShuffleDictionaryKeys(classSubjects)
             Dim blocks = classSubjects(className)
             Dim scheduled As Boolean
             Dim i As Integer

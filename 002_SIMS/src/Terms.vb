@@ -68,6 +68,10 @@ Public Partial Class Terms
 	End Sub
 	
 	Sub DeleteToolStripMenuItemClick(sender As Object, e As EventArgs)
+		If cc Is Nothing OrElse cc.RowIndex < 0 Then Exit Sub
+		If MsgBox("Are you sure you want to delete the Term?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+			If RunParams("DELETE FROM term WHERE id=@1", dataGridView1.Rows(cc.RowIndex).Cells(0).Value) Then LoadTerms()
+		End If
 	End Sub
 	
 	Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
