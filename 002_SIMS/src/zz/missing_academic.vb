@@ -2,9 +2,6 @@
 Public Class Add_Period : Inherits Form : End Class
 Public Class Carte_Scolaire_Class : Inherits Form : End Class
 Public Class Carte_scolaire_classMaps : Inherits Form : End Class
-Public Class ClearNames : Inherits Form : End Class
-Public Class Direct_Streams : Inherits Form : End Class
-Public Class Show_Hide_Classes : Inherits Form : End Class
 Public Class Staff : Inherits Form : End Class
 Public Class Staff_off_periods : Inherits Form : End Class
 Public Class TimeTableControl : Inherits UserControl : End Class
