@@ -2,6 +2,4 @@
 Public Class Add_Period : Inherits Form : End Class
 Public Class Carte_Scolaire_Class : Inherits Form : End Class
 Public Class Carte_scolaire_classMaps : Inherits Form : End Class
-Public Class Staff : Inherits Form : End Class
-Public Class Staff_off_periods : Inherits Form : End Class
 Public Class TimeTableControl : Inherits UserControl : End Class
