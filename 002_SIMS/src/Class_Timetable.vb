@@ -37,6 +37,8 @@ Public Class Class_Timetable
         cList.Add(String.Format("{0}-{1}-{2}", cls, ser, strm))
 
         dataGridView1.Rows.Clear()
+        ' GTT is filled by generating the timetable (TimeTableControl) in this session.
+        If GTT Is Nothing Then MsgBox("Time table has no data") : Exit Sub
         Dim dv As New DataView(GTT)
         dv.RowFilter = String.Format("Class={0} AND Series={1} AND Stream={2}", cls, ser, strm)
         dv.Sort = "Day, Period"
