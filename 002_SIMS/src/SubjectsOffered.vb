@@ -166,9 +166,9 @@ Public Class SubjectsOffered
 					LN.AddParameter("@2", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, ser)
 					LN.AddParameter("@3", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, dataGridView1.Rows(n).Cells(0).Value)
 					LN.Command.ExecuteNonQuery
-					' Missing results rows are created only when cell 4 holds "1", for students
-					' registered in this class and series.
-					If dataGridView1.Rows(n).Cells(4).Value = "1" Then
+					' Missing results rows are created only for a compulsory subject (status
+					' cell 7 holds 1), for students registered in this class and series.
+					If dataGridView1.Rows(n).Cells(7).Value = "1" Then
 						'Add non existing results to the subject
 						Dim core As New DataTable
 						' Students with a results row for this subject in the current year, in any
