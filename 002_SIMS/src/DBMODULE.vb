@@ -314,7 +314,7 @@ que:
     Public Sub XMessagebox(ByVal msg As String, Optional ByVal duration As Integer = 0, Optional ByVal parent As Form = Nothing)
         Dim box As New delaybox
         box.msg.Text = msg
-        box.delay = duration ' -1 user must close, above 0 milliseconds to stay open, 0 program closes automatically (stays for 4s)
+        box.delay = duration ' -1 user must close, above 0 seconds to stay open, 0 program closes automatically (stays for 4s)
         box.ShowDialog(parent)
         box.Dispose()
     End Sub

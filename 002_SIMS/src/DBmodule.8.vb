@@ -16,7 +16,8 @@ Partial Module DBmodule
     Function CLic(Valu As Byte(), xkn As String) As Boolean
         Dim k As New System.Text.UTF8Encoding()
         Try
-            Dim se As String = k.GetString(Valu)
+            ' A new school has no licence yet (profile.reg NULL): it reads as an empty text.
+            Dim se As String = k.GetString(If(Valu, New Byte() {}))
             ' The licence holds when its decrypted text equals xkn in upper case. That text is
             ' then split on "|": field 4 is the last licensed year, field 5 the capacity, and
             ' field 6 the module list.
