@@ -19,7 +19,7 @@ Public Module AcademicData
     ''' Runs the statements of sqls (one or more, ";"-separated) in one transaction. Shows the error
     ''' and returns False when any statement fails (nothing is kept then).
     ''' </summary>
-    Public Function RunParams(sqls As String, ParamArray values() As Object) As Boolean
+    Public Function AcadRun(sqls As String, ParamArray values() As Object) As Boolean
         Using tr As New TalneVel
             Try
                 tr.InitializeTransaction()
@@ -42,7 +42,7 @@ Public Module AcademicData
     ''' Reads the rows of a query whose values bind to @1, @2, ...; an error shows and gives an
     ''' empty table.
     ''' </summary>
-    Public Function ParamTable(sql As String, ParamArray values() As Object) As DataTable
+    Public Function AcadTable(sql As String, ParamArray values() As Object) As DataTable
         Dim dt As New DataTable
         Using rd As New TalneVel
             Try

@@ -15,7 +15,7 @@ Public Partial Class Academic_Year_Add
         Me.BackColor = clor
         FormStyle(Me, "")
         If edit Then
-            Dim dt As DataTable = ParamTable("SELECT academic_year, year_start FROM acadyears WHERE id=@1", id)
+            Dim dt As DataTable = AcadTable("SELECT academic_year, year_start FROM acadyears WHERE id=@1", id)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("academic_year").ToString
                 If IsDate(dt.Rows(0)("year_start")) Then dateTimePicker1.Value = CDate(dt.Rows(0)("year_start"))
@@ -36,13 +36,13 @@ Public Partial Class Academic_Year_Add
             MsgBox("Enter the academic year as YYYY-YYYY, e.g. 2024-2025", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If ParamTable("SELECT id FROM acadyears WHERE academic_year=@1 AND id<>@2", yr, id).Rows.Count > 0 Then
+        If AcadTable("SELECT id FROM acadyears WHERE academic_year=@1 AND id<>@2", yr, id).Rows.Count > 0 Then
             MsgBox("Academic year exists", MsgBoxStyle.Critical)
             Exit Sub
         End If
         Dim q As String = "INSERT INTO acadyears (academic_year, year_start) VALUES (@1, @2)"
         If edit Then q = "UPDATE acadyears SET academic_year=@1, year_start=@2 WHERE id=@3"
-        If RunParams(q, yr, dateTimePicker1.Value.Date, id) Then
+        If AcadRun(q, yr, dateTimePicker1.Value.Date, id) Then
             OK = True
             Me.Close()
         End If

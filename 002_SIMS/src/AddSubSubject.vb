@@ -18,7 +18,7 @@ Public Partial Class AddSubSubject
         numericUpDown1.Value = 1
         numericUpDown2.Value = 1
         If ssid <> "" Then
-            Dim dt As DataTable = ParamTable("SELECT ssname, ppd, dpw FROM sub_subject_offers WHERE ssid=@1", ssid)
+            Dim dt As DataTable = AcadTable("SELECT ssname, ppd, dpw FROM sub_subject_offers WHERE ssid=@1", ssid)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("ssname").ToString
                 numericUpDown1.Value = CInt(dt.Rows(0)("ppd"))
@@ -34,7 +34,7 @@ Public Partial Class AddSubSubject
         End If
         Dim q As String = "INSERT INTO sub_subject_offers (ssid, ssname, cls, ser, subj, ppd, dpw) SELECT GREATEST(COALESCE(MAX(ssid), 0), 100000) + 1, @1, @2, @3, @4, @5, @6 FROM sub_subject_offers"
         If ssid <> "" Then q = "UPDATE sub_subject_offers SET ssname=@1, ppd=@5, dpw=@6 WHERE ssid=@7"
-        If RunParams(q, textBox1.Text.Trim, cls, ser, subj, CInt(numericUpDown1.Value), CInt(numericUpDown2.Value), ssid) Then
+        If AcadRun(q, textBox1.Text.Trim, cls, ser, subj, CInt(numericUpDown1.Value), CInt(numericUpDown2.Value), ssid) Then
             OK = True
             Me.Close()
         End If

@@ -28,9 +28,9 @@ Public Partial Class AddSubjects
         Me.Text = Classname(cls, ser, 0)
         Dim w As String = "(shared = true OR sections_id=@1)"
         If Not Editing Then w &= " AND id NOT IN (SELECT subjects_id FROM subject_offers WHERE classes_id=@2 AND series_id=@3 AND ay_id=@4)"
-        Fill(comboBox1, ParamTable("SELECT id, subject_title FROM subjects WHERE " & w & " ORDER BY LOWER(subject_title)", sch, cls, ser, CurrentAcadYear), "subject_title")
-        Fill(comboBox2, ParamTable("SELECT id, status_" & lng & " FROM subject_status ORDER BY id"), "status_" & lng)
-        Fill(comboBox3, ParamTable("SELECT id, type_" & lng & " FROM subject_type ORDER BY storder"), "type_" & lng)
+        Fill(comboBox1, AcadTable("SELECT id, subject_title FROM subjects WHERE " & w & " ORDER BY LOWER(subject_title)", sch, cls, ser, CurrentAcadYear), "subject_title")
+        Fill(comboBox2, AcadTable("SELECT id, status_" & lng & " FROM subject_status ORDER BY id"), "status_" & lng)
+        Fill(comboBox3, AcadTable("SELECT id, type_" & lng & " FROM subject_type ORDER BY storder"), "type_" & lng)
         button3.Enabled = Editing
         button4.Enabled = Editing And competencyBased
         If Editing Then
@@ -74,7 +74,7 @@ Public Partial Class AddSubjects
         For Each t As String In compTrans
             q &= t.TrimEnd(";"c) & ";"
         Next
-        If RunParams(q, comboBox1.SelectedValue, cls, ser, CurrentAcadYear, numericUpDown1.Value, comboBox2.SelectedValue, comboBox3.SelectedValue, CInt(numericUpDown2.Value), CInt(numericUpDown3.Value)) Then
+        If AcadRun(q, comboBox1.SelectedValue, cls, ser, CurrentAcadYear, numericUpDown1.Value, comboBox2.SelectedValue, comboBox3.SelectedValue, CInt(numericUpDown2.Value), CInt(numericUpDown3.Value)) Then
             OK = True
             Me.Close()
         End If
@@ -100,7 +100,7 @@ Public Partial Class AddSubjects
         f.cls = cls
         f.ser = ser
         f.subj = subj
-        f.CompDT = ParamTable("SELECT term, corder, weight, description FROM competency WHERE ay=@1 AND cls=@2 AND ser=@3 AND subj=@4", CurrentAcadYear, cls, ser, subj)
+        f.CompDT = AcadTable("SELECT term, corder, weight, description FROM competency WHERE ay=@1 AND cls=@2 AND ser=@3 AND subj=@4", CurrentAcadYear, cls, ser, subj)
         f.Trans = compTrans
         f.ShowDialog(Me)
         f.Dispose()

@@ -18,7 +18,7 @@ Public Partial Class Add_Period
         dateTimePicker1.Format = DateTimePickerFormat.Custom
         dateTimePicker1.Value = Date.Today.AddHours(7.5)
         If id > 0 Then
-            Dim dt As DataTable = ParamTable("SELECT pp, time_start, break FROM periods WHERE id=@1", id)
+            Dim dt As DataTable = AcadTable("SELECT pp, time_start, break FROM periods WHERE id=@1", id)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("pp").ToString
                 If TypeOf dt.Rows(0)("time_start") Is TimeSpan Then dateTimePicker1.Value = Date.Today.Add(CType(dt.Rows(0)("time_start"), TimeSpan))
@@ -31,7 +31,7 @@ Public Partial Class Add_Period
         If textBox1.Text.Trim = "" Then textBox1.Text = dateTimePicker1.Value.ToString("HH:mm")
         Dim q As String = "INSERT INTO periods (pp, time_start, break, tt_profiles_id) VALUES (@1, @2, @3, @4)"
         If id > 0 Then q = "UPDATE periods SET pp=@1, time_start=@2, break=@3 WHERE id=@5"
-        If RunParams(q, textBox1.Text.Trim, dateTimePicker1.Value.TimeOfDay, checkBox1.Checked, p, id) Then
+        If AcadRun(q, textBox1.Text.Trim, dateTimePicker1.Value.TimeOfDay, checkBox1.Checked, p, id) Then
             ok = True
             Me.Close()
         End If

@@ -13,7 +13,7 @@ Public Partial Class Add_Term
         Me.BackColor = clor
         FormStyle(Me, "")
         If ID > 0 Then
-            Dim dt As DataTable = ParamTable("SELECT termname, weight FROM term WHERE id=@1", ID)
+            Dim dt As DataTable = AcadTable("SELECT termname, weight FROM term WHERE id=@1", ID)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("termname").ToString
                 numericUpDown1.Value = CDec(dt.Rows(0)("weight"))
@@ -28,7 +28,7 @@ Public Partial Class Add_Term
         End If
         Dim q As String = "INSERT INTO term (termname, weight) VALUES (@1, @2)"
         If ID > 0 Then q = "UPDATE term SET termname=@1, weight=@2 WHERE id=@3"
-        If RunParams(q, textBox1.Text.Trim, numericUpDown1.Value, ID) Then
+        If AcadRun(q, textBox1.Text.Trim, numericUpDown1.Value, ID) Then
             OK = True
             Me.Close()
         End If

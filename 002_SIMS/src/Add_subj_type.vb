@@ -24,7 +24,7 @@ Public Partial Class Add_subj_type
         Dim col As String = If(lng = "fr", "type_fr", "type_en")
         Dim q As String = "INSERT INTO subject_type (type_en, type_fr, storder) SELECT @1, @1, COALESCE(MAX(storder), 0) + 1 FROM subject_type"
         If edit Then q = "UPDATE subject_type SET " & col & "=@1 WHERE id=@2"
-        If RunParams(q, textBox1.Text.Trim, id) Then
+        If AcadRun(q, textBox1.Text.Trim, id) Then
             ok = True
             Me.Close()
         End If

@@ -16,7 +16,7 @@ Public Partial Class Carte_Scolaire_Class
         End If
         Dim map As Dictionary(Of String, String) = getCarteScolaireMaps()
         Dim y As Integer = 0
-        For Each r As DataRow In ParamTable("SELECT level, GROUP_CONCAT(DISTINCT classname ORDER BY classname SEPARATOR '/') AS nm FROM classes WHERE sections_id=@1 GROUP BY level ORDER BY level", sch).Rows
+        For Each r As DataRow In AcadTable("SELECT level, GROUP_CONCAT(DISTINCT classname ORDER BY classname SEPARATOR '/') AS nm FROM classes WHERE sections_id=@1 GROUP BY level ORDER BY level", sch).Rows
             Dim it As New Carte_scolaire_Class_item(CInt(r("level")), map)
             it.label1.Text = r("nm").ToString
             it.Location = New Point(0, y)

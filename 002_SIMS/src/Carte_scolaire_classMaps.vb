@@ -15,7 +15,7 @@ Public Partial Class Carte_scolaire_classMaps
     Sub Carte_scolaire_classMapsLoad(sender As Object, e As EventArgs)
         Me.BackColor = clor
         FormStyle(Me, "")
-        Dim dt As DataTable = ParamTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classes_id, series_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE level=@1 AND sections_id=@2 ORDER BY classname, series_id", lev, sch)
+        Dim dt As DataTable = AcadTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classes_id, series_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE level=@1 AND sections_id=@2 ORDER BY classname, series_id", lev, sch)
         dt.Columns.Add("nm")
         For Each r As DataRow In dt.Rows
             r("nm") = Classname(CInt(r("classes_id")), CInt(r("series_id")), 0)
@@ -48,7 +48,7 @@ Public Partial Class Carte_scolaire_classMaps
                 q.AppendFormat("UPDATE class_series SET cs_name=@{0} WHERE classes_id={1} AND series_id={2};", vals.Count, CInt(c(0)), CInt(c(1)))
             End If
         Next
-        If q.Length = 0 OrElse RunParams(q.ToString, vals.ToArray) Then
+        If q.Length = 0 OrElse AcadRun(q.ToString, vals.ToArray) Then
             OK = True
             Me.Close()
         End If

@@ -16,7 +16,7 @@ Public Partial Class Class_coverage
         FormStyle(Me, "")
         period = If(exm, "Exam " & CurrentTerm, "Sequence " & CurrentSeq)
         Me.Text = "Syllabus Coverage by Class - " & period
-        Dim dt As DataTable = ParamTable("SELECT CONCAT(classes_id, '-', series_id, '-', streams_id) AS k, classes_id, series_id, streams_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE visible = true AND sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch)
+        Dim dt As DataTable = AcadTable("SELECT CONCAT(classes_id, '-', series_id, '-', streams_id) AS k, classes_id, series_id, streams_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE visible = true AND sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch)
         dt.Columns.Add("nm")
         For Each r As DataRow In dt.Rows
             r("nm") = Classname(CInt(r("classes_id")), CInt(r("series_id")), CInt(r("streams_id")))
@@ -35,7 +35,7 @@ Public Partial Class Class_coverage
     Sub ComboBox1SelectionChangeCommitted(sender As Object, e As EventArgs)
         dataGridView1.Rows.Clear()
         Dim c() As String = CStr(comboBox1.SelectedValue).Split("-"c)
-        Dim dt As DataTable = ParamTable("SELECT subject_title, tname, xtp, tp, tt, xlp, lp, lt FROM subject_offers INNER JOIN subjects ON (subjects.id=subject_offers.subjects_id)" &
+        Dim dt As DataTable = AcadTable("SELECT subject_title, tname, xtp, tp, tt, xlp, lp, lt FROM subject_offers INNER JOIN subjects ON (subjects.id=subject_offers.subjects_id)" &
             " LEFT JOIN class_teachers ct ON (ct.subjects_id=subject_offers.subjects_id AND ct.acadyears_id=@1 AND class_series_classes_id=@2 AND class_series_series_id=@3 AND class_series_streams_id=@4) LEFT JOIN staff ON (tnum=staff_tnum)" &
             " LEFT JOIN syllabus_coverage_plan ON (xay=@1 AND xsubj=subject_offers.subjects_id AND xcls=@2 AND xser=@3 AND xstrm=@4)" &
             " LEFT JOIN syllabus_coverage ON (ay=@1 AND subj=subject_offers.subjects_id AND cls=@2 AND ser=@3 AND strm=@4 AND seq=@5)" &

@@ -15,7 +15,7 @@ Public Partial Class Classes_Add
         Me.BackColor = clor
         FormStyle(Me, "")
         If Edit Then
-            Dim dt As DataTable = ParamTable("SELECT classname, level, cycle, comp_basedx FROM classes LEFT JOIN classesx ON (clsx=id AND ayx=@2) WHERE id=@1", id, CurrentAcadYear)
+            Dim dt As DataTable = AcadTable("SELECT classname, level, cycle, comp_basedx FROM classes LEFT JOIN classesx ON (clsx=id AND ayx=@2) WHERE id=@1", id, CurrentAcadYear)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("classname").ToString
                 numericUpDown1.Value = Math.Max(1, Val(dt.Rows(0)("level").ToString))
@@ -30,7 +30,7 @@ Public Partial Class Classes_Add
             MsgBox("Please enter a valid Class", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If ParamTable("SELECT id FROM classes WHERE LOWER(classname)=LOWER(@1) AND sections_id=@2 AND id<>@3", textBox1.Text.Trim, sch, id).Rows.Count > 0 Then
+        If AcadTable("SELECT id FROM classes WHERE LOWER(classname)=LOWER(@1) AND sections_id=@2 AND id<>@3", textBox1.Text.Trim, sch, id).Rows.Count > 0 Then
             MsgBox("Class exists", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -38,7 +38,7 @@ Public Partial Class Classes_Add
             "INSERT INTO classesx (ayx, clsx, comp_basedx) VALUES (@6, LAST_INSERT_ID(), @7);"
         If Edit Then q = "UPDATE classes SET classname=@1, level=@2, cycle=@3 WHERE id=@5;" &
             "INSERT INTO classesx (ayx, clsx, comp_basedx) VALUES (@6, @5, @7) ON DUPLICATE KEY UPDATE comp_basedx=@7;"
-        If RunParams(q, textBox1.Text.Trim, CInt(numericUpDown1.Value), CInt(numericUpDown2.Value), sch, id, CurrentAcadYear, checkBox1.Checked) Then
+        If AcadRun(q, textBox1.Text.Trim, CInt(numericUpDown1.Value), CInt(numericUpDown2.Value), sch, id, CurrentAcadYear, checkBox1.Checked) Then
             OK = True
             Me.Close()
         End If

@@ -17,7 +17,7 @@ Public Class Classes_control
 
     Sub LoadClasses()
         dataGridView1.Rows.Clear()
-        Dim dt As DataTable = ParamTable("SELECT id, classname, level, cycle FROM classes WHERE sections_id=@1 ORDER BY level, classname", sch)
+        Dim dt As DataTable = AcadTable("SELECT id, classname, level, cycle FROM classes WHERE sections_id=@1 ORDER BY level, classname", sch)
         For Each r As DataRow In dt.Rows
             dataGridView1.Rows.Add(r("classname").ToString, r("level"), r("cycle"), r("id"))
         Next
@@ -66,7 +66,7 @@ Public Class Classes_control
             Dim c As New Connected_Data("classes")
             c.key = CStr(id)
             c.ShowDialog()
-            If c.ok AndAlso RunParams("DELETE FROM classesx WHERE clsx=@1; DELETE FROM classes WHERE id=@1", id) Then
+            If c.ok AndAlso AcadRun("DELETE FROM classesx WHERE clsx=@1; DELETE FROM classes WHERE id=@1", id) Then
                 XMessagebox("Class deleted!", 2, Nothing)
                 LoadData("classes", "sections_id=" & sch, "level")
                 LoadClasses()

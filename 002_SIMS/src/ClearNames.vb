@@ -14,7 +14,7 @@ Public Partial Class ClearNames
     Sub ClearNamesLoad(sender As Object, e As EventArgs)
         Me.BackColor = clor
         FormStyle(Me, "")
-        For Each r As DataRow In ParamTable("SELECT class_series_classes_id c, class_series_series_id s, class_series_streams_id t, COUNT(*) n " & NoMarks & " GROUP BY c, s, t ORDER BY level, c, s, t", CurrentAcadYear, sch).Rows
+        For Each r As DataRow In AcadTable("SELECT class_series_classes_id c, class_series_series_id s, class_series_streams_id t, COUNT(*) n " & NoMarks & " GROUP BY c, s, t ORDER BY level, c, s, t", CurrentAcadYear, sch).Rows
             dataGridView1.Rows.Add(False, Classname(CInt(r("c")), CInt(r("s")), CInt(r("t"))), r("n"), r("c") & "-" & r("s") & "-" & r("t"))
         Next
     End Sub
@@ -36,7 +36,7 @@ Public Partial Class ClearNames
         Next
         If q.Length = 0 Then Exit Sub
         If MsgBox(n & " student(s) will be removed from this year's classes. Continue?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        If RunParams(q.ToString, CurrentAcadYear, sch) Then
+        If AcadRun(q.ToString, CurrentAcadYear, sch) Then
             XMessagebox(n & " student(s) cleared.", 1, Nothing)
             OK = True
             Me.Close()

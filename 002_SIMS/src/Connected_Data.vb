@@ -29,7 +29,7 @@ Public Partial Class Connected_Data
         Dim total As Integer = 0
         For Each r As String In refs(kind)
             Dim p() As String = r.Split("|"c)
-            Dim n As Integer = CInt(ParamTable("SELECT COUNT(*) FROM " & p(1) & " WHERE " & p(2) & "=@1", key).Rows(0)(0))
+            Dim n As Integer = CInt(AcadTable("SELECT COUNT(*) FROM " & p(1) & " WHERE " & p(2) & "=@1", key).Rows(0)(0))
             If n > 0 Then listView1.Items.Add(p(0)).SubItems.Add(n.ToString)
             total += n
         Next

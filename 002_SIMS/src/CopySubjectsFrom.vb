@@ -14,7 +14,7 @@ Public Partial Class CopySubjectsFrom
     Sub CopySubjectsFromLoad(sender As Object, e As EventArgs)
         FormStyle(Me, "")
         Me.Text = "Copy Subjects to " & Classname(cls, ser, 0)
-        Dim dt As DataTable = ParamTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classname, series_name FROM subject_offers INNER JOIN classes ON (classes.id=classes_id) INNER JOIN series ON (series.id=series_id) WHERE ay_id=@1 AND (classes.sections_id=@2 OR classes.level <= @3) AND NOT (classes_id=@4 AND series_id=@5) ORDER BY level, classname, series_name", CurrentAcadYear, sch, MaxGeneralLevel(""), cls, ser)
+        Dim dt As DataTable = AcadTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classname, series_name FROM subject_offers INNER JOIN classes ON (classes.id=classes_id) INNER JOIN series ON (series.id=series_id) WHERE ay_id=@1 AND (classes.sections_id=@2 OR classes.level <= @3) AND NOT (classes_id=@4 AND series_id=@5) ORDER BY level, classname, series_name", CurrentAcadYear, sch, MaxGeneralLevel(""), cls, ser)
         dt.Columns.Add("nm", GetType(String), "classname + IIF(series_name = '-', '', ' ' + series_name)")
         comboBox1.DataSource = dt
         comboBox1.DisplayMember = "nm"
@@ -29,7 +29,7 @@ Public Partial Class CopySubjectsFrom
     Sub ComboBox1SelectionChangeCommitted(sender As Object, e As EventArgs)
         dataGridView1.Rows.Clear()
         Dim s() As String = Source()
-        For Each r As DataRow In ParamTable("SELECT subjects_id, subject_title FROM subject_offers INNER JOIN subjects ON (subjects.id=subjects_id) WHERE classes_id=@1 AND series_id=@2 AND ay_id=@3 AND subjects_id NOT IN (SELECT subjects_id FROM subject_offers WHERE classes_id=@4 AND series_id=@5 AND ay_id=@3) ORDER BY sorder, LOWER(subject_title)", s(0), s(1), CurrentAcadYear, cls, ser).Rows
+        For Each r As DataRow In AcadTable("SELECT subjects_id, subject_title FROM subject_offers INNER JOIN subjects ON (subjects.id=subjects_id) WHERE classes_id=@1 AND series_id=@2 AND ay_id=@3 AND subjects_id NOT IN (SELECT subjects_id FROM subject_offers WHERE classes_id=@4 AND series_id=@5 AND ay_id=@3) ORDER BY sorder, LOWER(subject_title)", s(0), s(1), CurrentAcadYear, cls, ser).Rows
             dataGridView1.Rows.Add(True, r("subject_title").ToString, r("subjects_id"))
         Next
     End Sub
@@ -53,7 +53,7 @@ Public Partial Class CopySubjectsFrom
             MsgBox("Tick the subjects to copy")
             Exit Sub
         End If
-        If RunParams(q.ToString, 0, cls, ser, CurrentAcadYear, 0, s(0), s(1)) Then
+        If AcadRun(q.ToString, 0, cls, ser, CurrentAcadYear, 0, s(0), s(1)) Then
             XMessagebox(n & " subject(s) copied.", 1, Nothing)
             OK = True
             Me.Close()

@@ -12,7 +12,7 @@ Public Partial Class Departments
     Sub DepartmentsLoad(sender As Object, e As EventArgs)
         Me.BackColor = clor
         FormStyle(Me, "")
-        Dim st As DataTable = ParamTable("SELECT tnum, tname FROM staff WHERE del=false ORDER BY LOWER(tname)")
+        Dim st As DataTable = AcadTable("SELECT tnum, tname FROM staff WHERE del=false ORDER BY LOWER(tname)")
         st.Rows.InsertAt(st.NewRow, 0)
         comboBox1.DataSource = st
         comboBox1.DisplayMember = "tname"
@@ -22,7 +22,7 @@ Public Partial Class Departments
 
     Sub LoadDepts()
         dataGridView1.Rows.Clear()
-        For Each r As DataRow In ParamTable("SELECT dept.id, nm, tname, shared, hod FROM dept LEFT JOIN staff ON (tnum=hod) WHERE shared = true OR section_id=@1 ORDER BY nm", sch).Rows
+        For Each r As DataRow In AcadTable("SELECT dept.id, nm, tname, shared, hod FROM dept LEFT JOIN staff ON (tnum=hod) WHERE shared = true OR section_id=@1 ORDER BY nm", sch).Rows
             dataGridView1.Rows.Add(r("nm").ToString, r("tname").ToString, CBool(r("shared")), r("id"))
             dataGridView1.Rows(dataGridView1.Rows.Count - 1).Tag = r("hod").ToString
         Next
@@ -57,14 +57,14 @@ Public Partial Class Departments
         Dim hod As Object = If(comboBox1.SelectedIndex > 0, comboBox1.SelectedValue, Nothing)
         Dim q As String = "INSERT INTO dept (nm, section_id, shared, hod) VALUES (@1, @2, @3, @4)"
         If id > 0 Then q = "UPDATE dept SET nm=@1, shared=@3, hod=@4 WHERE id=@5"
-        If RunParams(q, textBox1.Text.Trim, sch, checkBox1.Checked, hod, id) Then LoadDepts()
+        If AcadRun(q, textBox1.Text.Trim, sch, checkBox1.Checked, hod, id) Then LoadDepts()
     End Sub
 
     ''' <summary>Deletes the selected department and its subject links.</summary>
     Sub Button4Click(sender As Object, e As EventArgs)
         If id = 0 Then Exit Sub
         If MsgBox("Are you sure you want to delete the Department?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            If RunParams("DELETE FROM dept_subj WHERE dept_id=@1; DELETE FROM dept WHERE id=@1", id) Then LoadDepts()
+            If AcadRun("DELETE FROM dept_subj WHERE dept_id=@1; DELETE FROM dept WHERE id=@1", id) Then LoadDepts()
         End If
     End Sub
 

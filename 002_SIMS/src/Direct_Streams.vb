@@ -19,7 +19,7 @@ Public Partial Class Direct_Streams
 
     Sub LoadStreams()
         dataGridView1.Rows.Clear()
-        For Each r As DataRow In ParamTable("SELECT id, name FROM streams WHERE id NOT IN (SELECT streams_id FROM class_series WHERE classes_id=@1 AND series_id=@2) ORDER BY name", cls, ser).Rows
+        For Each r As DataRow In AcadTable("SELECT id, name FROM streams WHERE id NOT IN (SELECT streams_id FROM class_series WHERE classes_id=@1 AND series_id=@2) ORDER BY name", cls, ser).Rows
             dataGridView1.Rows.Add(False, r("name").ToString, r("id"))
         Next
     End Sub
@@ -42,7 +42,7 @@ Public Partial Class Direct_Streams
                 q.Append("INSERT INTO class_series (classes_id, series_id, streams_id, maximum) SELECT @1, @2, " & CInt(r.Cells(2).Value) & ", COALESCE(MAX(maximum), 60) FROM class_series WHERE classes_id=@1 AND series_id=@2;")
             End If
         Next
-        If q.Length > 0 AndAlso RunParams(q.ToString, cls, ser) Then
+        If q.Length > 0 AndAlso AcadRun(q.ToString, cls, ser) Then
             OK = True
             Me.Close()
         End If

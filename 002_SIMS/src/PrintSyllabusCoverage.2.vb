@@ -68,7 +68,7 @@ Partial Public Class PrintSyllabusCoverage
         Dim h As Integer = 20
         Do While cindex < TB.Rows.Count And y + h <= PR.Bottom
             Dim row As DataRow = TB.Rows(cindex)
-            Dim cov As DataTable = ParamTable("SELECT MAX(xtp), SUM(tp), SUM(tt), MAX(xlp), SUM(lp), SUM(lt) FROM syllabus_coverage_plan LEFT JOIN syllabus_coverage ON (ay=xay AND subj=xsubj AND cls=xcls AND ser=xser AND strm=xstrm AND seq IN (" & CoverageSeqs() & ")) WHERE xay=@1 AND xsubj=@2 AND xcls=@3 AND xser=@4 AND xstrm=@5",
+            Dim cov As DataTable = AcadTable("SELECT MAX(xtp), SUM(tp), SUM(tt), MAX(xlp), SUM(lp), SUM(lt) FROM syllabus_coverage_plan LEFT JOIN syllabus_coverage ON (ay=xay AND subj=xsubj AND cls=xcls AND ser=xser AND strm=xstrm AND seq IN (" & CoverageSeqs() & ")) WHERE xay=@1 AND xsubj=@2 AND xcls=@3 AND xser=@4 AND xstrm=@5",
                                               CurrentAcadYear, row("subjects_id"), row("cls"), row("ser"), row("strm"))
             Dim c As DataRow = If(cov.Rows.Count > 0, cov.Rows(0), cov.NewRow)
             Dim pass As Integer = CInt(row("pb")) + CInt(row("pg")), fail As Integer = CInt(row("fb")) + CInt(row("fg"))

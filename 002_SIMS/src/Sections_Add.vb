@@ -14,7 +14,7 @@ Public Partial Class Sections_Add
         Me.BackColor = clor
         FormStyle(Me, "")
         If Edit Then
-            Dim dt As DataTable = ParamTable("SELECT identifier, technical, specialities FROM sections WHERE id=@1", id)
+            Dim dt As DataTable = AcadTable("SELECT identifier, technical, specialities FROM sections WHERE id=@1", id)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("identifier").ToString
                 textBox2.Text = dt.Rows(0)("specialities").ToString
@@ -28,13 +28,13 @@ Public Partial Class Sections_Add
             MsgBox("Please enter a valid Section", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If ParamTable("SELECT id FROM sections WHERE LOWER(identifier)=LOWER(@1) AND id<>@2", textBox1.Text.Trim, id).Rows.Count > 0 Then
+        If AcadTable("SELECT id FROM sections WHERE LOWER(identifier)=LOWER(@1) AND id<>@2", textBox1.Text.Trim, id).Rows.Count > 0 Then
             MsgBox("Section exists", MsgBoxStyle.Critical)
             Exit Sub
         End If
         Dim q As String = "INSERT INTO sections (identifier, specialities, technical) VALUES (@1, @2, @3)"
         If Edit Then q = "UPDATE sections SET identifier=@1, specialities=@2, technical=@3 WHERE id=@4"
-        If RunParams(q, textBox1.Text.Trim, textBox2.Text.Trim, checkBox1.Checked, id) Then
+        If AcadRun(q, textBox1.Text.Trim, textBox2.Text.Trim, checkBox1.Checked, id) Then
             OK = True
             Me.Close()
         End If

@@ -16,7 +16,7 @@ Public Partial Class Series_Add
         FormStyle(Me, "")
         If tech Then Me.Text = "Add/Edit Specialty"
         If Edit Then
-            Dim dt As DataTable = ParamTable("SELECT series_name, fullname FROM series WHERE id=@1", id)
+            Dim dt As DataTable = AcadTable("SELECT series_name, fullname FROM series WHERE id=@1", id)
             If dt.Rows.Count > 0 Then
                 textBox1.Text = dt.Rows(0)("series_name").ToString
                 textBox2.Text = dt.Rows(0)("fullname").ToString
@@ -30,13 +30,13 @@ Public Partial Class Series_Add
             Exit Sub
         End If
         If textBox2.Text.Trim.Length = 0 Then textBox2.Text = textBox1.Text.Trim
-        If ParamTable("SELECT id FROM series WHERE LOWER(series_name)=LOWER(@1) AND sections_id=@2 AND id<>@3", textBox1.Text.Trim, sch, id).Rows.Count > 0 Then
+        If AcadTable("SELECT id FROM series WHERE LOWER(series_name)=LOWER(@1) AND sections_id=@2 AND id<>@3", textBox1.Text.Trim, sch, id).Rows.Count > 0 Then
             MsgBox("Series exists", MsgBoxStyle.Critical)
             Exit Sub
         End If
         Dim q As String = "INSERT INTO series (series_name, fullname, sections_id) VALUES (@1, @2, @3)"
         If Edit Then q = "UPDATE series SET series_name=@1, fullname=@2 WHERE id=@4"
-        If RunParams(q, textBox1.Text.Trim, textBox2.Text.Trim, sch, id) Then
+        If AcadRun(q, textBox1.Text.Trim, textBox2.Text.Trim, sch, id) Then
             OK = True
             Me.Close()
         End If

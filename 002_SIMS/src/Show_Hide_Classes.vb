@@ -11,7 +11,7 @@ Public Partial Class Show_Hide_Classes
     Sub Show_Hide_ClassesLoad(sender As Object, e As EventArgs)
         Me.BackColor = clor
         FormStyle(Me, "")
-        For Each r As DataRow In ParamTable("SELECT classes_id, series_id, streams_id, COALESCE(visible, 1) AS v FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch).Rows
+        For Each r As DataRow In AcadTable("SELECT classes_id, series_id, streams_id, COALESCE(visible, 1) AS v FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch).Rows
             dataGridView1.Rows.Add(CBool(r("v")), Classname(CInt(r("classes_id")), CInt(r("series_id")), CInt(r("streams_id"))), r("classes_id") & "-" & r("series_id") & "-" & r("streams_id"))
         Next
     End Sub
@@ -23,7 +23,7 @@ Public Partial Class Show_Hide_Classes
             Dim k() As String = CStr(r.Cells(2).Value).Split("-"c)
             q.AppendFormat("UPDATE class_series SET visible={0} WHERE classes_id={1} AND series_id={2} AND streams_id={3};", If(CBool(r.Cells(0).Value), 1, 0), CInt(k(0)), CInt(k(1)), CInt(k(2)))
         Next
-        If q.Length > 0 AndAlso RunParams(q.ToString) Then
+        If q.Length > 0 AndAlso AcadRun(q.ToString) Then
             OK = True
             Me.Close()
         End If

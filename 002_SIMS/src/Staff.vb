@@ -68,7 +68,7 @@ Public Partial Class Staff
     ''' <summary>Fills the form with one staff member (Edit).</summary>
     Public Sub LoadStaff(tnum As String)
         Me.tnum = tnum
-        Dim dt As DataTable = ParamTable("SELECT * FROM staff WHERE tnum=@1", tnum)
+        Dim dt As DataTable = AcadTable("SELECT * FROM staff WHERE tnum=@1", tnum)
         If dt.Rows.Count = 0 Then Exit Sub
         Dim r As DataRow = dt.Rows(0)
         textBox1.Text = tnum
@@ -98,16 +98,16 @@ Public Partial Class Staff
     ''' </summary>
     Private Sub LoadRights(Optional fromRole As Boolean = False)
         CheckSecurityTemplates()
-        Dim own As DataTable = ParamTable("SELECT secnum, secval FROM security WHERE empid=@1", tnum)
+        Dim own As DataTable = AcadTable("SELECT secnum, secval FROM security WHERE empid=@1", tnum)
         Dim role As Integer = If(comboBox6.SelectedValue Is Nothing, 0, CInt(Val(comboBox6.SelectedValue.ToString)))
-        Dim tpl As DataTable = ParamTable("SELECT itemid AS secnum, itemval AS secval FROM security_template WHERE roleid=@1", role)
+        Dim tpl As DataTable = AcadTable("SELECT itemid AS secnum, itemval AS secval FROM security_template WHERE roleid=@1", role)
         If fromRole Or own.Rows.Count < tpl.Rows.Count Then own = tpl
         Dim vals As New Dictionary(Of Integer, Boolean)
         For Each r As DataRow In own.Rows
             vals(CInt(r("secnum"))) = Val(r("secval").ToString) <> 0 Or r("secval").ToString.ToLower = "true"
         Next
         dataGridView1.Rows.Clear()
-        For Each r As DataRow In ParamTable("SELECT i.itemid, i.description, i.parent FROM security_items i LEFT JOIN security_items p ON (p.itemid=i.parent) ORDER BY COALESCE(p.itemid, i.itemid), i.parent, i.itemid").Rows
+        For Each r As DataRow In AcadTable("SELECT i.itemid, i.description, i.parent FROM security_items i LEFT JOIN security_items p ON (p.itemid=i.parent) ORDER BY COALESCE(p.itemid, i.itemid), i.parent, i.itemid").Rows
             Dim id As Integer = CInt(r("itemid"))
             Dim n As Integer = dataGridView1.Rows.Add(vals.ContainsKey(id) AndAlso vals(id), If(CInt(r("parent")) = 0, "", "      ") & r("description").ToString, id)
             If CInt(r("parent")) = 0 Then dataGridView1.Rows(n).DefaultCellStyle.Font = New Font(dataGridView1.Font, FontStyle.Bold)
@@ -137,7 +137,7 @@ Public Partial Class Staff
             MsgBox("The staff number is already taken", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If textBox8.Text.Trim <> "" AndAlso ParamTable("SELECT tnum FROM staff WHERE uname=@1 AND tnum<>@2", textBox8.Text.Trim, num).Rows.Count > 0 Then
+        If textBox8.Text.Trim <> "" AndAlso AcadTable("SELECT tnum FROM staff WHERE uname=@1 AND tnum<>@2", textBox8.Text.Trim, num).Rows.Count > 0 Then
             MsgBox("The user name is already taken", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -154,7 +154,7 @@ Public Partial Class Staff
                 q &= String.Format("INSERT INTO security (empid, secnum, secval) VALUES (@1, {0}, '{1}');", CInt(r.Cells(2).Value), If(CBool(r.Cells(0).Value), 1, 0))
             Next
         End If
-        If RunParams(q, num, comboBox4.SelectedValue, comboBox2.SelectedValue, CapitalizeNames(textBox2.Text.Trim), GetDate(textBox3, comboBox1, textBox4), textBox5.Text.Trim,
+        If AcadRun(q, num, comboBox4.SelectedValue, comboBox2.SelectedValue, CapitalizeNames(textBox2.Text.Trim), GetDate(textBox3, comboBox1, textBox4), textBox5.Text.Trim,
                      If(GetDate(textBox6, comboBox3, textBox7), Date.Today), checkBox1.Checked, comboBox5.SelectedValue, comboBox6.SelectedValue, textBox8.Text.Trim, textBox9.Text,
                      If(comboBox7.Text = "", lng, comboBox7.Text), checkBox2.Checked, textBox10.Text.Trim, textBox11.Text.Trim) Then
             OK = True

@@ -18,7 +18,7 @@ Public Partial Class Staff_off_periods
         label1.Text = StaffName
         For Each key As String In wd.Keys
             Dim off() As String = wd(key).Split(","c)
-            For Each r As DataRow In ParamTable("SELECT DISTINCT dd, p.id, pp FROM weekdays w INNER JOIN periods p ON (p.tt_profiles_id=w.tt_profiles_id) WHERE w.day_id=@1 AND NOT p.break ORDER BY p.time_start", key.Substring(1)).Rows
+            For Each r As DataRow In AcadTable("SELECT DISTINCT dd, p.id, pp FROM weekdays w INNER JOIN periods p ON (p.tt_profiles_id=w.tt_profiles_id) WHERE w.day_id=@1 AND NOT p.break ORDER BY p.time_start", key.Substring(1)).Rows
                 dataGridView1.Rows.Add(off.Contains(r("id").ToString), r("dd").ToString, r("pp").ToString, key & "|" & r("id"))
             Next
         Next

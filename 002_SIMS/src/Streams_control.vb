@@ -16,7 +16,7 @@ Public Class Streams_control
 
     Sub LoadStreams()
         dataGridView1.Rows.Clear()
-        Dim dt As DataTable = ParamTable("SELECT id, name FROM streams ORDER BY name")
+        Dim dt As DataTable = AcadTable("SELECT id, name FROM streams ORDER BY name")
         For Each r As DataRow In dt.Rows
             dataGridView1.Rows.Add(r("name").ToString, r("id"))
         Next
@@ -69,7 +69,7 @@ Public Class Streams_control
             Dim f As New Connected_Data("streams")
             f.key = CStr(r.Cells(1).Value)
             f.ShowDialog()
-            If f.ok AndAlso RunParams("DELETE FROM streams WHERE id=@1", r.Cells(1).Value) Then
+            If f.ok AndAlso AcadRun("DELETE FROM streams WHERE id=@1", r.Cells(1).Value) Then
                 XMessagebox("Stream deleted!")
                 LoadData("streams")
                 LoadStreams()

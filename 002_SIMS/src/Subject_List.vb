@@ -13,7 +13,7 @@ Public Partial Class Subject_List
         Me.BackColor = clor
         FormStyle(Me, "")
         Me.Text = "Add Subjects to " & Dlookup("nm", "dept", "id=" & dept, False)
-        For Each r As DataRow In ParamTable("SELECT id, subject_title FROM subjects WHERE (shared = true OR sections_id=@1) AND id NOT IN (SELECT subj_id FROM dept_subj WHERE dept_id=@2) ORDER BY LOWER(subject_title)", sch, dept).Rows
+        For Each r As DataRow In AcadTable("SELECT id, subject_title FROM subjects WHERE (shared = true OR sections_id=@1) AND id NOT IN (SELECT subj_id FROM dept_subj WHERE dept_id=@2) ORDER BY LOWER(subject_title)", sch, dept).Rows
             dataGridView1.Rows.Add(False, r("subject_title").ToString, r("id"))
         Next
     End Sub
@@ -24,7 +24,7 @@ Public Partial Class Subject_List
         For Each r As DataGridViewRow In dataGridView1.Rows
             If CBool(r.Cells(0).Value) Then q.Append("INSERT IGNORE INTO dept_subj (dept_id, subj_id) VALUES (@1, " & CInt(r.Cells(2).Value) & ");")
         Next
-        If q.Length > 0 AndAlso RunParams(q.ToString, dept) Then
+        If q.Length > 0 AndAlso AcadRun(q.ToString, dept) Then
             OK = True
             Me.Close()
         End If

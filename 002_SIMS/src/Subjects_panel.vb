@@ -267,7 +267,7 @@ Public Class Subjects_panel
         ' Takes the subject button the menu was opened on out of the chosen department.
         Dim b As Control = contextMenuStrip1.SourceControl
         If b Is Nothing OrElse Me.comboBox1.SelectedIndex < 1 OrElse Me.checkBox1.Checked Then Exit Sub
-        If RunParams("DELETE FROM dept_subj WHERE dept_id=@1 AND subj_id=@2", Me.comboBox1.SelectedValue, b.Tag) Then ComboBox1SelectionChangeCommitted(Nothing, Nothing)
+        If AcadRun("DELETE FROM dept_subj WHERE dept_id=@1 AND subj_id=@2", Me.comboBox1.SelectedValue, b.Tag) Then ComboBox1SelectionChangeCommitted(Nothing, Nothing)
     End Sub
 
     Public Sub CheckBox1Click(ByVal sender As Object, ByVal e As EventArgs)

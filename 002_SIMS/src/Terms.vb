@@ -70,7 +70,7 @@ Public Partial Class Terms
 	Sub DeleteToolStripMenuItemClick(sender As Object, e As EventArgs)
 		If cc Is Nothing OrElse cc.RowIndex < 0 Then Exit Sub
 		If MsgBox("Are you sure you want to delete the Term?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-			If RunParams("DELETE FROM term WHERE id=@1", dataGridView1.Rows(cc.RowIndex).Cells(0).Value) Then LoadTerms()
+			If AcadRun("DELETE FROM term WHERE id=@1", dataGridView1.Rows(cc.RowIndex).Cells(0).Value) Then LoadTerms()
 		End If
 	End Sub
 	

@@ -13,14 +13,9 @@ Public Class TimeTableControl
 
     Public Sub PopulateTT()
         Me.BackColor = clor
-        ' A school without a profile gets one with the days Monday to Friday.
-        If Dcount("tt_profiles", "", "*", False, True) = 0 Then
-            RunParams("INSERT INTO tt_profiles (name) VALUES ('Default');" &
-                      "INSERT INTO weekdays (dd, day_id, tt_profiles_id) SELECT d.dd, d.n, LAST_INSERT_ID() FROM (SELECT 'Monday' dd, 1 n UNION SELECT 'Tuesday', 2 UNION SELECT 'Wednesday', 3 UNION SELECT 'Thursday', 4 UNION SELECT 'Friday', 5) d;")
-        End If
         LoadCombo(comboBox1, "tt_profiles", "name", "id", -1, "", "id")
         If comboBox1.SelectedIndex < 0 And comboBox1.Items.Count > 0 Then comboBox1.SelectedIndex = 0
-        Dim dt As DataTable = ParamTable("SELECT CONCAT(classes_id, '-', series_id, '-', streams_id) AS k, classes_id, series_id, streams_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE visible = true AND sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch)
+        Dim dt As DataTable = AcadTable("SELECT CONCAT(classes_id, '-', series_id, '-', streams_id) AS k, classes_id, series_id, streams_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE visible = true AND sections_id=@1 ORDER BY level, classname, series_id, streams_id", sch)
         dt.Columns.Add("nm")
         For Each r As DataRow In dt.Rows
             r("nm") = Classname(CInt(r("classes_id")), CInt(r("series_id")), CInt(r("streams_id")))
@@ -40,8 +35,8 @@ Public Class TimeTableControl
     ''' </summary>
     Public Function Generate(p As Integer) As DataTable
         gen = New NewTimeTable
-        Dim days As DataTable = ParamTable("SELECT id, day_id FROM weekdays WHERE tt_profiles_id=@1 ORDER BY day_id", p)
-        Dim periods As DataTable = ParamTable("SELECT id, break FROM periods WHERE tt_profiles_id=@1 ORDER BY time_start", p)
+        Dim days As DataTable = AcadTable("SELECT id, day_id FROM weekdays WHERE tt_profiles_id=@1 ORDER BY day_id", p)
+        Dim periods As DataTable = AcadTable("SELECT id, break FROM periods WHERE tt_profiles_id=@1 ORDER BY time_start", p)
         Dim teaching As New List(Of Integer)
         For Each r As DataRow In periods.Rows
             If Not CBool(r("break")) Then teaching.Add(CInt(r("id")))
@@ -50,10 +45,10 @@ Public Class TimeTableControl
             gen.AddPeriod(CInt(d("id")), teaching)
         Next
         Dim cs As String = "INNER JOIN class_series ON (classes_id=subject_offers.classes_id AND series_id=subject_offers.series_id) INNER JOIN classes c ON (c.id=class_series.classes_id AND c.sections_id=@2 AND class_series.visible = true)"
-        Dim subs As DataTable = ParamTable("SELECT CONCAT(class_series.classes_id, '-', class_series.series_id, '-', streams_id) AS k, subject_offers.subjects_id AS s, ppd, dpw, subject_title AS t FROM subject_offers INNER JOIN subjects ON (subjects.id=subjects_id) " & cs & " WHERE ay_id=@1 AND ppd > 0 AND dpw > 0" &
+        Dim subs As DataTable = AcadTable("SELECT CONCAT(class_series.classes_id, '-', class_series.series_id, '-', streams_id) AS k, subject_offers.subjects_id AS s, ppd, dpw, subject_title AS t FROM subject_offers INNER JOIN subjects ON (subjects.id=subjects_id) " & cs & " WHERE ay_id=@1 AND ppd > 0 AND dpw > 0" &
             " UNION ALL SELECT CONCAT(cls, '-', ser, '-', streams_id), ssid, ppd, dpw, ssname FROM sub_subject_offers INNER JOIN class_series ON (classes_id=cls AND series_id=ser) INNER JOIN classes c ON (c.id=cls AND c.sections_id=@2 AND class_series.visible = true) WHERE ppd > 0 AND dpw > 0", CurrentAcadYear, sch)
         Dim teachers As New Dictionary(Of String, String)
-        For Each r As DataRow In ParamTable("SELECT CONCAT(class_series_classes_id, '-', class_series_series_id, '-', class_series_streams_id, '|', subjects_id) AS k, staff_tnum FROM class_teachers WHERE acadyears_id=@1 AND staff_tnum <> ''", CurrentAcadYear).Rows
+        For Each r As DataRow In AcadTable("SELECT CONCAT(class_series_classes_id, '-', class_series_series_id, '-', class_series_streams_id, '|', subjects_id) AS k, staff_tnum FROM class_teachers WHERE acadyears_id=@1 AND staff_tnum <> ''", CurrentAcadYear).Rows
             teachers(r("k").ToString) = r("staff_tnum").ToString
         Next
         Dim titles As New Dictionary(Of String, String)
@@ -65,11 +60,11 @@ Public Class TimeTableControl
             gen.AddClassSubject(r("k").ToString, CInt(r("s")), CInt(r("ppd")), CInt(r("dpw")), t)
             titles(k) = r("t").ToString
         Next
-        For Each r As DataRow In ParamTable("SELECT gid, CONCAT(cls, '-', ser, '-', strm) AS k, subj FROM concurrent_subjects").Rows
+        For Each r As DataRow In AcadTable("SELECT gid, CONCAT(cls, '-', ser, '-', strm) AS k, subj FROM concurrent_subjects").Rows
             If gen.classSubjects.ContainsKey(r("k").ToString) Then gen.AddJoinedSubject(CInt(r("gid")), r("k").ToString, CInt(r("subj")))
         Next
         ' staff.off_days: "-"-separated days, "N" a day off, "N[ids" a working day with the periods ids off.
-        For Each r As DataRow In ParamTable("SELECT tnum, off_days FROM staff WHERE del = 0 AND LENGTH(off_days) > 0").Rows
+        For Each r As DataRow In AcadTable("SELECT tnum, off_days FROM staff WHERE del = 0 AND LENGTH(off_days) > 0").Rows
             Dim offDays As New List(Of Integer), offPeriods As New List(Of String)
             For Each entry As String In r("off_days").ToString.Split("-"c)
                 If entry = "" Then Continue For
@@ -90,7 +85,7 @@ Public Class TimeTableControl
         gen.GenerateTimetable()
 
         Dim names As New Dictionary(Of String, String)
-        For Each r As DataRow In ParamTable("SELECT tnum, tname FROM staff").Rows
+        For Each r As DataRow In AcadTable("SELECT tnum, tname FROM staff").Rows
             names(r("tnum").ToString) = r("tname").ToString
         Next
         Dim tt As New DataTable
@@ -124,8 +119,8 @@ Public Class TimeTableControl
     Sub ShowClass()
         dataGridView1.Columns.Clear()
         If comboBox1.SelectedValue Is Nothing Then Exit Sub
-        Dim days As DataTable = ParamTable("SELECT id, dd FROM weekdays WHERE tt_profiles_id=@1 ORDER BY day_id", comboBox1.SelectedValue)
-        Dim periods As DataTable = ParamTable("SELECT id, pp FROM periods WHERE tt_profiles_id=@1 ORDER BY time_start", comboBox1.SelectedValue)
+        Dim days As DataTable = AcadTable("SELECT id, dd FROM weekdays WHERE tt_profiles_id=@1 ORDER BY day_id", comboBox1.SelectedValue)
+        Dim periods As DataTable = AcadTable("SELECT id, pp FROM periods WHERE tt_profiles_id=@1 ORDER BY time_start", comboBox1.SelectedValue)
         For Each d As DataRow In days.Rows
             dataGridView1.Columns.Add("d" & d("id"), d("dd").ToString)
         Next
