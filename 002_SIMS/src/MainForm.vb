@@ -400,4 +400,69 @@ Public Class MainForm
         _marksControl.ImportWorkBook()
     End Sub
 
+#Region "academic: mnuAcademic items"
+    Private Sub ShowAcademic(f As Form)
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Sub MnuAcadAcademicYearClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Academic_Year)
+    End Sub
+    Sub MnuAcadTermsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Terms)
+    End Sub
+    Sub MnuAcadClassesSettingsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Classes_Settings)
+    End Sub
+    Sub MnuAcadSubjectsAddClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Subjects_Add)
+    End Sub
+    Sub MnuAcadsubjecttypesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New subject_types)
+    End Sub
+    Sub MnuAcadStaffImportClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_Import)
+    End Sub
+    Sub MnuAcadStaffoffdaysClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_off_days)
+    End Sub
+    Sub MnuAcadTTFormClick(sender As Object, e As EventArgs)
+        ShowAcademic(New TTForm)
+    End Sub
+    Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Class_Timetable)
+    End Sub
+    Sub MnuAcadTReferenceClick(sender As Object, e As EventArgs)
+        ShowAcademic(New T_Reference)
+    End Sub
+    Sub MnuAcadCheckregistrationinconsistenciesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Check_registration_inconsistencies)
+    End Sub
+    Sub MnuAcadConcurrentClick(sender As Object, e As EventArgs)
+        Dim g As New AddConcurrentGroup
+        g.ShowDialog(Me)
+        If g.OK Then
+            ' The new group is the highest gid; its classes are ticked in concurrent_subjects.
+            Dim f As New concurrent_subjects
+            f.gid = CInt(Val(DMax("concurrent_subjects", "gid", "", False).ToString))
+            ShowAcademic(f)
+        End If
+        g.Dispose()
+    End Sub
+    Sub MnuAcadStaffClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Select_Teacher)
+    End Sub
+    Sub MnuAcadTeacherLoadClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New AddTeacherSubject
+            f.teacher = t.SID
+            f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+#End Region
+
 End Class
