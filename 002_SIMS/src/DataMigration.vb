@@ -148,7 +148,7 @@ Partial Public Class DataMigration
         Dim CurrPro As Integer = comboBox1.SelectedValue
         ' The hashtable always holds all four keys, so fields a provider does not show reach the
         ' constructor as "".
-        Using ld As New TalneVel(def("server"), def("db"), def("uid"), def("pwd"), CurrPro)
+        Using ld As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), CurrPro)
             Try
                 ld.OpenConnection()
                 Dim notes() As String = {Nothing, Nothing, Nothing, "Table", Nothing}
@@ -179,7 +179,7 @@ Partial Public Class DataMigration
                 MessageBox.Show(ex.Message, "Error Reading Source Database")
             End Try
         End Using
-        Using mg As New TalneVel(curr("server"), curr("db"), curr("uid"), curr("pwd"), comboBox2.SelectedValue)
+        Using mg As New TalneVel2(curr("server"), curr("db"), curr("uid"), curr("pwd"), comboBox2.SelectedValue)
 
             Try
 
@@ -192,7 +192,7 @@ Partial Public Class DataMigration
                     Dim tables As New DataTable
                     ' Each table's rows are read over a fresh source connection, built from the
                     ' same input values as the schema pass.
-                    Using ldf As New TalneVel(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
+                    Using ldf As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
                         Try
                             ldf.SQL = "SELECT * FROM " & tn
                             ldf.FillDataTable(tables, False)
@@ -300,7 +300,7 @@ Partial Public Class DataMigration
     ''' </summary>
     Public Sub ReadColumns(connstr As String, type As Integer)
         For i As Integer = 0 To Dbs.Tables.Count - 1
-            Using gdb As New TalneVel(connstr, type)
+            Using gdb As New TalneVel2(connstr, type)
 
                 Try
 

@@ -317,7 +317,7 @@ Public Class TalneVel2
         End Try
     End Sub
     'fills datatable with data from db
-    Public Sub FillDataTable(ByRef oDataTable As DataTable)
+    Public Sub FillDataTable(ByRef oDataTable As DataTable, Optional pool As Boolean = False)
         ' Same lifecycle as FillDataSet: the command and adapter last for this one fill.
         Try
             Me.InitializeCommand()

@@ -1,3 +1,0 @@
-' TEMPORARY: empty placeholders for classes this area has not written yet. Delete a line when its class is written; delete the file when empty.
-Public Class OracleConnection : Inherits Form : End Class
-Public Class OracleDataAdapter : Inherits Form : End Class
