@@ -159,6 +159,9 @@ Partial Public Class DataMigration
                         ' Provider 0 is read through OLE DB (see ReadColumns), and its system
                         ' tables named MSys... are filtered out of the table list.
                         dv.RowFilter = "NOT (TABLE_NAME like 'MSys%')"
+                    Case 4
+                        ' MySQL lists the tables of every database on the server.
+                        dv.RowFilter = "TABLE_SCHEMA = '" & def("db") & "'"
                 End Select
 
                 dt = dv.ToTable
@@ -190,6 +193,7 @@ Partial Public Class DataMigration
                 For i As Integer = 0 To dt.Rows.Count - 1
                     Dim tn As String = dt.Rows(i).Item("TABLE_NAME")
                     Dim tables As New DataTable
+                    mg.ExecuteTransaction(Dbs.GetTableSchema(Dbs.Tables(i), comboBox2.SelectedValue))
                     ' Each table's rows are read over a fresh source connection, built from the
                     ' same input values as the schema pass.
                     Using ldf As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
@@ -246,6 +250,10 @@ Partial Public Class DataMigration
                                             bb = bb.Replace("'", "''")
                                             Q.Append("'" & bb & "'")
                                         Case "byte[]"
+                                            Dim hx As String = ConvertByteArrayToHexString(tables.Rows(r)(c))
+                                            hx = If(hx = "", "", hx.Substring(2))
+                                            ' PostgreSQL reads bytea from '\x..'; MySQL and SQLite take X'..'.
+                                            Q.Append(If(comboBox2.SelectedValue = 5, "'\x" & hx & "'", "X'" & hx & "'"))
                                         Case "int16", "int32", "int64", "single", "uint16", "uint32", "uint64", "decimal", "double"
                                             Q.Append(tables.Rows(r)(c).ToString)
                                         Case "datetime"
@@ -270,7 +278,7 @@ Partial Public Class DataMigration
                                         Case Else
                                             Dim v As String = tables.Rows(r)(c).ToString()
                                             v = v.Replace("'", "''")
-                                            Q.Append(ct & "'" & v & "'")
+                                            Q.Append("'" & v & "'")
                                     End Select
                                 Catch ex As Exception
                                     MessageBox.Show(ex.Message, ct & " - Error Converting Types")
@@ -280,8 +288,7 @@ Partial Public Class DataMigration
                         Q.Append(")")
                     Next
                     Q.Append(";")
-                    If tables.Rows.Count > 0 AndAlso tables.Rows.Count = 1 Then
-                    End If
+                    If tables.Rows.Count > 0 Then mg.ExecuteTransaction(Q.ToString)
                 Next
 
                 mg.CommitTransaction()
@@ -320,7 +327,6 @@ Partial Public Class DataMigration
                             dv.Sort = "ORDINAL_POSITION ASC"
                             dt = dv.ToTable
 
-                            DisplayTable(dt)
                             Dim cln As New Collections.Hashtable
                             For ir As Integer = 0 To dt.Rows.Count - 1
                                 Dim col As New DatabaseSchemaClass.Column(dt.Rows(ir).Item("COLUMN_NAME").ToString())
@@ -391,6 +397,13 @@ Partial Public Class DataMigration
 
                                 col.PrimaryKey = IIf(dt.Rows(ir).Item("Key").ToString = "PRI", True, False)
                                 col.DefaultValue = dt.Rows(ir).Item("Default").ToString
+                                ' SHOW COLUMNS gives defaults unquoted, and GetTableSchema writes them as
+                                ' they are: text is quoted here, current_timestamp() made standard.
+                                If col.DefaultValue.ToLower.StartsWith("current_timestamp") Then
+                                    col.DefaultValue = "CURRENT_TIMESTAMP"
+                                ElseIf col.DefaultValue <> "" Then
+                                    col.DefaultValue = "'" & col.DefaultValue.Replace("'", "''") & "'"
+                                End If
                                 ' Only an Extra value exactly equal to "auto_increment" marks the
                                 ' column as auto-numbered.
                                 col.AutoNumber = IIf(dt.Rows(ir).Item("Extra").ToString = "auto_increment", True, False)
@@ -440,10 +453,6 @@ Partial Public Class DataMigration
 
                     End Select
                     dt.TableName = Dbs.Tables(i).TableName
-                    If i < 4 Then
-                        MsgBox(Dbs.GetCreateSQL(comboBox2.SelectedValue))
-                        DisplayTable(dt)
-                    End If
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Error Reading Database Fields")
                 End Try

@@ -70,6 +70,28 @@ Public Class DatabaseSchemaClass
         Return retval
     End Function
 
+    ''' <summary>
+    ''' The column's type for the destination engine, e.g. varchar with size "50" gives VARCHAR(50).
+    ''' PostgreSQL (5) has no tinyint, unsigned, double, datetime, blob or enum types of MySQL's.
+    ''' </summary>
+    Private Function TypeText(c As Column, type As Integer) As String
+        Dim t As String = c.Type.ToUpper, s As String = c.size
+        If type = 5 Then
+            Select Case t
+                Case "TINYINT" : t = If(s = "1", "BOOLEAN", "SMALLINT") : s = ""
+                Case "INT", "INTEGER", "MEDIUMINT", "YEAR" : t = If(c.AutoNumber, "SERIAL", "INTEGER") : s = ""
+                Case "BIGINT" : t = If(c.AutoNumber, "BIGSERIAL", "BIGINT") : s = ""
+                Case "SMALLINT" : s = ""
+                Case "DOUBLE", "FLOAT", "REAL" : t = "DOUBLE PRECISION" : s = ""
+                Case "DATETIME", "TIMESTAMP" : t = "TIMESTAMP" : s = ""
+                Case "TINYTEXT", "MEDIUMTEXT", "LONGTEXT", "ENUM", "SET" : t = "TEXT" : s = ""
+                Case "BLOB", "TINYBLOB", "MEDIUMBLOB", "LONGBLOB", "BINARY", "VARBINARY" : t = "BYTEA" : s = ""
+            End Select
+        End If
+        If s.Length > 0 Then t &= "(" & s & ")"
+        Return t
+    End Function
+
     Public Function GetTableSchema(tbl As table, Optional type As Integer = 4) As String
         Dim retval As New StringBuilder
         Dim keys As String = ""
@@ -82,23 +104,20 @@ Public Class DatabaseSchemaClass
                 End If
                 Dim c As Column = tbl.columns(i)
                 retval.Append("   " & c.ColumnName & " ")
-                If type <> 0 Then
-                    retval.Append(c.Type.ToUpper)
-                    ' For example, type varchar with size "50" gives VARCHAR(50).
-                    If c.size.Length() > 0 Then
-                        retval.Append("(" & c.size & ")")
-                    End If
-                End If
-                If c.Nullable Then
-                Else
-                    retval.Append(" NOT NULL")
-                End If
                 ' A lone INT or INTEGER key becomes auto-numbered. This sets the flag on the
                 ' column object itself, so it stays set after the call.
                 If c.PrimaryKey AndAlso (c.Type.ToUpper() = "INTEGER" Or c.Type.ToUpper = "INT") AndAlso NumberOfKeys(tbl) = 1 Then
                     c.AutoNumber = True
                 End If
-                If c.AutoNumber AndAlso type <> 3 Then
+                If type <> 0 Then
+                    retval.Append(TypeText(c, type))
+                End If
+                If c.Nullable Then
+                Else
+                    retval.Append(" NOT NULL")
+                End If
+                ' PostgreSQL numbers through its SERIAL types instead (TypeText).
+                If c.AutoNumber AndAlso type <> 3 AndAlso type <> 5 Then
                     retval.Append(" AUTO_INCREMENT")
                 End If
 

@@ -33,6 +33,8 @@ Partial Public Class Database_user
 	                            pName = pName.Replace("repl","Replication")
 	                            pName = pName.Replace("_"," ")
 	                            pName = UCase(pName)
+	                            ' GRANT names these two SHOW DATABASES and CREATE TEMPORARY TABLES.
+	                            pName = pName.Replace("SHOW DB","SHOW DATABASES").Replace("CREATE TMP TABLE","CREATE TEMPORARY TABLES")
 	                            Me.dataGridView2.Rows.Add()
 	                            Me.dataGridView2.Rows(j).Cells(0).Value = IIF(dt.Rows(0).Item(i) = "Y",True,False)
 	                            Me.dataGridView2.Rows(j).Cells(1).Value = pName
@@ -122,6 +124,8 @@ Partial Public Class Database_user
            End Using
 	    If finished Then
 	        SaveSettings.SaveDBLogin(Me.textBox1.Text & ";" & Me.textBox3.Text)
+	        OK = True
+	        ExportSettings()
 	        Me.Close
 	    end if
 	End Sub

@@ -59,6 +59,15 @@ Partial Public Class Databases_List
 			' Only switching to a different database closes the online session. Picking the
 			' current one again keeps it.
 			If db <> cdb Then 
+				' Another database is entered only with an administrator login of that database.
+				Dim au As New Database_authenticate
+				au.DBname = cdb
+				au.connStr = New TalneVel().ConnectionString()
+				' The pop-up closes when it loses focus; not while its own dialog is up.
+				RemoveHandler Me.Deactivate, AddressOf parent_ListClick
+				au.ShowDialog()
+				au.Dispose()
+				If Not au.OK Then Exit Sub
 				CloseOnline()
 			End If
 			db = cdb
