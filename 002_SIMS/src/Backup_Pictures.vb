@@ -185,7 +185,7 @@ Partial Public Class Backup_Pictures
 	''' Length is kept; anything but ASCII letters and digits becomes "_", e.g. "A/12 Jo" gives
 	''' "A_12_Jo".
 	''' </summary>
-	Public function mknm(nm As String) As String
+	Public Shared function mknm(nm As String) As String
 		Dim allchars as string = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789" ' Characters allowed in the file name.
 		Dim builder as new StringBuilder
 		For i As Integer = 0 to nm.Length - 1

@@ -82,7 +82,7 @@ Partial Module DBmodule
 
 
     Public _displaySectionName As Boolean
-    Public BadFilenameChar As String
+    Public BadFilenameChar As String = "\/:*?""<>|"
     Public DateOfPrinting As Date
     Public useCoolPrintPreview As Boolean
     Public BookLetCoverOnA4 As Boolean ' an option for redesigning our book cover to comply with letter and A4 page size requirements

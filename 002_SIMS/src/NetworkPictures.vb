@@ -13,12 +13,15 @@ Public Module NetworkPictures
 	
 	Public Sub StartReceivingPhotos()
 		If Not th Is Nothing Then
-			
+			If th.IsAlive Then Exit Sub
 		End If
+		th = New Thread(AddressOf AcceptFiles)
+		th.IsBackground = True
+		th.Start()
 	End Sub
 	Public Sub AbortReceivingPhotos()
 		Try
-			
+			th.Abort()
 		Catch ex As Exception
 			
 		End Try
@@ -39,7 +42,8 @@ Public Module NetworkPictures
 		Catch ex As Exception
 	
 		Finally
-
+			' Frees the port, also when AbortReceivingPhotos ends the thread.
+			ServerSocket.Stop()
 		End Try
 	End Sub
 	

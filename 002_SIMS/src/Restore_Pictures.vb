@@ -92,6 +92,11 @@ Partial Public Class Restore_Pictures
 	''' </summary>
 	Sub Restore()
 		' Ok here we go
+		' Backup_Pictures names a class's photos "<snum>_<name>" made file-safe by mknm.
+		Dim named As New Dictionary(Of String, String)
+		For Each r As DataRow In getdatatable("SELECT snum, sname FROM students", "", True, 0).Rows
+			named(Backup_Pictures.mknm(r("snum").ToString & "_" & r("sname").ToString)) = r("snum").ToString
+		Next
 		' getting in the pics as arrays
 		Using bse As New TalneVel(cnn)
 			Try
@@ -102,6 +107,11 @@ Partial Public Class Restore_Pictures
 				For j As Integer = 0 To lst.Count - 1
 					' get filename
 					Dim stdnum As String = Trim(System.IO.Path.getFileNameWithoutExtension(lst(j)))
+					' A whole-school backup writes BadFilenameChar(n) as "(n)".
+					For i As Integer = 0 To BadFilenameChar.Length-1
+						stdnum =  stdnum.Replace("(" & i & ")", BadFilenameChar(i))
+					Next
+					If named.ContainsKey(stdnum) Then stdnum = named(stdnum)
 					
 					' lets make sure the client exists
 					If Dcount("students", "snum = '" & stdnum.Replace("'", "''") & "'", "*", False, True) > 0 Then

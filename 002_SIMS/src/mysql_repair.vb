@@ -23,7 +23,7 @@ Public Class mysql_repair
 	''' Holding Ctrl while the window opens switches to test mode, which works on the "mysql - Copy"
 	''' folder instead of the live one.
 	''' </summary>
-	Private rootLoc As String = "C:\xampp\mysql\"
+	Private rootLoc As String = SaveSettings.GetSetting("mysql_root", "C:\xampp\mysql\")
 	Private appLoc As String = "C:\xampp\mysql\bin\mysqld.exe"
 	Private dataLoc As String = "C:\xampp\mysql\data"
 	Public Sub New()
@@ -286,7 +286,8 @@ Public Class mysql_repair
 				If (repairComplete) Then
 					If repairSuccess Then
 						label1.Text = "Repair procedure complete." & vbNewLine & "Starting MySQL database . . ."
-						StartMysql()
+						' Started once, on the first tick after the repair; later ticks only poll.
+						If remains = 5 * 60 Then StartMysql()
 						If remains > 0 Then
 							getTime(remains)
 						Else
@@ -321,9 +322,9 @@ Public Class mysql_repair
 			Case 3
 				getTime(remains)
 				If (repairComplete) Then
-					timer1.Enabled = False
 					If repairSuccess Then
 						label1.Text = "Reset procedure complete." & vbNewLine & "Starting MySQL database . . ."
+						If remains = 5 * 60 Then StartMysql()
 						If remains > 0 Then
 							getTime(remains)
 						Else
@@ -381,19 +382,25 @@ Public Class mysql_repair
 			Dim PARLOC As String = bkpLoc & "\" & db & "\Hourly\SIMS Partial Backup.bkp"
 			Dim ConnectionString As String = ""
 			Using mainCon As New TalneVel
+				' A 36000-second (10-hour) command timeout lets large imports finish.
+				ConnectionString = mainCon.ConnectionString() & "default command timeout=36000;"
+			End Using
+			' After a factory reset the database is not there yet: made over a connection to none.
+			db = ""
+			Using mainCon As New TalneVel
 				Try
-					' A 36000-second (10-hour) command timeout lets large imports finish.
-					ConnectionString = mainCon.ConnectionString() & "default command timeout=36000;"
 					mainCon.InitializeTransaction()
+					mainCon.ExecuteTransaction("CREATE DATABASE IF NOT EXISTS `" & SAVEDAT.Replace("`", "``") & "`")
 					mainCon.ExecuteTransaction("SET GLOBAL max_allowed_packet = 5073741824")
 					mainCon.CommitTransaction()
 				Catch starterror As Exception
 					
 				End Try
 			End Using
+			db = SAVEDAT
 			Dim backupit As New MySqlBackup(ConnectionString)
-			' A missing backup file only shows a message; the restore still continues and can
-			' report success.
+			' A missing backup file only shows a message; the restore counts as done when at least
+			' one of the two files was imported.
 			If File.Exists(AUTOLOC) Then
 				backupit.Import(AUTOLOC)
 			Else
@@ -409,7 +416,7 @@ Public Class mysql_repair
 			End If
 			Thread.Sleep(1000)
 			CreateUsers()
-			repairSuccess = True
+			repairSuccess = File.Exists(AUTOLOC) Or File.Exists(PARLOC)
 		Catch ex As Exception
 			MessageBox.Show(ex.Message, "Error restoring")
 		End Try
