@@ -4,6 +4,7 @@ Imports System.Threading
 
 Public Module NetworkPictures
     Dim th As Thread
+    Dim ServerSocket As TcpListener
     Dim listenInterface As IPAddress = IPAddress.Any
     ''' <summary>
     ''' Listens on every local interface at port 51041.
@@ -21,13 +22,15 @@ Public Module NetworkPictures
 	End Sub
 	Public Sub AbortReceivingPhotos()
 		Try
+			' Stopping the listener ends the wait for the next phone.
+			ServerSocket.Stop()
 			th.Abort()
 		Catch ex As Exception
 			
 		End Try
 	End Sub
 	Public Sub AcceptFiles()
-		Dim ServerSocket As TcpListener = New TcpListener(listenInterface, listenPort)
+		ServerSocket = New TcpListener(listenInterface, listenPort)
 		Try
 			ServerSocket.Start()
 			Dim counter = 0
@@ -42,8 +45,7 @@ Public Module NetworkPictures
 		Catch ex As Exception
 	
 		Finally
-			' Frees the port, also when AbortReceivingPhotos ends the thread.
-			ServerSocket.Stop()
+
 		End Try
 	End Sub
 	
