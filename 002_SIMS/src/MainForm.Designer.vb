@@ -93,6 +93,15 @@ Partial Class MainForm
         '
         Me.mnuAdmin.Name = "mnuAdmin"
         Me.mnuAdmin.Text = "Administration"
+        ' admin: items of the administration area
+        Me.mnuSecurity = New System.Windows.Forms.ToolStripMenuItem("Access rights (role templates)", Nothing, AddressOf Me.MnuSecurityClick)
+        Me.mnuDbUsers = New System.Windows.Forms.ToolStripMenuItem("Database users", Nothing, AddressOf Me.MnuDbUsersClick)
+        Me.mnuBackupPictures = New System.Windows.Forms.ToolStripMenuItem("Export student photos", Nothing, AddressOf Me.MnuBackupPicturesClick)
+        Me.mnuRestorePictures = New System.Windows.Forms.ToolStripMenuItem("Import student photos", Nothing, AddressOf Me.MnuRestorePicturesClick)
+        Me.mnuReceivePhotos = New System.Windows.Forms.ToolStripMenuItem("Receive photos from phones (port 51041)", Nothing, AddressOf Me.MnuReceivePhotosClick)
+        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
+        AddHandler Me.mnuAdmin.DropDownOpening, AddressOf Me.MnuAdminDropDownOpening
+        ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
         Me.mnuAcademic.Text = "Academic"
         Me.mnuMarks.Name = "mnuMarks"
@@ -263,6 +272,8 @@ Partial Class MainForm
     Friend mnuLogout As System.Windows.Forms.ToolStripMenuItem
     Friend mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
+    ' admin
+    Friend mnuSecurity, mnuDbUsers, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
     Friend mnuReports As System.Windows.Forms.ToolStripMenuItem

@@ -212,6 +212,46 @@ Public Class MainForm
         _exit = True
     End Sub
 
+#Region "admin: the administration menu"
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
+        mnuSecurity.Visible = SecurityVal(63)
+        mnuDbUsers.Visible = SecurityVal(65)
+        mnuBackupPictures.Visible = SecurityVal(64)
+        mnuRestorePictures.Visible = SecurityVal(64)
+        mnuReceivePhotos.Visible = SecurityVal(64)
+    End Sub
+
+    Sub MnuSecurityClick(sender As Object, e As EventArgs)
+        Dim f As New SecurityTemplate
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuDbUsersClick(sender As Object, e As EventArgs)
+        Dim f As New Database_Users
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Backup_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuRestorePicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Restore_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceivePhotosClick(sender As Object, e As EventArgs)
+        mnuReceivePhotos.Checked = Not mnuReceivePhotos.Checked
+        If mnuReceivePhotos.Checked Then StartReceivingPhotos() Else AbortReceivingPhotos()
+    End Sub
+#End Region
+
     Sub MnuLogoutClick(sender As Object, e As EventArgs)
         If Not LeaveMarks() Then Exit Sub
         focusLogin()
