@@ -108,7 +108,7 @@ Public Class ClientHandler
                     responseStream.Write(data, bIndex, b.Count - bIndex)
                     strResponse = SavePhoto(signature, responseStream)
                     If strResponse = "success" Then
-                        strResponse = NetworkSQL("SELECT photo FROM students WHERE snum = '" & MySqlHelper.EscapeString(signature) & "'")
+                        strResponse = NetworkSQL("SELECT snum, photo FROM students WHERE snum = '" & MySqlHelper.EscapeString(signature) & "'")
                     End If
                     response = System.Text.Encoding.UTF8.GetBytes(strResponse)
                     networkStream.Write(response, 0, response.Length)

@@ -150,6 +150,8 @@ Partial Public Class DataMigration
         ' constructor as "".
         Using ld As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), CurrPro)
             Try
+                ' Taken before opening: once open, the drivers leave the password out of it.
+                Dim srcConnStr As String = ld.Connection.ConnectionString
                 ld.OpenConnection()
                 Dim notes() As String = {Nothing, Nothing, Nothing, "Table", Nothing}
                 dt = ld.Connection.GetSchema("TABLES")
@@ -174,7 +176,7 @@ Partial Public Class DataMigration
                     Dim tb As New DatabaseSchemaClass.table(dt.Rows(i)("TABLE_NAME"))
                     Dbs.Tables.Add(tb)
                 Next
-                ReadColumns(ld.Connection.ConnectionString, CurrPro)
+                ReadColumns(srcConnStr, CurrPro)
                 For i As Integer = 0 To dt.Rows.Count - 1
                 Next
                 ld.CloseConnection()

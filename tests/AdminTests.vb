@@ -1,0 +1,333 @@
+Imports System.Net.Sockets
+Imports SIMS
+
+''' <summary>
+''' 002_SIMS administration: rights, database users, administrator check, restore, migration,
+''' photos, contacts, input box. Each test makes its own databases (admin_*) and drops them.
+''' </summary>
+Public Class AdminTests
+    Implements IDisposable
+    Private ReadOnly made As New List(Of String)
+    Private ReadOnly boxes As New List(Of String)
+
+    Public Sub New()
+        MainForm.SetGlobals()
+        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
+        SaveSettings.SettingsFile = Path.Combine(Path.GetTempPath(), "admin_tests.simsettings")
+        File.Delete(SaveSettings.SettingsFile)
+        LoggedIn = False : RoleID = 1 : Pics_in_schoolDB = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each d As String In made
+            TestDb.Exec("DROP DATABASE IF EXISTS `" & d & "`")
+        Next
+    End Sub
+
+    ''' <summary>A new database of that name, made current, with the tables given.</summary>
+    Private Sub UseDb(name As String, Optional sql As String = "")
+        TestDb.Exec("DROP DATABASE IF EXISTS `" & name & "`; CREATE DATABASE `" & name & "`")
+        made.Add(name)
+        DBmodule.db = name
+        If sql <> "" Then TestDb.Exec(sql, name)
+    End Sub
+
+    ''' <summary>
+    ''' Runs body while a timer of this thread hands every modal dialog to act: the program's
+    ''' message boxes and dialogs run their own loop on this thread, so the timer reaches them.
+    ''' </summary>
+    Private Sub WithDialogs(act As Action(Of Form), body As Action)
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If f.Modal AndAlso f.Visible Then act(f)
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            body()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Notes and closes a message box (a No to a question).</summary>
+    Private Sub CloseBoxes(f As Form)
+        boxes.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+        f.Close()
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub RightsComeFromTheRoleTemplateUnlessTheUserHasHisOwn()
+        UseDb("admin_rights_simsdb", "CREATE TABLE roles (id INT PRIMARY KEY, description_en VARCHAR(45), description_fr VARCHAR(45)); INSERT INTO roles VALUES (1,'Administrator',''),(4,'Teacher','')")
+        Dim f As New SecurityTemplate
+        WithDialogs(AddressOf CloseBoxes, Sub()
+                                              f.Show()
+                                              Assert.Equal(4, CInt(Ctl(Of ComboBox)(f, "comboBox1").SelectedValue))
+                                              ' The teacher may print (43) but not enter marks (42).
+                                              For Each si As securityItem In Ctl(Of Panel)(f, "panel1").Controls(0).Controls
+                                                  If si.si Then si.checkBox1.Checked = (si.id <> 42)
+                                              Next
+                                              f.Button1Click(Nothing, Nothing)
+                                              f.Close()
+                                          End Sub)
+        Assert.Contains(boxes, Function(b) b.Contains("Settings Saved"))
+        RoleID = 4
+        LoadSecurity("T1")
+        Assert.False(SecurityVal(42))
+        Assert.True(SecurityVal(43))
+        ' A user's own rights replace the template only when they cover at least as many items.
+        TestDb.Exec("INSERT INTO security (empid, secnum, secval) SELECT 'T2', itemid, IF(itemid = 42, '1', '0') FROM security_items", DBmodule.db)
+        TestDb.Exec("INSERT INTO security (empid, secnum, secval) VALUES ('T3', 42, '1')", DBmodule.db)
+        LoadSecurity("T2")
+        Assert.True(SecurityVal(42))
+        Assert.False(SecurityVal(43))
+        LoadSecurity("T3")
+        Assert.False(SecurityVal(42))
+        RoleID = 1
+        Assert.True(SecurityVal(42))
+    End Sub
+
+    <Fact>
+    Public Sub NewDatabaseUserIsListedAndLogsIn()
+        UseDb("admin_users_simsdb", "CREATE TABLE simsuser (uhost VARCHAR(60), uname VARCHAR(60), upass VARCHAR(60), PRIMARY KEY (uhost, uname))")
+        TestDb.Exec("DROP USER IF EXISTS 'admin_clerk'@'%'")
+        Dim f As New Database_user
+        WithDialogs(AddressOf CloseBoxes, Sub()
+                                              f.Show()
+                                              Ctl(Of TextBox)(f, "textBox1").Text = "admin_clerk"
+                                              Ctl(Of TextBox)(f, "textBox3").Text = "pw1"
+                                              Ctl(Of TextBox)(f, "textBox4").Text = "pw1"
+                                              Ctl(Of CheckBox)(f, "checkBox1").Checked = True
+                                              f.Button1Click(Nothing, Nothing)
+                                          End Sub)
+        Assert.True(f.OK)
+        Assert.Contains(boxes, Function(b) b.Contains("settings file"))
+        Assert.Equal("admin_clerk", SaveSettings.GetSetting("uid", ""))
+        Assert.Equal("pw1", SaveSettings.GetSetting("pwd", ""))
+        Using c As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;uid=admin_clerk;pwd=pw1;database=admin_users_simsdb")
+            c.Open()
+        End Using
+        Dim l As New Database_Users
+        l.LoadList()
+        Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(0).Value) = "admin_clerk")
+        TestDb.Exec("DROP USER 'admin_clerk'@'%'")
+    End Sub
+
+    <Fact>
+    Public Sub SwitchingDatabaseNeedsAnAdministratorOfIt()
+        Dim staff As String = "CREATE TABLE staff (tnum VARCHAR(11), uname VARCHAR(45), upassword VARCHAR(45), roles_id INT, del TINYINT(1) DEFAULT 0); INSERT INTO staff VALUES ('T1','head','h1',1,0),('T4','teacher','t4',4,0)"
+        UseDb("admin_b_simsdb", staff)
+        UseDb("admin_a_simsdb", staff)
+        Dim dt As New DataTable
+        dt.Columns.Add("db") : dt.Columns.Add("school") : dt.Columns.Add("online", GetType(Boolean)) : dt.Columns.Add("ro", GetType(Boolean))
+        dt.Rows.Add("admin_a_simsdb", "A", False, False)
+        dt.Rows.Add("admin_b_simsdb", "B", False, False)
+        For Each login As String() In {New String() {"teacher", "t4"}, New String() {"head", "h1"}}
+            Dim l As New Databases_List With {.DT = dt, .Lab = New Label}
+            l.Show()
+            l.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(0, 1))
+            WithDialogs(Sub(d)
+                            If TypeOf d Is Database_authenticate Then
+                                Ctl(Of TextBox)(d, "textBox1").Text = login(0)
+                                Ctl(Of TextBox)(d, "textBox2").Text = login(1)
+                                CType(d, Database_authenticate).Button1Click(Nothing, Nothing)
+                            Else
+                                CloseBoxes(d)
+                            End If
+                        End Sub, Sub() l.DataGridView1CellClick(Nothing, Nothing))
+            l.Dispose()
+            Assert.Equal(If(login(0) = "head", "admin_b_simsdb", "admin_a_simsdb"), DBmodule.db)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub RepairWizardRestoresTheBackupProgramsFullAndHourlyFiles()
+        Dim tables As New Text.StringBuilder("CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, sname VARCHAR(60)); CREATE TABLE simsuser (uhost VARCHAR(60), uname VARCHAR(60), upass VARCHAR(60));")
+        For i As Integer = 1 To 79
+            tables.Append("CREATE TABLE t" & i & " (id INT);")
+        Next
+        UseDb("admin_restore_simsdb", tables.ToString & "INSERT INTO students VALUES ('S1','Ann')")
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "admin_bkl")
+        Dim dbDir As String = Path.Combine(dir, DBmodule.db)
+        Directory.CreateDirectory(Path.Combine(dbDir, "Hourly"))
+        Dim cs As String = TestDb.ConnStr(DBmodule.db)
+        ' As 001_Autobackup4x writes them: the daily full backup, then the hourly one.
+        Dim full As New MySql.Data.MySqlClient.MySqlBackup(cs)
+        full.BackupRowsData = True : full.BackupTableStructure = True
+        full.Export(Path.Combine(dbDir, "SIMS Auto backup.bkp"))
+        TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
+        Dim hourly As New MelreTra_MySQL_Backup(cs)
+        hourly.ExportStart()
+        File.WriteAllText(Path.Combine(dbDir, "Hourly", "SIMS Partial Backup.bkp"), hourly.sb.ToString)
+        TestDb.Exec("DROP DATABASE admin_restore_simsdb")
+        File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><bkl>" & dir & "</bkl></Settings></config>")
+        Dim w As New mysql_repair
+        WithDialogs(AddressOf CloseBoxes, Sub() w.restore())
+        Assert.Empty(boxes)
+        Assert.Equal("admin_restore_simsdb", DBmodule.db)
+        Assert.Equal(2L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students", "admin_restore_simsdb")))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub MigratesASchoolDatabaseToPostgreSQL()
+        UseDb("admin_mig_simsdb", "CREATE TABLE classes (id INT(11) NOT NULL AUTO_INCREMENT PRIMARY KEY, cname VARCHAR(45) DEFAULT 'new', fee DECIMAL(10,2), active TINYINT(1) NOT NULL DEFAULT 1, opened DATE, logo LONGBLOB);" &
+              "INSERT INTO classes VALUES (1, 'Form 1', 1500.50, 1, '2024-09-02', X'FFD8'), (2, 'O''Level', NULL, 0, NULL, NULL)")
+        Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
+            c.Open()
+            For Each q As String In {"DROP DATABASE IF EXISTS admin_mig", "CREATE DATABASE admin_mig"}
+                Using cmd As New Npgsql.NpgsqlCommand(q, c) : cmd.ExecuteNonQuery() : End Using
+            Next
+        End Using
+        Dim m As New DataMigration
+        Dim host As New Form
+        host.Controls.Add(m)
+        host.Show()
+        Ctl(Of ComboBox)(m, "comboBox2").SelectedValue = 5
+        m.ComboBox2SelectionChangeCommitted(Nothing, Nothing)
+        For Each p As FlowLayoutPanel In {Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel1"), Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel2")}
+            Dim v As String() = If(p.Name = "flowLayoutPanel1", {"127.0.0.1", "admin_mig_simsdb", "sims", "sims"}, {"127.0.0.1", "admin_mig", "sims", "sims"})
+            For i As Integer = 0 To 3
+                CType(p.Controls(i), DatabaseInput).Input = v(i)
+            Next
+        Next
+        WithDialogs(AddressOf CloseBoxes, Sub() m.Button2Click(Nothing, Nothing))
+        host.Dispose()
+        Assert.Equal({"1", "Complete"}, boxes.Select(Function(b) b.Trim()).ToArray())
+        Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=admin_mig;User Id=sims;Password=sims")
+            c.Open()
+            Dim t As New DataTable
+            Using a As New Npgsql.NpgsqlDataAdapter("SELECT * FROM classes ORDER BY id", c) : a.Fill(t) : End Using
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal("O'Level", t.Rows(1)("cname"))
+            Assert.Equal(1500.5D, t.Rows(0)("fee"))
+            Assert.Equal(True, t.Rows(0)("active"))
+            Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
+            Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
+        End Using
+        Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
+            c.Open()
+            Using cmd As New Npgsql.NpgsqlCommand("DROP DATABASE admin_mig", c) : cmd.ExecuteNonQuery() : End Using
+        End Using
+    End Sub
+
+    Private Shared Function Jpeg() As Byte()
+        Using b As New Bitmap(8, 8), ms As New MemoryStream
+            b.Save(ms, Imaging.ImageFormat.Jpeg)
+            Return ms.ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub PhotoNamesWrittenByTheExportAreReadBackByTheImport()
+        UseDb("admin_pics_simsdb_pictures", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB)")
+        UseDb("admin_pics_simsdb", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, sname VARCHAR(60), photo MEDIUMBLOB); CREATE TABLE registration (students_snum VARCHAR(20), acadyears_id INT, class_series_classes_id INT, class_series_series_id INT, class_series_streams_id INT);" &
+              "INSERT INTO students (snum, sname) VALUES ('GB/24/001', 'Ann Bee'), ('GB24002', 'Carl Dee'); INSERT INTO registration VALUES ('GB/24/001', 1, 1, 1, 1), ('GB24002', 1, 1, 1, 1)")
+        Using c As New MySql.Data.MySqlClient.MySqlConnection(TestDb.ConnStr("admin_pics_simsdb_pictures")), cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO students VALUES ('GB/24/001', @p), ('GB24002', @p)", c)
+            c.Open()
+            cmd.Parameters.AddWithValue("@p", Jpeg())
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "admin_photos")
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(dir)
+        ' The whole school, then one class into its own folder.
+        For Each cls As Integer In {0, 1}
+            Dim b As New Backup_Pictures With {.cls = cls, .ser = 1, .strm = 1, .pic_dir = "Form 1"}
+            WithDialogs(Sub(d)
+                            If d.GetType.Name.Contains("MessageBox") Then CloseBoxes(d) Else SetFolder(d, dir)
+                        End Sub, Sub()
+                                     b.Show()
+                                     b.Button1Click(Nothing, Nothing)
+                                     Dim t0 As Date = Now
+                                     While Not boxes.Any(Function(x) x.Contains("backedup")) AndAlso Now < t0.AddSeconds(20)
+                                         Application.DoEvents()
+                                     End While
+                                 End Sub)
+            b.Dispose()
+            boxes.Clear()
+        Next
+        Assert.True(File.Exists(Path.Combine(dir, "GB(1)24(1)001.jpg")))
+        Assert.True(File.Exists(Path.Combine(dir, "Form 1", "GB_24_001_Ann_Bee.jpg")))
+        TestDb.Exec("DELETE FROM students", "admin_pics_simsdb_pictures")
+        Dim r As New Restore_Pictures
+        WithDialogs(AddressOf CloseBoxes, Sub()
+                                              r.Show()
+                                              Ctl(Of TextBox)(r, "textBox1").Text = dir
+                                              Ctl(Of CheckBox)(r, "checkBox1").Checked = True
+                                              r.SearchFiles()
+                                              r.Restore()
+                                          End Sub)
+        r.Dispose()
+        Assert.Contains("4 Pictures Restored", boxes(0))
+        Assert.Equal(2L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students WHERE photo IS NOT NULL", "admin_pics_simsdb_pictures")))
+        Directory.Delete(dir, True)
+    End Sub
+
+    ''' <summary>Answers the folder dialog with dir.</summary>
+    Private Shared Sub SetFolder(d As Form, dir As String)
+        Throw New NotImplementedException(d.GetType.FullName)
+    End Sub
+
+    <Fact>
+    Public Sub PhonePhotoReceivedOnPort51041IsSaved()
+        UseDb("admin_net_simsdb_pictures", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB)")
+        UseDb("admin_net_simsdb", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB)")
+        StartReceivingPhotos()
+        Try
+            Dim msg As Byte() = Text.Encoding.UTF8.GetBytes("0004" & "1$S7")
+            Dim body As Byte() = msg.Concat(Jpeg()).ToArray()
+            Using c As New TcpClient("127.0.0.1", 51041), s As NetworkStream = c.GetStream()
+                Dim head As Byte() = Text.Encoding.UTF8.GetBytes(body.Length.ToString("00000000"))
+                s.Write(head.Concat(body).ToArray(), 0, head.Length + body.Length)
+                Dim buf(4095) As Byte
+                s.ReadTimeout = 10000
+                Dim answer As String = Text.Encoding.UTF8.GetString(buf, 0, s.Read(buf, 0, buf.Length))
+                Assert.StartsWith("[ { ""photo"" : """, answer)
+            End Using
+            Assert.Equal(1L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students WHERE snum = 'S7' AND photo IS NOT NULL", "admin_net_simsdb_pictures")))
+        Finally
+            AbortReceivingPhotos()
+        End Try
+        Threading.Thread.Sleep(300)
+        Assert.Throws(Of SocketException)(Sub()
+                                                 Using c As New TcpClient("127.0.0.1", 51041)
+                                                 End Using
+                                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StaffContactsAreSavedWhenLongerThanFourCharacters()
+        UseDb("admin_contacts_simsdb", "CREATE TABLE contact_types (type_id INT PRIMARY KEY, type_name VARCHAR(20)); INSERT INTO contact_types VALUES (1,'Mobile'),(4,'E-mail');" &
+              "CREATE TABLE contacts (id INT AUTO_INCREMENT PRIMARY KEY, contact_types_type_id INT, staff_tnum VARCHAR(11), address VARCHAR(100))")
+        Dim f As New Contact With {.tid = "T9"}
+        WithDialogs(AddressOf CloseBoxes, Sub()
+                                              f.Show()
+                                              Dim g As DataGridView = Ctl(Of DataGridView)(f, "dataGridView1")
+                                              g.Rows(0).Cells(1).Value = 4
+                                              g.Rows(0).Cells(3).Value = "t9@school.cm"
+                                              g.Rows.Add("", "", "", "677")
+                                              f.Button2Click(Nothing, Nothing)
+                                          End Sub)
+        Assert.Equal("t9@school.cm", TestDb.Scalar("SELECT address FROM contacts WHERE staff_tnum = 'T9' AND contact_types_type_id = 4", DBmodule.db))
+        Assert.Equal(1L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM contacts", DBmodule.db)))
+    End Sub
+
+    <Fact>
+    Public Sub InputBoxReturnsTheTextOnlyWhenConfirmed()
+        For Each ok As Boolean In {True, False}
+            Dim got As String = Nothing
+            WithDialogs(Sub(d)
+                            Dim ib As InputBoxForm = CType(d, InputBoxForm)
+                            ib.textBox1.Text = "secret"
+                            If ok Then ib.Button1Click(Nothing, Nothing) Else ib.Button2Click(Nothing, Nothing)
+                        End Sub, Sub() got = InputX(Nothing, "Password?", True))
+            Assert.Equal(If(ok, "secret", ""), got)
+        Next
+    End Sub
+End Class
