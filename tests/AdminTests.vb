@@ -38,9 +38,13 @@ Public Class AdminTests
     ''' </summary>
     Private Sub WithDialogs(act As Action(Of Form), body As Action)
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        Dim busy As New HashSet(Of Form)
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If f.Modal AndAlso f.Visible Then act(f)
+                                   If f.Modal AndAlso f.Visible AndAlso busy.Add(f) Then
+                                       act(f)
+                                       busy.Remove(f)
+                                   End If
                                Next
                            End Sub
         t.Start()
@@ -53,7 +57,8 @@ Public Class AdminTests
 
     ''' <summary>Notes and closes a message box (a No to a question).</summary>
     Private Sub CloseBoxes(f As Form)
-        boxes.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+        Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
         f.Close()
     End Sub
 
@@ -136,6 +141,7 @@ Public Class AdminTests
                                 Ctl(Of TextBox)(d, "textBox1").Text = login(0)
                                 Ctl(Of TextBox)(d, "textBox2").Text = login(1)
                                 CType(d, Database_authenticate).Button1Click(Nothing, Nothing)
+                                d.Close()
                             Else
                                 CloseBoxes(d)
                             End If
@@ -277,7 +283,7 @@ Public Class AdminTests
     <Fact>
     Public Sub PhonePhotoReceivedOnPort51041IsSaved()
         UseDb("admin_net_simsdb_pictures", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB)")
-        UseDb("admin_net_simsdb", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB)")
+        UseDb("admin_net_simsdb", "CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB); INSERT INTO students VALUES ('S7', NULL)")
         StartReceivingPhotos()
         Try
             Dim msg As Byte() = Text.Encoding.UTF8.GetBytes("0004" & "1$S7")
@@ -288,7 +294,7 @@ Public Class AdminTests
                 Dim buf(4095) As Byte
                 s.ReadTimeout = 10000
                 Dim answer As String = Text.Encoding.UTF8.GetString(buf, 0, s.Read(buf, 0, buf.Length))
-                Assert.StartsWith("[ { ""photo"" : """, answer)
+                Assert.StartsWith("[ { ""snum"" : ""S7"", ""photo"" : ""/9j/", answer)
             End Using
             Assert.Equal(1L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students WHERE snum = 'S7' AND photo IS NOT NULL", "admin_net_simsdb_pictures")))
         Finally
