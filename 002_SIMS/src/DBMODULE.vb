@@ -58,7 +58,7 @@ Partial Module DBmodule
     Public clx As DataTable
     Public classes_cache As DataTable
     Public lstate As String
-    Public GTable As DataTable
+    Public GTable As New DataTable
     Public intRowsAffected As Long
     Public MKS As DataTable
     Public xslt() As String

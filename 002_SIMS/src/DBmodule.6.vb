@@ -62,6 +62,7 @@ Partial Module DBmodule
                         PreviousAcadYear = Levdt.Rows(i)("id")
                     Next
                     AutoSave = AutoSaveMarks("")
+                    DynamicExams = DynamicSequence("")
                     sec_school = Secondary_School("")
                     exm = EnterExam("")
                     Default_bank = DefaultBank("")

@@ -1,18 +1,8 @@
 ' TEMPORARY: empty placeholders for classes this area has not written yet. Delete a line when its class is written; delete the file when empty.
-Public Class AddStudent : Inherits Form : End Class
-Public Class AddSubjectCompetency : Inherits Form : End Class
-Public Class AdvancedMarkEntry : Inherits Form : End Class
 Public Class AnnualMasterSheet : Inherits Form : End Class
 Public Class ClassCouncil : Inherits Form : End Class
-Public Class ConfirmBlankMarks : Inherits Form : End Class
-Public Class CoolPrintPreviewDialog : Inherits Form : End Class
-Public Class Decision_list : Inherits Form : End Class
 Public Class Exporting_Booklet : Inherits Form : End Class
-Public Class FlatProgressBar : Inherits UserControl : End Class
-Public Class Import_Marks : Inherits Form : End Class
 Public Class MasterSheetBatch : Inherits Form : End Class
-Public Class NewGrade : Inherits Form : End Class
-Public Class PassMark : Inherits Form : End Class
 Public Class Ranking_Level : Inherits Form : End Class
 Public Class SMS_Port_Settings : Inherits Form : End Class
 Public Class SelectClassLevel : Inherits Form : End Class
