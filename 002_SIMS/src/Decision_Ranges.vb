@@ -203,14 +203,13 @@ Public Class Decision_Ranges
                 Next
 
                 q.CommitTransaction()
-
+                OK = True
             Catch ex As Exception
                 q.RollbackTransaction()
                 MessageBox.Show(ex.Message, "Error Executing Query")
             End Try
         End Using
-        OK = True
-        Me.Close()
+        If OK Then Me.Close()
     End Sub
     Sub NumericUpDown1ValueChanged(sender As Object, e As EventArgs)
         Try

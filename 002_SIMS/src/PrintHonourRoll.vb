@@ -213,8 +213,8 @@ Public Class PrintHonourRoll
             Dim sql As String = "SELECT subjects_id, subject_title " & _
                         "FROM subject_offers " & _
                         "INNER JOIN subjects ON (subjects_id=subjects.id) " & _
-                        "WHERE ay_id= " + CStr(CurrentAcadYear) + " AND classes_id=" + cDT.Rows(clID)(0)
-            If rankMode = 2 Then sql = sql & " AND series_id=" + cDT.Rows(clID)(1)
+                        "WHERE ay_id= " & CStr(CurrentAcadYear) & " AND classes_id=" & cDT.Rows(clID)(0)
+            If rankMode = 2 Then sql = sql & " AND series_id=" & cDT.Rows(clID)(1)
 
             sql = sql & " GROUP BY subjects_id"
             sDT = getdatatable(sql)
