@@ -649,6 +649,7 @@ Partial Module DBmodule
         Dim index As Integer
 
         SendSMS = True
+        If SMSqueue Is Nothing Then SMSqueue = New DataTable : SMSqueue.Columns.Add("number") : SMSqueue.Columns.Add("msg") : SMSqueue.Columns.Add("sent", GetType(Integer))
         numberlist = contact.Split(",".ToCharArray)
 
         For i = 0 To numberlist.Length - 1
