@@ -129,6 +129,22 @@ Public Partial Class AcadMarksPanel
             End If
         End If
         Dim success As Boolean = False
+        If CompetencyBased Or DynamicExams Then
+            ' These grids are stored cell by cell, as when typing with AutoSave on.
+            For i = 0 To MS2.Rows.Count - 1
+                For j = 2 To MS2.Columns.Count - 2
+                    If MS2.Columns(j).Visible And Not MS2.Columns(j).ReadOnly Then
+                        Dim v As String = If(MS2.Rows(i).Cells(j).Value Is Nothing, "", MS2.Rows(i).Cells(j).Value.ToString.Trim)
+                        Dim mk As Decimal
+                        If v = "" And defblank Then MS2.Rows(i).Cells(j).Value = 0
+                        If v = "" OrElse (Decimal.TryParse(v, mk) AndAlso mk >= 0 AndAlso mk <= 20) Then SaveSilent(i, j - 1)
+                    End If
+                Next
+            Next
+            mf.savePending = False
+            AdminLoadMarks()
+            Exit Sub
+        End If
 
         Using lnb As New TalneVel
             Try
@@ -150,21 +166,21 @@ Public Partial Class AcadMarksPanel
                                 exasnR = "exam" & CurrentTerm
                             End If
                             If MS2.Columns(exasn).Visible = True And MS2.Columns(exasn).ReadOnly = False Then
-                                If updatestmnt.Length > 0 Then updatestmnt &= ","
                                 Dim uptev As Decimal
                                 Dim cbal As String = "NULL"
                                 If defblank Then cbal = "0"
-                                If MS2.Rows(i).Cells(exasn).Value Is DBNull.Value Or MS2.Rows(i).Cells(exasn).Value Is Nothing Then
+                                If MS2.Rows(i).Cells(exasn).Value Is DBNull.Value Or MS2.Rows(i).Cells(exasn).Value Is Nothing OrElse Trim(MS2.Rows(i).Cells(exasn).Value.ToString) = "" Then
 
-                                ElseIf Decimal.TryParse(MS2.Rows(i).Cells(exasn).Value, uptev) Then
-                                    If (0 <= uptev And 20 >= uptev) Then ' lets check and validate the info entered
-                                        cbal = MS2.Rows(i).Cells(exasn).Value
-                                    End If
+                                ElseIf Decimal.TryParse(MS2.Rows(i).Cells(exasn).Value, uptev) AndAlso (0 <= uptev And 20 >= uptev) Then ' lets check and validate the info entered
+                                    cbal = MarkLiteral(MS2.Rows(i).Cells(exasn).Value.ToString)
+                                Else
+                                    Continue For ' an invalid mark keeps the stored one
                                 End If 'end if is numeric
+                                If updatestmnt.Length > 0 Then updatestmnt &= ","
                                 updatestmnt &= exasnR & "=" & cbal
                             End If ' if column is visible data is available to be imported
                         Next
-                        lnb.ExecuteTransaction(updates & updatestmnt & subj_stud & MS2.Rows(i).Cells("asid").Value & "';")
+                        If updatestmnt <> "" Then lnb.ExecuteTransaction(updates & updatestmnt & subj_stud & MS2.Rows(i).Cells("asid").Value & "';")
 
                     End If
                 Next
@@ -708,7 +724,7 @@ Public Partial Class AcadMarksPanel
     End Sub
     Public Sub MS2KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
         Dim rc As Point = MS2.CurrentCellAddress
-        If rc.X > 0 And MS2.CurrentCellAddress.Y > 0 Then
+        If rc.X > 0 And MS2.CurrentCellAddress.Y >= 0 Then
             number(sender, e)
         End If
     End Sub
@@ -745,7 +761,7 @@ Public Partial Class AcadMarksPanel
             dt.Rows.Add()
             dt.Rows(i)(0) = dgv.Rows(i).Cells(0).Value
             dt.Rows(i)(1) = dgv.Rows(i).Cells(1).Value
-            dt.Rows(i)(2) = dgv.Rows(i).Cells(CurrentSeq + 1).Value
+            dt.Rows(i)(2) = dgv.Rows(i).Cells(If(exm, 7 + CurrentTerm, CurrentSeq + 1)).Value
         Next
     End Sub
     Public Sub ImportWorkBook()
@@ -927,6 +943,8 @@ Public Partial Class AcadMarksPanel
             saveFD.DefaultExt = ".xlsx"
             saveFD.FilterIndex = 4
             If saveFD.ShowDialog(Me) = DialogResult.OK Then
+                If System.IO.File.Exists(saveFD.FileName) Then System.IO.File.Delete(saveFD.FileName) ' the dialog has asked to replace it
+                Dim mcol As Integer = If(exm, 7 + CurrentTerm, CurrentSeq + 1)
                 Using pck As New OfficeOpenXml.ExcelPackage(New System.IO.FileInfo(saveFD.FileName))
                     Dim WSD As ExcelWorksheet = pck.Workbook.Worksheets.Add("sheet1")
                     For i As Short = 0 To DGV.RowCount - 1
@@ -934,11 +952,11 @@ Public Partial Class AcadMarksPanel
                         If i = 0 Then
                             WSD.Cells(i + 1, 1).Value = DGV.Columns(0).HeaderText
                             WSD.Cells(i + 1, 2).Value = DGV.Columns(1).HeaderText
-                            WSD.Cells(i + 1, 3).Value = DGV.Columns(CurrentSeq + 1).HeaderText
+                            WSD.Cells(i + 1, 3).Value = DGV.Columns(mcol).HeaderText
                         End If
                         WSD.Cells(i + 2, 1).Value = DGV.Item(0, i).Value.ToString
                         WSD.Cells(i + 2, 2).Value = DGV.Item(1, i).Value.ToString
-                        WSD.Cells(i + 2, 3).Value = DGV.Item(CurrentSeq + 1, i).Value.ToString
+                        WSD.Cells(i + 2, 3).Value = DGV.Item(mcol, i).Value.ToString
                     Next
                     pck.Save()
                     dataexported = True

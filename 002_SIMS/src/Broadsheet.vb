@@ -99,9 +99,9 @@ Public Partial Class Broadsheet
 			DBmodule.LoadDatatable(Mks, "results, students, registration", "students_snum=snum AND students_snum=registration_students_snum AND " & _
 									"registration_acadyears_id=acadyears_id AND acadyears_id=" & CurrentAcadYear & _
 									" AND class_series_classes_id=" & cls & " AND class_series_series_id=" & spec & _
-									" AND class_series_streams_id=" & strm & " GROUP BY snum", "lcase(sname) ASC",fields)
+									" AND class_series_streams_id=" & strm & " AND del=0 GROUP BY snum", "lcase(sname) ASC",fields)
 		
-			dataGridView1.Rows.Add(Mks.Rows.Count)
+			If Mks.Rows.Count > 0 Then dataGridView1.Rows.Add(Mks.Rows.Count)
 			For c As Integer = 0 To Mks.Rows.Count - 1
 				For i As Integer = 2 To Mks.Columns.Count - 1
 					' The first two result columns are snum and sname, so result column i maps to

@@ -277,7 +277,7 @@ Partial Module DBmodule
         ", `seq4name`, `seq4percent`, `ex2name`, `ex2percent`, `seq5name`, `seq5percent`, `seq6name`, `seq6percent`" & _
         ", `ex3name`, `ex3percent`" & _
         ", students_snum, results.subjects_id as subj, results.subjects_id as subjects_id, registration.acadyears_id as ay, registration.class_series_classes_id as cls, registration.class_series_series_id as ser, class_series_streams_id as strm" & _
-        ", subject_type_id " & sb.ToString & " FROM registration INNER JOIN results ON (results.registration_acadyears_id=registration.acadyears_id AND results.registration_students_snum=registration.students_snum" & str & ") INNER JOIN subject_offers ON (registration.class_series_classes_id=subject_offers.classes_id AND registration.class_series_series_id=subject_offers.series_id AND subject_offers.subjects_id=results.subjects_id)"
+        ", subject_type_id " & sb.ToString & " FROM registration INNER JOIN results ON (results.registration_acadyears_id=registration.acadyears_id AND results.registration_students_snum=registration.students_snum" & str & ") INNER JOIN subject_offers ON (subject_offers.ay_id=registration.acadyears_id AND registration.class_series_classes_id=subject_offers.classes_id AND registration.class_series_series_id=subject_offers.series_id AND subject_offers.subjects_id=results.subjects_id)"
     End Function
 
     Public Function TermAvgSQLX(ByVal tm As Integer, ByVal e_p As Integer) As String

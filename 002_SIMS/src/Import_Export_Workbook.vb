@@ -100,10 +100,11 @@ Public Partial Class Import_Export_Workbook
                                 Select Case examtype
                                     Case 0
                                         If ses(ex) = "" Then Throw New FormatException("Unknown exam code: " & ex)
+                                        If ex.StartsWith("s") Then ex = CurrentTerm & ex.Substring(1) ' s1..s3: the term's columns (addby21.. in term 2)
                                         mkupd = ", updby{0}=IF(addby{0} IS NULL, updby{0}, '{1}'), addby{0}=IF(addby{0} IS NULL, '{1}', addby{0}), "
                                         mkupd = mkupd.Replace("{0}",ex).Replace("{1}",tn)
                                         mkupd &= "updtime{0}=IF(addby{0} IS NULL, updtime{0}, '{1}'), addtime{0}=IF(addby{0} IS NULL, '{1}', addtime{0}) "
-                                        mkupd = mkupd.Replace("{0}",ex).Replace("{1}", CType(Now,String))
+                                        mkupd = mkupd.Replace("{0}",ex).Replace("{1}", Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
                                         sqlstr = "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, {exam}, addby{sess}, addtime{sess}, classes_id) VALUES ({0}, '{1}', {2}, {3}, '{4}', '{5}', {6}) ON DUPLICATE KEY UPDATE {exam}={3}" & mkupd
                                         sqlstr = sqlstr.Replace("{exam}",ses(ex))
                                         sqlstr = sqlstr.Replace("{sess}",ex)
@@ -112,7 +113,7 @@ Public Partial Class Import_Export_Workbook
                                         sqlstr = sqlstr.Replace("{2}",CStr(sj))
                                         sqlstr = sqlstr.Replace("{3}",smk)
                                         sqlstr = sqlstr.Replace("{4}",tn)
-                                        sqlstr = sqlstr.Replace("{5}",CType(Now,String))
+                                        sqlstr = sqlstr.Replace("{5}",Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
                                         if stdList.ContainsKey(sn) Then sqlstr = sqlstr.Replace("{6}", CStr(stdList(sn))) Else Continue For
                                     Case 1
                                         sqlstr = "INSERT INTO exam_result (r_snum, r_year, r_subj, r_test, r_coef, r_mark, addby, addtime, updby, updtime) VALUES ('{0}', {1}, {2}, {3}, {4}, {5}, '{6}', '{7}', '{8}', '{9}') ON DUPLICATE KEY UPDATE r_mark = {5}, updby = '{8}', updtime = '{9}';"
@@ -123,9 +124,9 @@ Public Partial Class Import_Export_Workbook
                                         sqlstr = sqlstr.Replace("{4}", co)
                                         sqlstr = sqlstr.Replace("{5}", smk)
                                         sqlstr = sqlstr.Replace("{6}", tn)
-                                        sqlstr = sqlstr.Replace("{7}", CType(Now, String))
+                                        sqlstr = sqlstr.Replace("{7}", Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
                                         sqlstr = sqlstr.Replace("{8}", tn)
-                                        sqlstr = sqlstr.Replace("{9}", CType(Now, String))
+                                        sqlstr = sqlstr.Replace("{9}", Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
                                         if smk = "NULL" Then 
                                             sqlstr = "DELETE FROM exam_result WHERE r_snum = '{0}' AND r_year = {1} AND r_subj = {2} AND r_test = {3};"
                                             sqlstr = sqlstr.Replace("{0}", sqlText(sn))
@@ -205,7 +206,7 @@ Public Partial Class Import_Export_Workbook
                     MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Error impoting " & dt.TableName)
                 End Try
             Next
-            If n > 3 Then MessageBox.Show("Import completed successfully") Else MessageBox.Show("Import completed with errors")
+            If n = ds.Tables.Count Then MessageBox.Show("Import completed successfully") Else MessageBox.Show("Import completed with errors")
         Else
             MsgBox("File is not for this school, Please check file and try again", MsgBoxStyle.Critical)
         End If

@@ -263,7 +263,7 @@ Public Class SpreadSheet
                 ' The lowercased labels are used directly as result column names.
                 cmd.SQL = "SELECT students_snum, subjects_id, " & LCase(sh) &
                 " FROM students, registration INNER JOIN results ON (registration.acadyears_id = results.registration_acadyears_id) AND (registration.students_snum = results.registration_students_snum) WHERE del=0 AND snum = students_snum and registration.acadyears_id = " & AcadYear &
-                " AND registration.class_series_classes_id = " & cls & " AND registration.class_series_series_id = " & ser & " ORDER BY ucase(sname) ASC;"
+                " AND registration.class_series_classes_id = " & cls & " AND registration.class_series_series_id = " & ser & If(strm > 0, " AND registration.class_series_streams_id = " & strm, "") & " ORDER BY ucase(sname) ASC;"
                 cmd.InitializeCommand()
                 cmd.FillDataTable(Sheet)
             Catch ex As Exception
@@ -277,8 +277,8 @@ Public Class SpreadSheet
         Dim s2 As Integer
         Using cmd As New TalneVel
             Try
-                cmd.SQL = "SELECT distinct subjects_id FROM registration, results WHERE registration.students_snum = results.registration_students_snum AND registration.acadyears_id = @yearID AND registration.class_series_classes_id = @cls " & _
-                " AND registration.class_series_series_id = @ser ORDER BY subjects_id ASC;"
+                cmd.SQL = "SELECT distinct subjects_id FROM registration, results WHERE registration.students_snum = results.registration_students_snum AND registration.acadyears_id = results.registration_acadyears_id AND registration.acadyears_id = @yearID AND registration.class_series_classes_id = @cls " & _
+                " AND registration.class_series_series_id = @ser" & If(strm > 0, " AND registration.class_series_streams_id = " & strm, "") & " ORDER BY subjects_id ASC;"
                 cmd.InitializeCommand()
                 cmd.AddParameter("@yearID", MySql.Data.MySqlClient.MySqlDbType.Int16, 20, AcadYear)
                 cmd.AddParameter("@cls", MySql.Data.MySqlClient.MySqlDbType.Int16, 20, cls)

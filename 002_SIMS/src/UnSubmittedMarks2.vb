@@ -41,10 +41,12 @@ Partial Public Class UnSubmittedMarks2
 		DR = DT3.Rows(0)
 		TM = CInt(DR("T"))
 		' The value is the percent of groups with any marks; 30 of 40 groups gives 75.
+		If TM > 0 Then ' with no results at all the sums are NULL
 		unsubmittedControl1.Value = CSng(DR("s1") * 100 / TM)
 		unsubmittedControl2.Value = CSng(DR("s2") * 100 / TM)
 		unsubmittedControl3.Value = CSng(DR("s3") * 100 / TM)
 		unsubmittedControl4.Value = CSng(DR("s4") * 100 / TM)
+		End If
 	End Sub
 	
 	Sub UnsubmittedControl1Click(ByVal sender As Object, ByVal e As System.EventArgs)

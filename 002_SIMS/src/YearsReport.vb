@@ -105,8 +105,7 @@ Public Partial Class YearsReport
 			                  "rctx={0}, comp_basedx={1}"
 			ss.Add(String.Format(y, rd, cb, dataGridView2.Rows(i).Cells(0).value, yr))
 		Next
-		DBSQL(ss, "", True)
-		MsgBox("Saved successfully")
+		If DBSQL(ss, "", True) Then MsgBox("Saved successfully")
 	End Sub
 	
 	Sub CheckBox1Click(sender As Object, e As EventArgs)

@@ -140,6 +140,7 @@ Public Partial Class buildinFunctions
         richTextBox1.Rtf = fn(dataGridView1.Rows(0).Cells(0).Value)
     End Sub
     Sub DataGridView1CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)
+        If e.RowIndex < 0 Then Exit Sub ' the header row
         ' Grid rows hold the same keys as the table, so the clicked name finds its help text.
         richTextBox1.Rtf = fn(dataGridView1.Rows(e.RowIndex).Cells(0).Value)
     End Sub

@@ -55,7 +55,7 @@ Public Partial Class unsubmittedControl
 	Sub PictureBox1Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs)
 		Try
 			With e
-				Dim rect as Rectangle = .ClipRectangle
+				Dim rect as Rectangle = CType(sender, Control).ClientRectangle
 				' Inset by half the pen width so the stroke is not cut off at the edges.
 				rect = New Rectangle(pw/2, pw/2, rect.Width-pw, rect.Height-pw)
 				Dim backColor As New Pen(Color.Silver, pw)
