@@ -97,6 +97,13 @@ Partial Class MainForm
         Me.mnuAcademic.Text = "Academic"
         Me.mnuMarks.Name = "mnuMarks"
         Me.mnuMarks.Text = "Marks && Results"
+        ' marks: the forms of the marks area that nothing else opens
+        Me.mnuMarksGrading = New System.Windows.Forms.ToolStripMenuItem("Grading System", Nothing, AddressOf Me.MnuMarksGradingClick)
+        Me.mnuMarksWorkbooks = New System.Windows.Forms.ToolStripMenuItem("Import/Export Marks Workbooks", Nothing, AddressOf Me.MnuMarksWorkbooksClick)
+        Me.mnuMarksSMS = New System.Windows.Forms.ToolStripMenuItem("SMS Messaging", Nothing, AddressOf Me.MnuMarksSMSClick)
+        Me.mnuMarksPhone = New System.Windows.Forms.ToolStripMenuItem("Marks Entry by Phone", Nothing, AddressOf Me.MnuMarksPhoneClick)
+        Me.mnuMarks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMarksGrading, Me.mnuMarksWorkbooks, Me.mnuMarksSMS, Me.mnuMarksPhone})
+        ' end marks
         Me.mnuReports.Name = "mnuReports"
         Me.mnuReports.Text = "Reports"
         Me.mnuStudents.Name = "mnuStudents"
@@ -265,6 +272,8 @@ Partial Class MainForm
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
+    ' marks
+    Friend mnuMarksGrading, mnuMarksWorkbooks, mnuMarksSMS, mnuMarksPhone As System.Windows.Forms.ToolStripMenuItem
     Friend mnuReports As System.Windows.Forms.ToolStripMenuItem
     Friend mnuStudents As System.Windows.Forms.ToolStripMenuItem
     Friend mnuOnline As System.Windows.Forms.ToolStripMenuItem

@@ -400,4 +400,30 @@ Public Class MainForm
         _marksControl.ImportWorkBook()
     End Sub
 
+#Region " marks: menu items "
+    Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
+        Dim f As New Grade
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksWorkbooksClick(sender As Object, e As EventArgs)
+        Dim f As New Import_Export_Workbook
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksSMSClick(sender As Object, e As EventArgs)
+        Dim f As New SMS_Main
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksPhoneClick(sender As Object, e As EventArgs)
+        Dim f As New Marks_Messaging
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
 End Class
