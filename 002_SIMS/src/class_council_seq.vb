@@ -63,6 +63,7 @@ Partial Public Class class_council_seq
 		For i As Integer = 0 To d.Rows.Count - 1
 			f.Add(String.Format("r_test={0}", d.rows(i)("id")))
 		Next
+		If f.Count = 0 Then f.Add("FALSE") ' an exam with no tests has no average
 		' Gives one average per subject for this exam's tests. A null mark counts in neither the
 		' sum nor the coefficient total, so marks 12 (coef 2), 15 (coef 1) and one null give
 		' (24+15)/3 = 13.
