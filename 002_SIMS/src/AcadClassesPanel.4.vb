@@ -126,7 +126,7 @@ Partial Public Class AcadClassesPanel
                         f.ser = CInt(.SubItems(5).Text)
                         f.strm = CInt(.SubItems(6).Text)
                         f.preview = True
-                        f.u()
+                        f.PrintSummary()
                     End Using
 
                 End With

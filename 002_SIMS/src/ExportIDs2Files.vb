@@ -42,7 +42,7 @@ Public Partial Class ExportIDs2Files
 			D.Columns.Add("Front")
 			D.Columns.Add("Back")
 			
-			If Not IO.Directory.Exists(fn & "\resource\" & cls) Then IO.Directory.CreateDirectory(fn & "\resource\" & cls)
+			If Not IO.Directory.Exists(IO.Path.Combine(fn, "resource", cls)) Then IO.Directory.CreateDirectory(IO.Path.Combine(fn, "resource", cls))
 			
 			Dim idp As New IDPage(10,10)
 			Dim id as string = ""
@@ -54,7 +54,7 @@ Public Partial Class ExportIDs2Files
 			For i = 0 To DT.Rows.Count-1
 				If cancel Then Exit For
 				id = DT.Rows(i)(0)
-				imgn = fn & "\resource\" & cls & "\" & id & "a.jpg"
+				imgn = IO.Path.Combine(fn, "resource", cls, id & "a.jpg")
 				' An older file for the same ID is deleted first, so Save writes a fresh image.
 				If IO.File.Exists(imgn) then IO.File.Delete(imgn)
 				If template > 2 Then
@@ -63,10 +63,10 @@ Public Partial Class ExportIDs2Files
 				Else
 					img = ID_Image.IDCard( id )
 				End If
-				img.Save( imgn )
+				img.Save(imgn, Imaging.ImageFormat.Jpeg)
 				img.Dispose
 				
-				imgb = fn & "\resource\" & cls & "\" & id & "b.jpg"
+				imgb = IO.Path.Combine(fn, "resource", cls, id & "b.jpg")
 				If IO.File.Exists(imgb) then IO.File.Delete(imgb)
 				If template > 2 Then
 					idp = LoadTemplate(template, 2)
@@ -74,7 +74,7 @@ Public Partial Class ExportIDs2Files
 				Else
 					img = ID_Image.IDCardBack( id )
 				End If
-				img.Save( imgb )
+				img.Save(imgb, Imaging.ImageFormat.Jpeg)
 				img.Dispose
 				
 				' Index paths are relative to fn\resource, for example cls\123a.jpg.
@@ -82,7 +82,7 @@ Public Partial Class ExportIDs2Files
 				done +=1
 			Next
 			
-			D.WriteXml( fn & "\IDs_" & cls & ".simsids")
+			D.WriteXml(IO.Path.Combine(fn, "IDs_" & cls & ".simsids"))
 
 
 		Catch ex as Exception

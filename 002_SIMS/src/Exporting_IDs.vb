@@ -127,7 +127,7 @@ Public Partial Class Exporting_IDs
 				For y = 0 To totalPhotos - 1
 					Try
 						If StudID.fromDB Then
-							If Not My.Computer.FileSystem.DirectoryExists(fld & "\" & cls) Then My.Computer.FileSystem.CreateDirectory(fld & "\" & cls) ' create directory /classes/class if not exists
+							If Not My.Computer.FileSystem.DirectoryExists(IO.Path.Combine(fld, cls)) Then My.Computer.FileSystem.CreateDirectory(IO.Path.Combine(fld, cls)) ' create directory /classes/class if not exists
 						Else
 							If Not My.Computer.FileSystem.DirectoryExists(fld) Then My.Computer.FileSystem.CreateDirectory(fld) ' create directory if not exists
 						End If
@@ -180,16 +180,16 @@ Public Partial Class Exporting_IDs
 							' row. After ten cards c is back to 0, so only h needs resetting.
 							Dim im As System.Drawing.Image = ID1
 							Dim im2 As System.Drawing.Image = ID2
-							s1 = fld & "\" & cls & "\ID_page_" & page & "_front.jpg"
+							s1 = IO.Path.Combine(fld, cls, "ID_page_" & page & "_front.jpg")
 							
 							' Without fromDB the pages go directly into the chosen folder, not a
 							' class subfolder.
-							If Not StudID.fromDB Then s1 = fld & "\" & "ID_page_" & page & "_front.jpg"
+							If Not StudID.fromDB Then s1 = IO.Path.Combine(fld, "ID_page_" & page & "_front.jpg")
 							
 							SaveImage(im, s1)
 							
-							s1 = fld & "\" & cls & "\ID_page_" & page & "_back.jpg"
-							If Not StudID.fromDB Then s1 = fld & "\" & "ID_page_" & page & "_back.jpg"
+							s1 = IO.Path.Combine(fld, cls, "ID_page_" & page & "_back.jpg")
+							If Not StudID.fromDB Then s1 = IO.Path.Combine(fld, "ID_page_" & page & "_back.jpg")
 							
 							SaveImage(im2, s1)
 
@@ -251,7 +251,7 @@ Public Partial Class Exporting_IDs
 
 				' This folder is made even without fromDB, because the copies below are written
 				' into it.
-				if Not My.Computer.FileSystem.DirectoryExists(fld & "\" & cls) Then My.Computer.FileSystem.CreateDirectory(fld & "\" & cls) ' create directory /classes/class if not exists
+				if Not My.Computer.FileSystem.DirectoryExists(IO.Path.Combine(fld, cls)) Then My.Computer.FileSystem.CreateDirectory(IO.Path.Combine(fld, cls)) ' create directory /classes/class if not exists
 				Dim totalPhotos As Integer = DT.Rows.Count
 				Dim progress As Integer = 0
 				Dim pageFront As String = System.Windows.Forms.Application.StartupPath & "\TempID.jpg"
@@ -268,7 +268,7 @@ Public Partial Class Exporting_IDs
 						Else
 							img = ID_Image.IDCard( IDNo )
 						End If
-						s1 = fld & "\" & cls & "\" & IDNo & "a.jpg"
+						s1 = IO.Path.Combine(fld, cls, IDNo & "a.jpg")
 						SaveImage(img, s1)
 						If template > 2 Then
 							idp = LoadTemplate(template,2)
@@ -276,13 +276,13 @@ Public Partial Class Exporting_IDs
 						Else
 							img = ID_Image.IDCardBack( IDNo )
 						End If
-						s1 = fld & "\" & cls & "\" & IDNo & "b.jpg"
+						s1 = IO.Path.Combine(fld, cls, IDNo & "b.jpg")
 						SaveImage(img, s1)
 					Else
-						s1 = fld & "\" & cls & "\" & IDNo & "a.jpg"
+						s1 = IO.Path.Combine(fld, cls, IDNo & "a.jpg")
 						' Overwrite is True, so an earlier export of the same ID is replaced.
 						System.IO.File.Copy(StudID.ImgLink(IDNo, True), s1, True)
-						s1 = fld & "\" & cls & "\" & IDNo & "b.jpg"
+						s1 = IO.Path.Combine(fld, cls, IDNo & "b.jpg")
 						System.IO.File.Copy(StudID.ImgLink(IDNo, False), s1, True)
 					End If
 					percent = ((row + 1) * 100) / totalPhotos

@@ -13,6 +13,9 @@ Public Class FeeTable
 		Drawshape = SType.Rectangle
 		Rec = R
 	End Sub
+	Sub New(x As Integer, y As Integer, w As Integer, h As Integer)
+		Me.New(New Rectangle(x, y, w, h))
+	End Sub
 	
 	Private Sub Init
 		DT = new DataTable

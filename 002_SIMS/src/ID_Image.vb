@@ -68,7 +68,7 @@ Public Module ID_Image
                     graf.DrawImage(logo, rect)
                     graf.FillRectangle(bock, rect)
                     rect = New Rectangle(0, 0, width, height)
-                    graf.DrawImage(Image.FromFile(imPath & "\back.png"), rect)
+                    graf.DrawImage(Image.FromFile(IO.Path.Combine(imPath, "back.png")), rect)
 
 
                     rect = New Rectangle(6, 4, 143, 135)
@@ -97,12 +97,12 @@ Public Module ID_Image
                     ' it frames the photo. It must be drawn after the photo.
                     rect = New Rectangle(60, 256, 690, 690)
                     ' From here on, im holds the mask rather than the student photo.
-                    im = Image.FromFile(imPath & "\mask.png")
+                    im = Image.FromFile(IO.Path.Combine(imPath, "mask.png"))
                     graf.DrawImage(im, rect)
 
                     'photo mask background
                     rect = New Rectangle(0, height - 70, width, 70)
-                    im = Image.FromFile(imPath & "\bj3.gif")
+                    im = Image.FromFile(IO.Path.Combine(imPath, "bj3.gif"))
                     graf.DrawImage(im, rect)
 
                     Dim scholname As String = UCase(Schoolnames(0))
@@ -511,7 +511,7 @@ Public Module ID_Image
             Select Case IDTemplate
                 Case 1
 
-                    im = Image.FromFile(path & "\trans.png")
+                    im = Image.FromFile(IO.Path.Combine(imPath, "trans.png"))
                     graf.DrawImage(im, rect)
 
 

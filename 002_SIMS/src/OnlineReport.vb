@@ -363,7 +363,7 @@ Public Class OnlineReport
         Return sb.ToString
 
     End Function
-    Public Sub AddText(R As Rectangle, ByVal border_radius As Padding, pn As Pen, bc As Color, str As String, fnt As Font, fcolor As Color, textAlign As ContentAlignment, ByVal dynamic As Boolean, Optional ByVal rotate As Integer = 0, Optional ByVal DX As Integer = 0, Optional ByVal DY As Integer = 0)
+    Public Sub AddText(R As Rectangle, ByVal border_radius As Padding, pn As Pen, bc As Color, str As String, fnt As Font, fcolor As Color, textAlign As ContentAlignment, Optional ByVal dynamic As Boolean = False, Optional ByVal rotate As Integer = 0, Optional ByVal DX As Integer = 0, Optional ByVal DY As Integer = 0)
         If generate = False Then
             Exit Sub
         End If

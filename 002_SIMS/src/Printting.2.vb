@@ -458,7 +458,7 @@ Partial Public Class Printting
                 "(registration.class_series_series_id = subject_offers.series_id) AND " &
                 "(registration.acadyears_id = results.registration_acadyears_id) AND " &
                 "(registration.students_snum = results.registration_students_snum)" &
-                " WHERE  registration_students_snum ='" & StudTable(pcnt)(1).ToString.Replace("'", "''") & "' AND " &
+                " WHERE  registration_students_snum ='" & StudTable.Rows(pcnt)(1).ToString.Replace("'", "''") & "' AND " &
                 "registration_acadyears_id=" & CurrentAcadYear & " Order By stid, subj_id;"
                     Else
                         ' ccoef is (mark + coef) − mark. When the mark is NULL that sum is NULL,
@@ -478,7 +478,7 @@ Partial Public Class Printting
 "(registration.class_series_series_id = subject_offers.series_id) AND " &
 "(registration.acadyears_id = results.registration_acadyears_id) AND " &
 "(registration.students_snum = results.registration_students_snum)" &
-" WHERE  registration_students_snum ='" & StudTable(pcnt)(1).ToString.Replace("'", "''") & "' AND " &
+" WHERE  registration_students_snum ='" & StudTable.Rows(pcnt)(1).ToString.Replace("'", "''") & "' AND " &
 "registration_acadyears_id=" & CurrentAcadYear & " Order By stid, subj_id;"
                     End If
 

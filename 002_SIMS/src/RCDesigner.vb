@@ -1700,7 +1700,7 @@ Public Class RCDesigner
             Dim rstruc As RCStructure = Report.Clone()
             RedoStack.Push(rstruc)
             Report = CType(UndoStack.Pop(), RCStructure)
-            Drawings = Report.Drawings()
+            Drawings = Report.Drawings
             pictureBox1.Invalidate()
         End If
         CheckRedoUndo()
@@ -1714,7 +1714,7 @@ Public Class RCDesigner
             Dim rstruc As RCStructure = Report.Clone()
             UndoStack.Push(rstruc)
             Report = RedoStack.Pop()
-            Drawings = Report.Drawings()
+            Drawings = Report.Drawings
             pictureBox1.Invalidate()
         End If
         CheckRedoUndo()

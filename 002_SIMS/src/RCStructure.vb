@@ -274,7 +274,7 @@ Public Class RCStructure
         End If
     End Sub
     Function ReportToString() As String
-        Dim SB As New Text.StringBuilder
+        Dim SB As New System.Text.StringBuilder
         ' This header line also keeps @Page off position 0, which the reader's search starts past.
         SB.AppendLine("MelreTra ReportCard Design Language V1.1;0")
         Dim MConv As New Printing.MarginsConverter

@@ -102,7 +102,7 @@ Public Class StudentRC
         dt = DBmodule.getdatatable(sql, "", True, 0)
         ' The first two result columns are ccr_seq and e_term; only the pivoted count columns from
         ' index 2 on become keys.
-        For m = 2 To dt.Columns.Count - 1
+        For m As Integer = 2 To dt.Columns.Count - 1
             If dt.Rows.Count > 0 Then
                 ' With no rows the keys are still added with empty values, so later lookups find
                 ' every key.

@@ -427,6 +427,9 @@ Public Class ImageItem
         ' Starts with a blank 30 by 30 bitmap.
         img = New Bitmap(30, 30)
     End Sub
+    Sub New(x As Integer, y As Integer, w As Integer, h As Integer)
+        Me.New(New Rectangle(x, y, w, h))
+    End Sub
 
     <Category("Image")> _
     Public Property Image() As Image
@@ -459,6 +462,9 @@ Public Class LabelItem
         Drawshape = SType.Rectangle
         Rec = R
         txt = "Label"
+    End Sub
+    Sub New(x As Integer, y As Integer, w As Integer, h As Integer)
+        Me.New(New Rectangle(x, y, w, h))
     End Sub
 
     <Category("Appearance")> _

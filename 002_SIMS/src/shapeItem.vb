@@ -11,6 +11,9 @@ Public Class shapeItem : Inherits Iitem
         Drawshape = SType.Rectangle
         Rec = R
     End Sub
+    Sub New(x As Integer, y As Integer, w As Integer, h As Integer)
+        Me.New(New Rectangle(x, y, w, h))
+    End Sub
     <Category("Appearance")> Public Property ShapeType As SType
         Get
             Return Drawshape

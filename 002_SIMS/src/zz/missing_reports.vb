@@ -2,15 +2,10 @@
 Public Class AdvancedReportSettings : Inherits Form : End Class
 Public Class Batch_Print : Inherits Form : End Class
 Public Class BookletCoverOptions : Inherits Form : End Class
-Public Class DataImage : Inherits Form : End Class
-Public Class DataLabel : Inherits Form : End Class
 Public Class OtherSettings : Inherits Form : End Class
 Public Class Print_Class_List : Inherits Form : End Class
 Public Class ReportCardDesigns : Inherits Form : End Class
 Public Class ReportCardDesignsDynamic : Inherits Form : End Class
 Public Class Report_Fields : Inherits Form : End Class
 Public Class SMS : Inherits Form : End Class
-Public Class Student_ID_Cards : Inherits Form : End Class
-Public Class DragOptions : Inherits UserControl : End Class
-Public Class DragShapes : Inherits UserControl : End Class
 Namespace Eval : Public Class Evaluator : End Class : End Namespace

@@ -1,0 +1,46 @@
+''' <summary>
+''' Globals read by the printouts (class lists, report cards, the DEMO watermark, ID cards) that
+''' no other code creates. SetPrintGlobals runs once at start, after the database is chosen and
+''' before ReadProfile (which reads imPath\stamp.png and flag.png).
+''' </summary>
+Public Module ReportsStart
+    Public Sub SetPrintGlobals()
+        MKS = New DataTable
+        GTable = New DataTable
+        GenAvg = New DataTable
+        clx = New DataTable
+        For i As Integer = 0 To 4
+            clx.Columns.Add()
+        Next
+        WMFont = New Font("Arial", 120, FontStyle.Bold)
+        WMBrush = New SolidBrush(Color.FromArgb(60, Color.Gray))
+        imPath = IO.Path.Combine(Application.StartupPath, "theme")
+        Try
+            BarcodeCode39()
+        Catch ex As ArgumentException
+        End Try
+        Try
+            IDTemplate = CInt(Val(IDCardTemplate()))
+        Catch ex As Exception
+            IDTemplate = 1
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs sql with its values passed as parameters @p0, @p1, ... and returns the rows.
+    ''' </summary>
+    Public Function ParamTable(sql As String, ParamArray vals() As Object) As DataTable
+        Dim dt As New DataTable
+        Using L As New TalneVel
+            L.SQL = sql
+            L.InitializeCommand()
+            For i As Integer = 0 To vals.Length - 1
+                L.Command.Parameters.AddWithValue("@p" & i, vals(i))
+            Next
+            L.OpenConnection()
+            dt.Load(L.Command.ExecuteReader())
+            L.CloseConnection()
+        End Using
+        Return dt
+    End Function
+End Module
