@@ -8,4 +8,3 @@ Public Class ReportCardDesigns : Inherits Form : End Class
 Public Class ReportCardDesignsDynamic : Inherits Form : End Class
 Public Class Report_Fields : Inherits Form : End Class
 Public Class SMS : Inherits Form : End Class
-Namespace Eval : Public Class Evaluator : End Class : End Namespace
