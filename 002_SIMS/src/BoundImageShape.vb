@@ -5,6 +5,10 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class BoundImageShape
     Inherits RectangleShape
+    Public Sub New()
+        MyBase.New(6, "Bound Image")
+        rec.Size = New Size(100, 100)
+    End Sub
 
     <[Category]("Appearance")>
     Public Property ImageRenderMode As ImageMode

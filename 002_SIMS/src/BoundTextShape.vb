@@ -6,6 +6,10 @@ Imports System.Drawing.Design
 ''' </summary>
 Public Class BoundTextShape
     Inherits RectangleShape
+    Public Sub New()
+        MyBase.New(5, "Bound Textbox")
+        Border_Width = 0
+    End Sub
 
     ''' <summary>
     ''' The dropdown lists ColData column names, but the list isn't exclusive, so any typed name is

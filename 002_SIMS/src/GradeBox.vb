@@ -6,6 +6,15 @@ Public Class GradeBox
     ''' </summary>
     Public gradeColumn As List(Of GradeTableColumn)
 
+    ''' <summary>
+    ''' A new grade table shows the range, grade and remark columns of the grading table.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New(7, "Grade Table")
+        rec.Size = New Size(300, 120)
+        gradeColumn = New List(Of GradeTableColumn) From {New GradeTableColumn("Range", "range"), New GradeTableColumn("Grade", "grade"), New GradeTableColumn("Remark", "remark_" & lng)}
+    End Sub
+
     Public Property Columns() As List(Of GradeTableColumn)
         Get
             Return gradeColumn

@@ -4,6 +4,9 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class LineShape
     Inherits Shape
+    Public Sub New()
+        MyBase.New(0, "Line")
+    End Sub
     <Category("Layout")>
     Public ReadOnly Property Angle As Integer
         Get

@@ -4,6 +4,9 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class OvalShape
     Inherits Shape
+    Public Sub New()
+        MyBase.New(2, "Oval")
+    End Sub
     <[Category]("Appearance")>
     Public Property BackColor As Color
         Get

@@ -1406,6 +1406,186 @@ Public Class RCDesigner
         Return R
     End Function
 
+    ''' <summary>
+    ''' Lays the page out again from the report: Pwidth x PHeight is the sheet, Pw x Ph one of the
+    ''' Rcols x Rrows cards on it. True after Page Setup: the paper chosen (now in Pw/Ph) and the
+    ''' margins and orientation of myPageSettings become the sheet, as one undo step.
+    ''' </summary>
+    Public Sub SetPaper(refresh As Boolean)
+        With Report
+            If refresh Then
+                Store()
+                .Landscape = myPageSettings.Landscape
+                .PaperMargins = myPageSettings.Margins
+                .Pwidth = .Pw
+                .PHeight = .Ph
+            End If
+            If .Pwidth <= 0 Then .Pwidth = .Pw * Math.Max(1, .Rcols)
+            If .PHeight <= 0 Then .PHeight = .Ph * Math.Max(1, .Rrows)
+            .Pw = .Pwidth \ Math.Max(1, .Rcols)
+            .Ph = .PHeight \ Math.Max(1, .Rrows)
+            .SetHeights()
+            panel2.Size = New Size(CInt(.Pw * Zoom + 26), CInt(.Ph * Zoom + 26))
+        End With
+        Panel1Resize(Nothing, Nothing)
+        propertyGrid1.Refresh()
+        pictureBox1.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Places the shape chosen on the toolbar (WaitShape "ShapeN"), or picks the shape under the
+    ''' pointer (the topmost; handles of selected shapes first: SetHandle codes 2-9 resize, 1 moves).
+    ''' Ctrl adds to or removes from the selection. A press on empty paper starts a selection band
+    ''' and shows the properties of the page part under it (header, body, footer or page).
+    ''' </summary>
+    Public Sub PictureBox1MouseDown(sender As Object, e As MouseEventArgs)
+        pgFocused = False
+        CurPoint = e.Location
+        PrevPoint = e.Location
+        moved = False
+        msel = False
+        ActionType = 0
+        If e.Button <> MouseButtons.Left Then Return
+        MsDown = True
+        If WaitShape <> "" Then
+            Dim s As Shape = NewShape(CInt(Val(WaitShape.Replace("Shape", ""))))
+            WaitShape = ""
+            If s Is Nothing Then Return
+            Store()
+            s.rec.Location = New Point(CInt(e.X / Zoom), CInt(e.Y / Zoom))
+            Drawings.Add(s)
+            HoverShape = Drawings.Count - 1
+            selectedShape.Clear()
+            selectedShape.Add(HoverShape)
+            ShowProperty(True)
+            Return
+        End If
+        Dim hit As Integer = -1
+        For i As Integer = Drawings.Count - 1 To 0 Step -1
+            If Drawings(i) Is Nothing Then Continue For
+            Drawings(i).UpdateHandles(Zoom)
+            Dim st As Integer = SetHandle(MagRectangle(Drawings(i).rec, Zoom), Drawings(i).Handle)
+            If st > 1 AndAlso Not selectedShape.Contains(i) AndAlso Drawings(i).ShapeType <> 0 Then st = If(MagRectangle(Drawings(i).rec, Zoom).Contains(CurPoint), 1, 0)
+            If st > 0 Then
+                hit = i
+                ActionType = st
+                Exit For
+            End If
+        Next
+        If hit < 0 Then
+            If Control.ModifierKeys <> Keys.Control Then selectedShape.Clear()
+            msel = True
+            cmp = e.Location
+            Dim y As Integer = CInt(e.Y / Zoom)
+            With Report
+                If y < .PaperMargins.Top + .HeaderHeight Then
+                    ShowProperty(ReportHeader)
+                ElseIf y < .PaperMargins.Top + .HeaderHeight + .BodyHeight Then
+                    ShowProperty(.ReportBody)
+                ElseIf y < .PaperMargins.Top + .HeaderHeight + .BodyHeight + .FooterHeight Then
+                    ShowProperty(ReportFooter)
+                Else
+                    ShowProperty(Report)
+                End If
+            End With
+            pictureBox1.Invalidate()
+            Return
+        End If
+        HoverShape = hit
+        If Control.ModifierKeys = Keys.Control Then
+            If selectedShape.Contains(hit) Then selectedShape.Remove(hit) Else selectedShape.Add(hit)
+        ElseIf Not selectedShape.Contains(hit) Then
+            selectedShape.Clear()
+            selectedShape.Add(hit)
+        End If
+        ShowProperty(True)
+    End Sub
+
+    ''' <summary>
+    ''' Without a button: cursor feedback. With the button down: the selection band, or moving the
+    ''' selected shapes (a copy of them when Ctrl is held), or resizing the shape by the handle
+    ''' pressed. Moves are in design units (screen pixels / Zoom); one undo step per drag.
+    ''' </summary>
+    Public Sub PictureBox1MouseMove(sender As Object, e As MouseEventArgs)
+        CurPoint = e.Location
+        If Not MsDown Then
+            Dim c As Cursor = If(WaitShape <> "", Cursors.Cross, Cursors.Default)
+            For i As Integer = Drawings.Count - 1 To 0 Step -1
+                If Drawings(i) Is Nothing Then Continue For
+                Drawings(i).UpdateHandles(Zoom)
+                Dim st As Integer = SetHandle(MagRectangle(Drawings(i).rec, Zoom), Drawings(i).Handle)
+                If Not selectedShape.Contains(i) AndAlso st > 1 Then st = 0
+                If st = 0 Then Continue For
+                If Drawings(i).ShapeType = 0 AndAlso st > 1 Then
+                    c = Cursors.Cross
+                Else
+                    Select Case st
+                        Case 1 : c = Cursors.SizeAll
+                        Case 2, 3 : c = Cursors.SizeNWSE
+                        Case 4, 5 : c = Cursors.SizeNS
+                        Case 6, 7 : c = Cursors.SizeNESW
+                        Case Else : c = Cursors.SizeWE
+                    End Select
+                End If
+                Exit For
+            Next
+            pictureBox1.Cursor = c
+            PrevPoint = CurPoint
+            Return
+        End If
+        If msel Then
+            Dim band As Rectangle = Rect(cmp, CurPoint)
+            If Control.ModifierKeys <> Keys.Control Then selectedShape.Clear()
+            For i As Integer = 0 To Drawings.Count - 1
+                If Drawings(i) IsNot Nothing AndAlso Not selectedShape.Contains(i) AndAlso band.IntersectsWith(MagRectangle(Rect(Drawings(i).rec.Location, Drawings(i).rec.Location + Drawings(i).rec.Size), Zoom)) Then selectedShape.Add(i)
+            Next
+            pictureBox1.Invalidate()
+            Return
+        End If
+        If ActionType = 0 OrElse selectedShape.Count = 0 Then Return
+        Dim dx As Integer = CInt(Math.Truncate((CurPoint.X - PrevPoint.X) / Zoom))
+        Dim dy As Integer = CInt(Math.Truncate((CurPoint.Y - PrevPoint.Y) / Zoom))
+        If dx = 0 AndAlso dy = 0 Then Return
+        PrevPoint = New Point(PrevPoint.X + CInt(dx * Zoom), PrevPoint.Y + CInt(dy * Zoom))
+        If Not stored Then
+            Store()
+            stored = True
+        End If
+        moved = True
+        If ActionType = 1 Then
+            If Control.ModifierKeys = Keys.Control AndAlso Not Copied Then
+                For k As Integer = 0 To selectedShape.Count - 1
+                    Drawings.Add(Drawings(selectedShape(k)).Copy())
+                    selectedShape(k) = Drawings.Count - 1
+                Next
+                Copied = True
+            End If
+            For Each k As Integer In selectedShape
+                Drawings(k).rec.Offset(dx, dy)
+            Next
+        Else
+            Dim r As Rectangle = Drawings(HoverShape).rec
+            If Drawings(HoverShape).ShapeType = 0 Then
+                If ActionType = 2 Then r = New Rectangle(r.X + dx, r.Y + dy, r.Width - dx, r.Height - dy) Else r.Size = New Size(r.Width + dx, r.Height + dy)
+            Else
+                Select Case ActionType
+                    Case 2 : r = New Rectangle(r.X + dx, r.Y + dy, r.Width - dx, r.Height - dy)
+                    Case 3 : r.Size = New Size(r.Width + dx, r.Height + dy)
+                    Case 4 : r = New Rectangle(r.X, r.Y + dy, r.Width, r.Height - dy)
+                    Case 5 : r.Height += dy
+                    Case 6 : r = New Rectangle(r.X, r.Y + dy, r.Width + dx, r.Height - dy)
+                    Case 7 : r = New Rectangle(r.X + dx, r.Y, r.Width - dx, r.Height + dy)
+                    Case 8 : r.Width += dx
+                    Case 9 : r = New Rectangle(r.X + dx, r.Y, r.Width - dx, r.Height)
+                End Select
+                If r.Width < 1 OrElse r.Height < 1 Then Return
+            End If
+            Drawings(HoverShape).rec = r
+            If Drawings(HoverShape).ShapeType <> 0 Then Drawings(HoverShape).AdjBR()
+        End If
+        pictureBox1.Invalidate()
+    End Sub
+
     Public Sub PictureBox1MouseUp(sender As Object, e As MouseEventArgs)
         MsDown = False
         stored = False

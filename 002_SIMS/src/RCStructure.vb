@@ -46,6 +46,26 @@ Public Class RCStructure
     Private BorderCmpStyle As Border_CompoundStyle
 
     ''' <summary>
+    ''' A new design: one A4 card per page (hundredths of an inch), 40 margins, an empty body table
+    ''' and no shapes.
+    ''' </summary>
+    Public Sub New()
+        Nm = "Report Page Settings"
+        Paper = "A4"
+        Pw = 827 : Ph = 1169 : Pwidth = 827 : PHeight = 1169
+        Rcols = 1 : Rrows = 1
+        Pm = New Printing.Margins(40, 40, 40, 40)
+        Drawings = New List(Of Shape)
+        ReportBody = New ReportDetail
+        BorderCol = Color.Black
+        BorderDS = Drawing2D.DashStyle.Solid
+        BorderCmpStyle = Border_CompoundStyle.SimpleLine
+        backImgWash = 210
+        SetHeights(250, 150)
+        AllowUiUpdate = True
+    End Sub
+
+    ''' <summary>
     ''' MemberwiseClone copies fields shallowly. Drawings and ReportBody are replaced with copies so
     ''' edits to the clone's shapes and table stay separate, but backImg and the margins object
     ''' remain shared.

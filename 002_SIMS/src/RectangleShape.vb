@@ -4,6 +4,12 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class RectangleShape
     Inherits Shape
+    Public Sub New()
+        MyBase.New(1, "Rectangle")
+    End Sub
+    Protected Sub New(t As Integer, name As String)
+        MyBase.New(t, name)
+    End Sub
     <Category("Appearance")>
     Public Property BackColor As Color
         Get

@@ -56,6 +56,34 @@ Public Class ReportDetail
     Private Border_dashStyle As System.Drawing.Drawing2D.DashStyle
 
     ''' <summary>
+    ''' An empty subject table grouped by subject type, with Arial captions and black grid lines.
+    ''' </summary>
+    Public Sub New()
+        Nm = "Report Body"
+        Colums = New List(Of RCColumn)
+        GroupByType = True
+        GShrinkToFit = True
+        gFont = New System.Drawing.Font("Arial", 9, FontStyle.Bold)
+        fnt1 = New System.Drawing.Font("Arial", 9, FontStyle.Bold)
+        fnt2 = New System.Drawing.Font("Arial", 8)
+        gw = 30
+        h = 30
+        bcolor = Color.White
+        gbcolor = Color.Gainsboro
+        gfontcolor = Color.Black
+        fontcolor1 = Color.Black
+        fontcolor2 = Color.Black
+        gridclor = Color.Black
+        gline = 1
+        gSF = ContentAlignment.MiddleCenter
+        TxtAlign1 = ContentAlignment.MiddleCenter
+        TxtAlign2 = ContentAlignment.MiddleCenter
+        gtPosition = HeaderPosition.Left
+        Border_dashStyle = Drawing2D.DashStyle.Solid
+        AllowUiUpdate = True
+    End Sub
+
+    ''' <summary>
     ''' MemberwiseClone copies fields shallowly, so the copy would share the same column list. The
     ''' list is rebuilt from per-column copies so that editing the copy's columns leaves the
     ''' original's columns alone. Fonts and other reference fields are still shared.
@@ -556,6 +584,23 @@ Public Class ReportDetail
         Private fitTxt1 As Boolean
         Private fitTxt2 As Boolean
         Private seeable As Boolean
+
+        ''' <summary>
+        ''' A visible column, one unit wide, with empty captions, fields and totals.
+        ''' </summary>
+        Public Sub New()
+            W = 1 : span = 1 : seeable = True : EnabBorder = True
+            Cap1 = "" : Cap2 = "" : sf1 = "" : sf2 = "" : ref = "" : ref1 = "" : ref2 = ""
+            TotalExp1 = "" : TotalExp2 = "" : SubTotalExp1 = "" : SubTotalExp2 = "" : Total1Ref = "" : Total2Ref = ""
+            fnt1 = New System.Drawing.Font("Arial", 9)
+            fnt2 = New System.Drawing.Font("Arial", 8)
+            TotFont1 = New System.Drawing.Font("Arial", 9, FontStyle.Bold)
+            TotFont2 = New System.Drawing.Font("Arial", 8)
+            fontcolor1 = Color.Black : fontcolor2 = Color.Black
+            sfx1 = ContentAlignment.MiddleCenter : sfx2 = ContentAlignment.MiddleCenter
+            TotAlign1 = ContentAlignment.MiddleCenter : TotAlign2 = ContentAlignment.MiddleCenter
+            AllowUiUpdate = True
+        End Sub
 
         ''' <summary>
         ''' This is a shallow copy. Strings, enums, colours and paddings end up independent, but

@@ -6,6 +6,24 @@ Imports System.Drawing.Design
 ''' </summary>
 Public Class Shape
 
+    ''' <summary>
+    ''' Sets the shape code (0 line, 1 rectangle, 2 oval, 3 text, 4 image, 5 bound text, 6 bound
+    ''' image, 7 grade table), its name, the handle array and the default look of a new shape.
+    ''' </summary>
+    Protected Sub New(t As Integer, name As String)
+        ShapeType = t
+        Nm = name
+        ReDim Handle(If(t = 0, 1, 7))
+        rec = New Rectangle(0, 0, 150, If(t = 0, 0, 30))
+        Border_Width = 1
+        Border_color = Color.Black
+        Background_color = Color.Transparent
+        Border_dashStyle = Drawing2D.DashStyle.Solid
+        TxtFont = New Font("Arial", 10)
+        TxtColor = Color.Black
+        TxtAlign = ContentAlignment.MiddleLeft
+    End Sub
+
     <Category("Layout")>
     Public Property BorderWidth As Integer
         Get

@@ -41,6 +41,54 @@ Public Class StudentRC
 
     End Sub
 
+    ''' <summary>
+    ''' The sample student of the designer previews: the data tables of mCalculator (queried for no
+    ''' class, so the columns are those of a real print) with six sample subjects and sample marks.
+    ''' </summary>
+    Sub New(sample As Boolean)
+        ID = "##S####" : UID = "000000000" : Sname = "MARY J. HAVENS"
+        gender_en = "Female" : gender_fr = "Féminin" : DOB = New Date(2010, 1, 1) : POB = "BETHELHEM"
+        ClassName = "FORM 1" : [class] = "FORM 1" : level = 1 : ClassMaster = "CLASS MASTER"
+        Specialty = "S" : SpecialtyName = "Science" : Stream = "A" : Sectionname = "GEN" : Enrolment = 40
+        Note = {"", "", ""}
+        Dim mc As New mCalculator(CurrentAcadYear, DynamicExams)
+        mc.queryData(0)
+        Data = mc.SubjectsDT
+        Dim titles() As String = {"Mathematics", "English Language", "French", "Biology", "History", "Physical Education"}
+        Dim rnd As New Random
+        For i As Integer = 0 To titles.Length - 1
+            Dim r As DataRow = Data.NewRow()
+            SampleValues(r, rnd)
+            r("snum") = ID : r("SubjectId") = i + 1 : r("Title") = titles(i) : r("Teacher") = "TEACHER " & (i + 1)
+            r("Type_id") = If(i < 4, 1, 2) : r("Type_en") = If(i < 4, "General", "Others") : r("Type_fr") = If(i < 4, "Général", "Autres")
+            r("coeff") = If(i < 3, 4, 2) : r("countable") = True
+            Data.Rows.Add(r)
+        Next
+        Student_Data = mc.StudentsDT.NewRow()
+        SampleValues(Student_Data, rnd)
+        mc.StudentsDT.Rows.Add(Student_Data)
+    End Sub
+
+    ''' <summary>
+    ''' Marks out of 20 in decimal columns, small counts in whole-number ones, remarks and blanks in text.
+    ''' </summary>
+    Private Sub SampleValues(r As DataRow, rnd As Random)
+        For Each c As DataColumn In r.Table.Columns
+            If c.ReadOnly OrElse c.Expression <> "" Then Continue For
+            Dim mark As Decimal = rnd.Next(500, 2000) / 100D
+            Select Case Type.GetTypeCode(c.DataType)
+                Case TypeCode.Decimal, TypeCode.Double, TypeCode.Single
+                    r(c) = mark
+                Case TypeCode.Int16, TypeCode.Int32, TypeCode.Int64, TypeCode.UInt32, TypeCode.UInt64, TypeCode.SByte, TypeCode.Byte
+                    r(c) = rnd.Next(1, 40)
+                Case TypeCode.String
+                    If c.ColumnName.ToLower().Contains("remark_") Then r(c) = Remark(mark, c.ColumnName.Substring(c.ColumnName.Length - 2)) Else r(c) = ""
+                Case TypeCode.DateTime
+                    r(c) = DOB
+            End Select
+        Next
+    End Sub
+
     Sub SetValue(d As Object, k As String, v As Object)
         If d.ContainsKey(k) Then
             d(k) = v

@@ -6,6 +6,11 @@ Imports System.Drawing.Design
 ''' </summary>
 Public Class TextShape
     Inherits RectangleShape
+    Public Sub New()
+        MyBase.New(3, "Textbox")
+        Border_Width = 0
+        txt = "Text"
+    End Sub
     ''' <summary>
     ''' The multi-line editor lets the grid enter line breaks in the text.
     ''' </summary>
