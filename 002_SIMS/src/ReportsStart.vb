@@ -43,4 +43,20 @@ Public Module ReportsStart
         End Using
         Return dt
     End Function
+
+    ''' <summary>
+    ''' Runs a statement with its values passed as parameters @p0, @p1, ...
+    ''' </summary>
+    Public Sub ParamExec(sql As String, ParamArray vals() As Object)
+        Using L As New TalneVel
+            L.SQL = sql
+            L.InitializeCommand()
+            For i As Integer = 0 To vals.Length - 1
+                L.Command.Parameters.AddWithValue("@p" & i, vals(i))
+            Next
+            L.OpenConnection()
+            L.Command.ExecuteNonQuery()
+            L.CloseConnection()
+        End Using
+    End Sub
 End Module

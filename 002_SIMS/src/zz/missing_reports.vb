@@ -4,7 +4,5 @@ Public Class Batch_Print : Inherits Form : End Class
 Public Class BookletCoverOptions : Inherits Form : End Class
 Public Class OtherSettings : Inherits Form : End Class
 Public Class Print_Class_List : Inherits Form : End Class
-Public Class ReportCardDesigns : Inherits Form : End Class
-Public Class ReportCardDesignsDynamic : Inherits Form : End Class
 Public Class Report_Fields : Inherits Form : End Class
 Public Class SMS : Inherits Form : End Class
