@@ -78,7 +78,9 @@ Public Class pdfPrintDocument
                 args.HasMorePages = False
                 RaiseEvent PrintPage(Nothing, args)
 
-                Dim imgPage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(im, System.Drawing.Imaging.ImageFormat.Png)
+                Dim png As New MemoryStream
+                im.Save(png, System.Drawing.Imaging.ImageFormat.Png)
+                Dim imgPage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(png.ToArray())
                 ' The document has zero margins, so each image is scaled to fill the whole page.
                 imgPage.ScaleToFit(doc.PageSize.Width, doc.PageSize.Height)
 
