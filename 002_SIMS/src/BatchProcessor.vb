@@ -28,6 +28,7 @@ Public Class BatchProcessor
             Report.ser = CInt(CSR(1))
             Report.strm = CInt(CSR(2))
             Report.StudentDT = StudentDT
+            Report.ReportType = ReportType
             Report.PrintBatch()
         Next
         ' Reached only when every entry printed, so any failure leaves complete False.
