@@ -110,10 +110,10 @@ Partial Module DBmodule
                             ' The file in imPath is used both when the column is empty and when
                             ' decoding fails. If that file cannot be loaded, the exception reaches
                             ' the outer Catch and ReadProfile returns False.
-                            stamp = Bitmap.FromFile(imPath & "\stamp.png")
+                            stamp = Bitmap.FromFile(IO.Path.Combine(imPath, "stamp.png"))
                         End If
                     Catch ex As Exception
-                        stamp = Bitmap.FromFile(imPath & "\stamp.png")
+                        stamp = Bitmap.FromFile(IO.Path.Combine(imPath, "stamp.png"))
                     End Try
 
                     Try
@@ -123,10 +123,10 @@ Partial Module DBmodule
                                 nat_flag = New Bitmap(Bitmap.FromStream(stream))
                             End Using
                         Else
-                            nat_flag = Bitmap.FromFile(imPath & "\flag.png")
+                            nat_flag = Bitmap.FromFile(IO.Path.Combine(imPath, "flag.png"))
                         End If
                     Catch ex As Exception
-                        nat_flag = Bitmap.FromFile(imPath & "\flag.png")
+                        nat_flag = Bitmap.FromFile(IO.Path.Combine(imPath, "flag.png"))
                     End Try
                 End If
                 ' Schoolnames indexes are 0 long English, 1 long French, 2 short English and 3

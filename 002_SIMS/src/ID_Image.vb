@@ -511,7 +511,7 @@ Public Module ID_Image
             Select Case IDTemplate
                 Case 1
 
-                    im = Image.FromFile(IO.Path.Combine(imPath, "trans.png"))
+                    im = Image.FromFile(IO.Path.Combine(Application.StartupPath, "theme", "trans.png"))
                     graf.DrawImage(im, rect)
 
 

@@ -99,6 +99,11 @@ Partial Class MainForm
         Me.mnuMarks.Text = "Marks && Results"
         Me.mnuReports.Name = "mnuReports"
         Me.mnuReports.Text = "Reports"
+        ' reports area: report card settings, ID cards and transcripts (nothing else opens them)
+        Me.mnuReports.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {
+            New System.Windows.Forms.ToolStripMenuItem("Report card settings", Nothing, AddressOf Me.MnuReportSettingsClick),
+            New System.Windows.Forms.ToolStripMenuItem("Student ID cards", Nothing, AddressOf Me.MnuIDCardsClick),
+            New System.Windows.Forms.ToolStripMenuItem("Transcript...", Nothing, AddressOf Me.MnuTranscriptClick)})
         Me.mnuStudents.Name = "mnuStudents"
         Me.mnuStudents.Text = "Students && Finance"
         Me.mnuOnline.Name = "mnuOnline"

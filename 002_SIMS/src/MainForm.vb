@@ -400,4 +400,34 @@ Public Class MainForm
         _marksControl.ImportWorkBook()
     End Sub
 
+#Region "reports area"
+    Sub MnuReportSettingsClick(sender As Object, e As EventArgs)
+        Using f As New ReportSettings
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Sub MnuIDCardsClick(sender As Object, e As EventArgs)
+        Using f As New Student_ID_Cards
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Transcript of one student: the years and classes of the student, one page per cycle.
+    ''' </summary>
+    Sub MnuTranscriptClick(sender As Object, e As EventArgs)
+        Dim sid As String = InputBox("Registration number of the student", "Transcript")
+        If sid = "" Then Return
+        Dim pages As New Dictionary(Of String, Hashtable)
+        For Each r As DataRow In ParamTable("SELECT acadyears_id, class_series_classes_id, cycle FROM registration INNER JOIN classes ON (class_series_classes_id=classes.id) WHERE students_snum=@p0 ORDER BY acadyears_id", sid).Rows
+            Dim cyc As String = r("cycle").ToString()
+            If Not pages.ContainsKey(cyc) Then pages(cyc) = New Hashtable
+            pages(cyc)(CInt(r("acadyears_id"))) = r("class_series_classes_id")
+        Next
+        Using t As New Transcript
+            t.PrintTranscript(sid, pages.Values.ToList())
+        End Using
+    End Sub
+#End Region
 End Class

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Globals read by the printouts (class lists, report cards, the DEMO watermark, ID cards) that
-''' no other code creates. SetPrintGlobals runs once at start, after the database is chosen and
-''' before ReadProfile (which reads imPath\stamp.png and flag.png).
+''' no other code creates. SetPrintGlobals runs once at start; Student_ID_Cards sets IDTemplate from
+''' the ID card template setting.
 ''' </summary>
 Public Module ReportsStart
     Public Sub SetPrintGlobals()
@@ -14,16 +14,11 @@ Public Module ReportsStart
         Next
         WMFont = New Font("Arial", 120, FontStyle.Bold)
         WMBrush = New SolidBrush(Color.FromArgb(60, Color.Gray))
-        imPath = IO.Path.Combine(Application.StartupPath, "theme")
         Try
             BarcodeCode39()
         Catch ex As ArgumentException
         End Try
-        Try
-            IDTemplate = CInt(Val(IDCardTemplate()))
-        Catch ex As Exception
-            IDTemplate = 1
-        End Try
+        IDTemplate = 1
     End Sub
 
     ''' <summary>
