@@ -301,7 +301,7 @@ Partial Module DBmodule
 
         With db
             For y = 0 To .Height - ne - 1
-                For x = 0 To .Width - ne - 1
+                For x As Integer = 0 To .Width - ne - 1
                     cf = .GetPixel(x, y)
                     cb = .GetPixel(x + ne, y + yep)
 
@@ -503,7 +503,7 @@ Partial Module DBmodule
         ' With dynamic exams the name comes from the exam table by id. An unknown id gives an
         ' empty string.
         If DynamicExams = True Then
-            For x = 0 To SDS.Tables("exam").Rows.Count - 1
+            For x As Integer = 0 To SDS.Tables("exam").Rows.Count - 1
                 If SDS.Tables("exam").Rows(x)("id") = seqval Then
                     seqname = SDS.Tables("exam").Rows(x)("e_name")
                     Exit For
