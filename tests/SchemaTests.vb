@@ -18,6 +18,40 @@ Public Class SchemaTests
         CType(panel(3).Controls("button2"), Button).PerformClick()
     End Sub
 
+    ''' <summary>Runs act on the wizard once it shows; any other window (an error message) is noted in
+    ''' shown and closed, so that a fault fails the test instead of waiting for a click.</summary>
+    Private Shared Function OnWizard(ByVal act As Action(Of Form), ByVal shown As List(Of String)) As Timer
+        Dim t As New Timer With {.Interval = 300}
+        Dim done As Boolean = False
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If Not f.Visible Then Continue For
+                                   If TypeOf f IsNot Install_form Then
+                                       shown.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                       f.Close()
+                                   ElseIf Not done Then
+                                       done = True
+                                       act(f)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Server login for the program, and its "db upgrade" files beside the runner (Application.StartupPath).</summary>
+    Private Shared Sub Connect()
+        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
+        DBmodule.Version = "3.0.0"
+        Dim src As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "db upgrade")
+        Dim dest As String = Path.Combine(Application.StartupPath, "db upgrade")
+        If src = dest Then Return
+        Directory.CreateDirectory(dest)
+        For Each fl As String In Directory.GetFiles(src)
+            File.Copy(fl, Path.Combine(dest, Path.GetFileName(fl)), True)
+        Next
+    End Sub
+
     Private Shared Sub DropDatabases()
         TestDb.Exec("DROP DATABASE IF EXISTS " & Name)
         TestDb.Exec("DROP DATABASE IF EXISTS " & Name & "_pictures")
@@ -26,27 +60,12 @@ Public Class SchemaTests
     <Fact>
     Public Sub NewSchoolFromSchemaWizardAndUpgrade()
         DropDatabases()
-        ' The wizard's files are looked up beside the program, as Install_form does.
-        Dim src As String = Path.Combine(Path.GetDirectoryName(GetType(Install_form).Assembly.Location), "db upgrade")
-        Dim dest As String = Path.Combine(Application.StartupPath, "db upgrade")
-        If src <> dest Then
-            Directory.CreateDirectory(dest)
-            For Each fl As String In Directory.GetFiles(src)
-                File.Copy(fl, Path.Combine(dest, Path.GetFileName(fl)), True)
-            Next
-        End If
-        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
-        DBmodule.Version = "2.23.0"
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.OfType(Of Install_form).FirstOrDefault
-                               If f Is Nothing OrElse Not f.Visible Then Return
-                               t.Stop()
-                               PlayWizard(f)
-                           End Sub
-        t.Start()
+        Connect()
+        Dim shown As New List(Of String)
+        Dim t As Timer = OnWizard(AddressOf PlayWizard, shown)
         Try
-            Assert.True(InstallSchool.InstallNewSchool(Name))
+            Assert.True(InstallSchool.InstallNewSchool(Name), String.Join(vbLf, shown))
+            Assert.Empty(shown)
             Dim q = Function(sql As String) TestDb.Scalar(sql, Name).ToString
             ' Pool: 2 sections, 10 classes, 5 series, one shared stream "A", 11 subjects of which
             ' English Language and Mathematics are shared, 15 class series, 74 offers.
@@ -54,10 +73,20 @@ Public Class SchemaTests
             ' The administrator is staff of both sections; roles 1-5 are there.
             Assert.Equal("admin 1 2 5", q("SELECT CONCAT_WS(' ', upassword, roles_id, (SELECT COUNT(*) FROM section_staff WHERE tnum = 'T0001'), (SELECT COUNT(*) FROM roles)) FROM staff WHERE uname = 'admin'"))
             ' UPdataDB went through to its end: its tables, rows and the version stamp.
-            Assert.Equal("2.23.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
+            Assert.Equal("3.0.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
         Finally
             t.Dispose()
             DropDatabases()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelledWizardLeavesNoDatabase()
+        DropDatabases()
+        Connect()
+        Using t As Timer = OnWizard(Sub(f) f.Close(), New List(Of String))
+            Assert.False(InstallSchool.InstallNewSchool(Name))
+        End Using
+        Assert.Equal(0L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM information_schema.schemata WHERE schema_name = '" & Name & "'")))
     End Sub
 End Class

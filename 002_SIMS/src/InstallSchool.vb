@@ -1,4 +1,5 @@
 Imports System.IO
+Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' First run on a server: a new school database made from "db upgrade\schema.sql", filled through
@@ -10,11 +11,25 @@ Public Module InstallSchool
     ''' Creates database dbName on the server of the current settings (server, uid, pwd), applies the
     ''' base schema, shows Install_form, runs its queued statements and UPdataDB(1). DBmodule.db is
     ''' left on the new database. Version must be set beforehand (UPdataDB compares with it).
-    ''' Returns False when a step fails or the wizard is cancelled.
+    ''' Returns False when the database exists already, a step fails or the wizard is cancelled (the
+    ''' new database is then dropped).
     ''' </summary>
-    Public Function InstallNewSchool(ByVal dbName As String, Optional ByVal owner As IWin32Window = Nothing) As Boolean
+    Public Function InstallNewSchool(Optional ByVal dbName As String = "simsdb", Optional ByVal owner As IWin32Window = Nothing) As Boolean
         Dim srv As String = "server=" & server & ";uid=" & uid & ";pwd=" & pwd & ";CharSet=utf8;"
-        DBSQL("CREATE DATABASE IF NOT EXISTS `" & dbName.Replace("`", "``") & "` CHARACTER SET utf8 COLLATE utf8_bin", srv)
+        Dim quoted As String = "`" & dbName.Replace("`", "``") & "`"
+        Using t As New TalneVel(srv & "database=information_schema;")
+            t.SQL = "SELECT COUNT(*) FROM schemata WHERE schema_name = @1"
+            t.InitializeCommand()
+            t.AddParameter("@1", MySqlDbType.VarChar, 64, dbName)
+            t.OpenConnection()
+            Dim found As Boolean = CInt(t.Command.ExecuteScalar()) > 0
+            t.CloseConnection()
+            If found Then
+                MsgBox("The database " & dbName & " exists already.", MsgBoxStyle.Exclamation, "New school")
+                Return False
+            End If
+        End Using
+        DBSQL("CREATE DATABASE " & quoted & " CHARACTER SET utf8 COLLATE utf8_bin", srv)
         Dim conn As String = srv & "database=" & dbName & ";"
 
         ' The file holds one statement per ";" at a line end; "--" lines are comments.
@@ -32,7 +47,10 @@ Public Module InstallSchool
             f.connStr = conn
             f.cdb = dbName
             f.ShowDialog(owner)
-            If Not f.OK Then Return False
+            If Not f.OK Then
+                DBSQL("DROP DATABASE " & quoted, srv)
+                Return False
+            End If
             If Not runTransactionQueries(f.QueryList, conn) Then Return False
         End Using
 
