@@ -69,6 +69,17 @@ Public Partial Class Finance_Summary
         Next
     End Sub
 	
+	''' <summary>Draws the rows of _dt under a section title in panel3 from y on, and moves y below them.</summary>
+	Private Sub Exp_Items(ByVal section As String, ByRef y As Integer)
+		panel3.Controls.Add(New Label With {.Text = section, .Font = New Font(Me.Font, FontStyle.Bold), .Location = New Point(10, y), .Size = New Size(pw, 25)})
+		y += 30
+		For Each r As DataRow In _dt.Rows
+			panel3.Controls.Add(New Label With {.Text = r(0).ToString, .Location = New Point(40, y), .Size = New Size(pw - 200, 25)})
+			panel3.Controls.Add(New Label With {.Text = Money(xVal(r(1))), .Location = New Point(pw - 150, y), .Size = New Size(150, 25), .TextAlign = ContentAlignment.MiddleRight})
+			y += 28
+		Next
+	End Sub
+	
 	Private Sub LoadIncome()
 
 		' _dt is shared by both sections, so this clear must come first. Because it starts empty,

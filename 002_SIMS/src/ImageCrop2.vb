@@ -17,6 +17,59 @@ Public Class ImageCrop2
         AddHandler crobPictureBox.MouseMove, AddressOf CrobPictureBoxMouseMove
         AddHandler Me.Load, AddressOf ImageCropLoad
     End Sub
+    ''' <summary>Shows Oim in the box at box size (aspect kept), selects the largest centred square.</summary>
+    Public Sub ImageCropLoad(ByVal sender As Object, ByVal e As EventArgs)
+        If Oim Is Nothing Then Exit Sub
+        z = Math.Max(Oim.Width / panel1.Width, Oim.Height / panel1.Height)
+        Dim w As Integer = Int(Oim.Width / z), h As Integer = Int(Oim.Height / z)
+        crobPictureBox.SetBounds((panel1.Width - w) \ 2, (panel1.Height - h) \ 2, w, h)
+        crobPictureBox.Image = New Bitmap(Oim, w, h)
+        Dim s As Integer = Math.Min(w, h)
+        SelRec = New Rectangle((w - s) \ 2, (h - s) \ 2, s, s)
+        crobPictureBox.Invalidate()
+        Crop()
+    End Sub
+    ''' <summary>Handles 0-3 are the corners (clockwise from top left), 4-7 the edge midpoints (top, right, bottom, left).</summary>
+    Public Sub GetCorners()
+        Dim r As Rectangle = SelRec, hw As Integer = selWidth \ 2
+        Dim xs() As Integer = {r.Left, r.Right, r.Right, r.Left, r.Left + r.Width \ 2, r.Right, r.Left + r.Width \ 2, r.Left}
+        Dim ys() As Integer = {r.Top, r.Top, r.Bottom, r.Bottom, r.Top, r.Top + r.Height \ 2, r.Bottom, r.Top + r.Height \ 2}
+        For i As Integer = 0 To 7
+            secConers(i) = New Rectangle(xs(i) - hw, ys(i) - hw, selWidth, selWidth)
+        Next
+    End Sub
+    Public Sub CrobPictureBoxMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If crobPictureBox.Image Is Nothing Then Exit Sub
+        If Not MsDown Then
+            ms = -1
+            For i As Integer = 0 To 7
+                If secConers(i).Contains(e.Location) Then ms = i : Exit For
+            Next
+            Select Case ms
+                Case 0, 2 : crobPictureBox.Cursor = Cursors.SizeNWSE
+                Case 1, 3 : crobPictureBox.Cursor = Cursors.SizeNESW
+                Case 4, 6 : crobPictureBox.Cursor = Cursors.SizeNS
+                Case 5, 7 : crobPictureBox.Cursor = Cursors.SizeWE
+                Case Else : crobPictureBox.Cursor = IIf(SelRec.Contains(e.Location), Cursors.SizeAll, Cursors.Default)
+            End Select
+            Exit Sub
+        End If
+        Dim dx As Integer = e.X - op.X, dy As Integer = e.Y - op.Y, sz As Size = crobPictureBox.Image.Size
+        Dim l As Integer = OldRec.Left, t As Integer = OldRec.Top, r As Integer = OldRec.Right, b As Integer = OldRec.Bottom
+        If ms = -1 Then
+            ' A move keeps the size and stays on the image.
+            If Not OldRec.Contains(op) Then Exit Sub
+            SelRec = New Rectangle(Math.Max(0, Math.Min(l + dx, sz.Width - OldRec.Width)), Math.Max(0, Math.Min(t + dy, sz.Height - OldRec.Height)), OldRec.Width, OldRec.Height)
+        Else
+            If ms = 0 Or ms = 3 Or ms = 7 Then l = Math.Max(0, l + dx)
+            If ms = 1 Or ms = 2 Or ms = 5 Then r = Math.Min(sz.Width, r + dx)
+            If ms = 0 Or ms = 1 Or ms = 4 Then t = Math.Max(0, t + dy)
+            If ms = 2 Or ms = 3 Or ms = 6 Then b = Math.Min(sz.Height, b + dy)
+            If r - l < 10 Or b - t < 10 Then Exit Sub
+            SelRec = Rectangle.FromLTRB(l, t, r, b)
+        End If
+        crobPictureBox.Invalidate()
+    End Sub
     Public Function Original() As Image
         Return bm
     End Function
