@@ -22,6 +22,9 @@ Partial Public Class RegistrationControl
         Me.contextMenuStrip10 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.addNewStudentToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.registerStudentsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.classFeesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem() ' students: fees
+        Me.feeChargesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.feePaymentToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.viewSubjectsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.viewEditStudentDetailInformationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.addRegisterStudentToolStripMenuItem = New System.Windows.Forms.ToolStripSeparator()
@@ -112,7 +115,7 @@ Partial Public Class RegistrationControl
         'contextMenuStrip10
         '
         Me.contextMenuStrip10.Font = New System.Drawing.Font("Segoe UI", 11.0!)
-        Me.contextMenuStrip10.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.addNewStudentToolStripMenuItem1, Me.registerStudentsToolStripMenuItem, Me.viewSubjectsToolStripMenuItem, Me.viewEditStudentDetailInformationToolStripMenuItem, Me.addRegisterStudentToolStripMenuItem, Me.modifyRecordToolStripMenuItem, Me.moveToStreamToolStripMenuItem, Me.unregisterStudentToolStripMenuItem, Me.updateCarteScolaireClassFilesToolStripMenuItem, Me.toolStripSeparator4, Me.exportListToolStripMenuItem1, Me.exportStudentContactsToolStripMenuItem, Me.toolStripSeparator9, Me.printClassListToolStripMenuItem, Me.printMarkSheetToolStripMenuItem, Me.printStudentContactsToolStripMenuItem})
+        Me.contextMenuStrip10.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.addNewStudentToolStripMenuItem1, Me.registerStudentsToolStripMenuItem, Me.classFeesToolStripMenuItem, Me.viewSubjectsToolStripMenuItem, Me.viewEditStudentDetailInformationToolStripMenuItem, Me.feeChargesToolStripMenuItem, Me.feePaymentToolStripMenuItem, Me.addRegisterStudentToolStripMenuItem, Me.modifyRecordToolStripMenuItem, Me.moveToStreamToolStripMenuItem, Me.unregisterStudentToolStripMenuItem, Me.updateCarteScolaireClassFilesToolStripMenuItem, Me.toolStripSeparator4, Me.exportListToolStripMenuItem1, Me.exportStudentContactsToolStripMenuItem, Me.toolStripSeparator9, Me.printClassListToolStripMenuItem, Me.printMarkSheetToolStripMenuItem, Me.printStudentContactsToolStripMenuItem})
         Me.contextMenuStrip10.Name = "contextMenuStrip10"
         Me.contextMenuStrip10.ShowImageMargin = False
         Me.contextMenuStrip10.Size = New System.Drawing.Size(348, 334)
@@ -133,6 +136,22 @@ Partial Public Class RegistrationControl
         Me.registerStudentsToolStripMenuItem.Size = New System.Drawing.Size(347, 24)
         Me.registerStudentsToolStripMenuItem.Text = "Register Students"
         AddHandler Me.registerStudentsToolStripMenuItem.Click, AddressOf Me.RegisterStudentsToolStripMenuItemClick
+        '
+        'classFeesToolStripMenuItem, feeChargesToolStripMenuItem, feePaymentToolStripMenuItem (students: fees)
+        '
+        Me.classFeesToolStripMenuItem.Enabled = False
+        Me.classFeesToolStripMenuItem.Name = "classFeesToolStripMenuItem"
+        Me.classFeesToolStripMenuItem.Size = New System.Drawing.Size(347, 24)
+        Me.classFeesToolStripMenuItem.Text = "Class Fees"
+        AddHandler Me.classFeesToolStripMenuItem.Click, AddressOf Me.ClassFeesToolStripMenuItemClick
+        Me.feeChargesToolStripMenuItem.Name = "feeChargesToolStripMenuItem"
+        Me.feeChargesToolStripMenuItem.Size = New System.Drawing.Size(347, 24)
+        Me.feeChargesToolStripMenuItem.Text = "Fee Charges"
+        AddHandler Me.feeChargesToolStripMenuItem.Click, AddressOf Me.FeeChargesToolStripMenuItemClick
+        Me.feePaymentToolStripMenuItem.Name = "feePaymentToolStripMenuItem"
+        Me.feePaymentToolStripMenuItem.Size = New System.Drawing.Size(347, 24)
+        Me.feePaymentToolStripMenuItem.Text = "Fee Payment"
+        AddHandler Me.feePaymentToolStripMenuItem.Click, AddressOf Me.FeePaymentToolStripMenuItemClick
         '
         'viewSubjectsToolStripMenuItem
         '
@@ -478,6 +497,7 @@ Partial Public Class RegistrationControl
     Private printMarkSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private addNewStudentToolStripMenuItem1 As ToolStripMenuItem
     Private registerStudentsToolStripMenuItem As ToolStripMenuItem
+    Private classFeesToolStripMenuItem, feeChargesToolStripMenuItem, feePaymentToolStripMenuItem As ToolStripMenuItem
     Private viewSubjectsToolStripMenuItem As ToolStripMenuItem
     Private viewEditStudentDetailInformationToolStripMenuItem As ToolStripMenuItem
     Private addRegisterStudentToolStripMenuItem As ToolStripSeparator

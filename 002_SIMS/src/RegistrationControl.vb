@@ -139,6 +139,7 @@ Partial Public Class RegistrationControl
             addRegisterStudentToolStripMenuItem.Enabled = True
             printClassListToolStripMenuItem.Enabled = True
             registerStudentsToolStripMenuItem.Enabled = True
+            classFeesToolStripMenuItem.Enabled = True
             If SecurityVal(11) Then
                 addNewStudentToolStripMenuItem1.Enabled = True
             Else
@@ -154,6 +155,7 @@ Partial Public Class RegistrationControl
             addRegisterStudentToolStripMenuItem.Enabled = False
             printClassListToolStripMenuItem.Enabled = False
             registerStudentsToolStripMenuItem.Enabled = False
+            classFeesToolStripMenuItem.Enabled = False
             addNewStudentToolStripMenuItem1.Enabled = False
         End If
         If UseUID Then
@@ -541,6 +543,30 @@ Partial Public Class RegistrationControl
 
     End Sub
 
+    ' students: a class's fees (fee_setup), and one student's charges and payments.
+    Public Sub ClassFeesToolStripMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If cInd < 0 Then Exit Sub
+        Dim f As New Fee_Setup
+        f.cls = cDT.Rows(cInd).Item("classes_id")
+        f.ser = cDT.Rows(cInd).Item("series_id")
+        f.strm = cDT.Rows(cInd).Item("streams_id")
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Public Sub FeeChargesToolStripMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If dataGridView2.CurrentRow Is Nothing Then Exit Sub
+        Dim f As New View_Fee_Charge
+        f.sid = dataGridView2.CurrentRow.Cells(0).Value
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Public Sub FeePaymentToolStripMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If dataGridView2.CurrentRow Is Nothing Then Exit Sub
+        Dim f As New Fee_Payment2(dataGridView2.CurrentRow.Cells(0).Value)
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
     Public Sub ModifyRecordToolStripMenuItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
         RegnEdit(sender, e)
@@ -605,6 +631,10 @@ Partial Public Class RegistrationControl
             modifyRecordToolStripMenuItem.Enabled = False
             moveToStreamToolStripMenuItem.Enabled = False
         End If
+        ' Fees: hidden from non-super-admin users when finance is shielded, as at registration.
+        classFeesToolStripMenuItem.Visible = RoleID = 1 OrElse Not ShieldFinance("")
+        feeChargesToolStripMenuItem.Visible = classFeesToolStripMenuItem.Visible
+        feePaymentToolStripMenuItem.Visible = classFeesToolStripMenuItem.Visible
         unregisterStudentToolStripMenuItem.Enabled = True
         If Not SecurityVal(25) Then unregisterStudentToolStripMenuItem.Enabled = False
         exportListToolStripMenuItem1.Enabled = True
