@@ -53,7 +53,7 @@ Partial Module DBmodule
     Public Dtp As DateTimePicker
     Public dtBox As TextBox
 
-    Public culture As CultureInfo
+    Public culture As CultureInfo = CultureInfo.GetCultureInfo("en-GB") ' dates are typed day/month/year
     Public SDS As DataSet
     Public clx As DataTable
     Public classes_cache As DataTable

@@ -432,7 +432,7 @@ Partial Module DBmodule
 
             If dt.Rows.Count > 0 Then rs = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES " & se
 
-            Dim feeSum As Object = DSum("fee_setup", "amount", crit, False)
+            Dim feeSum As Object = DSum("fee_setup", "amount", crit & " AND (gender = 0 OR gender = " & gen & ") AND (status = 0 OR status = " & reptr & ")", False)
             If feeSum Is DBNull.Value Then
                 aday = 0
             Else

@@ -46,7 +46,7 @@ Public Class New_Bank
             Catch ex As Exception
 
                 MessageBox.Show(ex.Message)
-
+                Exit Sub
             End Try
         End Using
         If checkBox1.Checked = True Then

@@ -203,6 +203,13 @@ Partial Public Class Printting
             Total_Income += _dt.Rows(i)(1)
 
             i += 1
+            If cummulativeFees Then
+                _dt.Rows.Add()
+                _dt.Rows(i)(0) = "Debt Recovery"
+                _dt.Rows(i)(1) = DSum("payment", "amt", "fid = 0 AND yr=" + CurrentAcadYear.ToString, False).ToString
+                Total_Income += _dt.Rows(i)(1)
+                i += 1
+            End If
             _dt.Rows.Add()
             _dt.Rows(i)(0) = "Tuition Fee"
             ' Payments commented 'scholarship' are left out of tuition. LoadExpenditure lists them
@@ -293,8 +300,6 @@ Partial Public Class Printting
         ' IDisposable
         Protected Overridable Sub Dispose(disposing As Boolean)
             If Not Me.disposedValue Then
-                MKS.Dispose()
-
                 ' The handler is removed once, on the first Dispose.
                 RemoveHandler printDocument1.PrintPage, AddressOf Statement
             End If

@@ -528,6 +528,7 @@ Partial Public Class RegistrationControl
                 frm.P(4) = cDT.Rows(cInd).Item("classes_id")
 
                 frm.P(1) = CurrentAcadYear
+                If textBox31.Text <> "" Then textBox31.Clear() ' reloads the whole class, so label38.Tag counts it all
                 frm.num = CLng(label38.Tag)
                 frm.ShowDialog(Me)
                 frm.Dispose()
@@ -585,12 +586,38 @@ Partial Public Class RegistrationControl
                 snum1 = dataGridView2.Rows(r).Cells(0).Value
                 Dim sql As String = "UPDATE registration SET class_series_streams_id=" & ens & " WHERE students_snum='" & snum1.Replace("'", "''") & "' AND acadyears_id=" & CurrentAcadYear
 
-                If RunQuery(sql, False, False) Then i += 1
+                If RunQuery(sql, False, False) Then i += 1 : RebuildFees(snum1, ens)
             End If
         Next
         If i > 0 Then
             LoadRegisteredList()
         End If
+    End Sub
+    ''' <summary>fee_setup is per stream: the class charges follow the student to the new stream (local
+    ''' charges stay, as RegEdit filters by gender and status), then fees, paid amounts and balance are refreshed.</summary>
+    Private Sub RebuildFees(ByVal snum As String, ByVal strm As Integer)
+        Using db As New TalneVel
+            Try
+                db.InitializeTransaction()
+                db.AddParameter("@s", MySql.Data.MySqlClient.MySqlDbType.VarChar, 25, snum)
+                db.AddParameter("@ay", MySql.Data.MySqlClient.MySqlDbType.Int32, 11, CurrentAcadYear)
+                db.AddParameter("@c", MySql.Data.MySqlClient.MySqlDbType.Int32, 11, cDT.Rows(cInd).Item("classes_id"))
+                db.AddParameter("@sr", MySql.Data.MySqlClient.MySqlDbType.Int32, 11, cDT.Rows(cInd).Item("series_id"))
+                db.AddParameter("@st", MySql.Data.MySqlClient.MySqlDbType.Int32, 11, strm)
+                db.ExecuteTransaction("DELETE FROM fees WHERE registration_acadyears_id=@ay AND registration_students_snum=@s AND fee_setup_id > 0;")
+                db.ExecuteTransaction("INSERT INTO fees (registration_acadyears_id, registration_students_snum, fee_setup_id, fee_items_i_id, description, amount, fee_items_school_acc)" &
+                    " SELECT @ay, @s, F.id, F.fee_items_i_id, I.description, F.amount, I.school_acc FROM fee_setup F INNER JOIN fee_items I ON (I.i_id = F.fee_items_i_id) INNER JOIN students S ON (S.snum = @s)" &
+                    " WHERE F.acadyears_id=@ay AND F.class_series_classes_id=@c AND F.class_series_series_id=@sr AND F.class_series_streams_id=@st AND (F.gender = 0 OR F.gender = S.gender_id)" &
+                    " AND (F.status = 0 OR F.status = IF(S.oldstudent OR EXISTS (SELECT 1 FROM registration WHERE students_snum=@s AND acadyears_id < @ay), 2, 1));")
+                db.ExecuteTransaction("UPDATE registration SET fees=(SELECT COALESCE(SUM(amount), 0) FROM fees WHERE registration_students_snum=@s AND registration_acadyears_id=@ay) WHERE students_snum=@s AND acadyears_id=@ay;")
+                db.ExecuteTransaction("UPDATE students SET bal=((SELECT COALESCE(SUM(fees), 0) FROM registration WHERE students_snum=@s)-(SELECT COALESCE(SUM(amt), 0) FROM payment WHERE students_snum=@s)) WHERE snum=@s;")
+                db.CommitTransaction()
+            Catch ex As Exception
+                db.RollbackTransaction()
+                MessageBox.Show(ex.Message, "Fees of the new stream")
+            End Try
+        End Using
+        regularizePaidFees(False, snum)
     End Sub
     Public Sub ContextMenuStrip10Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 

@@ -798,7 +798,7 @@ Partial Public Class Student
 		nm = nm.Replace("'", "''")
 		Dim parts() As String = nm.Split(spl, StringSplitOptions.RemoveEmptyEntries)
 		For j3 As Integer = 0 To parts.Length - 1
-			pms = pms & " AND lower(sname) = @np" & j3
+			pms = pms & " AND lower(sname) LIKE @np" & j3
 		Next
 		
 		Using cmd As New TalneVel
@@ -807,7 +807,7 @@ Partial Public Class Student
 				cmd.InitializeCommand
 				cmd.AddParameter("@dob", MySqlDbType.Date,10, dob)
 				For j3 As Integer = 0 To parts.Length - 1
-					cmd.AddParameter("@np" & j3, MySqlDbType.VarChar, 70, parts(j3))
+					cmd.AddParameter("@np" & j3, MySqlDbType.VarChar, 70, "%" & parts(j3).Replace("''", "'") & "%")
 				Next
 				cmd.OpenConnection()
 				cmd.DataReader = cmd.Command.ExecuteReader()
@@ -944,11 +944,11 @@ Partial Public Class Student
 						pb.Width = flowLayoutPanel1.Width - 19
 						pb.PID = CType(cmd.DataReader("pid"), Integer)
 						pb.StudentID = sid
-						Dim ph As String = CType(cmd.DataReader("telelephone1"), String)
+						Dim ph As String = cmd.DataReader("telelephone1").ToString
 						If cmd.DataReader("telelephone2").ToString <> "" Then
 							ph = ph & "/" & cmd.DataReader("telelephone2").ToString
 						End If
-						pb.LoadData(cmd.DataReader("relation_" & lng).ToString,CType(cmd.DataReader("pname"),String), ph, CType(cmd.DataReader("email"),String),CType(cmd.DataReader("address"),String))
+						pb.LoadData(cmd.DataReader("relation_" & lng).ToString,CType(cmd.DataReader("pname"),String), ph, cmd.DataReader("email").ToString, cmd.DataReader("address").ToString)
 					End While
 				End If
 				cmd.DataReader.Close()
@@ -1080,8 +1080,8 @@ Partial Public Class Student
 	Public Sub DataGridView1CellMouseDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
 		Edit = True
 		dataGridView1.Visible = False
-		StudentLoad(Nothing, Nothing)
 		LoadStudent(CStr(dataGridView1.Rows(e.RowIndex).Cells(0).Value))
+		StudentLoad(Nothing, Nothing)
 	End Sub
 	
 	Public Sub Panel2Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -30,6 +30,7 @@ Partial Class View_Fee_Charge
         Me.label1 = New System.Windows.Forms.Label()
         Me.label2 = New System.Windows.Forms.Label()
         Me.button2 = New System.Windows.Forms.Button()
+        Me.button3 = New System.Windows.Forms.Button()
         Me.dataGridView1 = New System.Windows.Forms.DataGridView()
         Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -116,6 +117,17 @@ Partial Class View_Fee_Charge
         Me.button2.Text = "Add"
         Me.button2.UseVisualStyleBackColor = True
         AddHandler Me.button2.Click, AddressOf Me.Button2Click
+        '
+        'button3 (Save)
+        '
+        Me.button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.button3.Location = New System.Drawing.Point(205, 371)
+        Me.button3.Name = "button3"
+        Me.button3.Size = New System.Drawing.Size(109, 38)
+        Me.button3.TabIndex = 5
+        Me.button3.Text = "Save"
+        Me.button3.UseVisualStyleBackColor = True
+        AddHandler Me.button3.Click, AddressOf Me.Button3Click
         '
         'dataGridView1
         '
@@ -206,6 +218,7 @@ Partial Class View_Fee_Charge
         Me.Controls.Add(Me.dataGridView1)
         Me.Controls.Add(Me.label2)
         Me.Controls.Add(Me.label1)
+        Me.Controls.Add(Me.button3)
         Me.Controls.Add(Me.button2)
         Me.Controls.Add(Me.button1)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -234,6 +247,7 @@ Partial Class View_Fee_Charge
     Private deleteChargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private addChargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private contextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Private button3 As System.Windows.Forms.Button
     Private button2 As System.Windows.Forms.Button
     Private label2 As System.Windows.Forms.Label
     Private label1 As System.Windows.Forms.Label

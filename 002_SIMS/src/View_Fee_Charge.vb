@@ -153,6 +153,8 @@ Public Class View_Fee_Charge
             End Try
         End Using
         If success Then
+            ' The rows were rewritten without amt_paid; the payments give it back.
+            regularizePaidFees(False, sid)
             ok = True
             Close()
         End If

@@ -2,6 +2,7 @@ Public Partial Class student_parents
 	Public Sub New()
 		' The Me.InitializeComponent call is required for Windows Forms designer support.
 		Me.InitializeComponent()
+		AddHandler textBox1.TextChanged, Sub() LoadList()
 	End Sub
 	Sub Button44Click(sender As Object, e As EventArgs)
         Dim MainWindow As MainForm = CType(Application.OpenForms("MainForm"), MainForm)
