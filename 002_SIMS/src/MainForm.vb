@@ -385,6 +385,49 @@ Public Class MainForm
         End If
     End Sub
 
+#Region "students: mnuStudents items"
+    ''' <summary>Finance is closed to users other than the super administrator when ShieldFinance is set, as at registration.</summary>
+    Private Function FinanceAllowed() As Boolean
+        Return LoggedIn AndAlso (RoleID = 1 OrElse Not ShieldFinance(""))
+    End Function
+
+    Sub MnuNewStudentClick(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        ' Without a class the student form offers the class after saving (Direct_Register).
+        Dim f As New Student
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceiptsClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New payment_search
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBanksClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New Banks
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuFeeRepairClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New FeeInconsistencyRemoval
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuShieldFinanceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim f As New Shield_Finance
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
     Public Function LoadClassesHastable() As Hashtable
         Return ClassHashtable()
