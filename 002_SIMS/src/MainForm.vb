@@ -545,6 +545,9 @@ Public Class MainForm
             ShowAcademic(f)
         End If
         t.Dispose()
+    End Sub
+#End Region
+
 #Region " marks: menu items "
     Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
         Dim f As New Grade
