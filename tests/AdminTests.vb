@@ -162,14 +162,12 @@ Public Class AdminTests
         Dim dbDir As String = Path.Combine(dir, DBmodule.db)
         Directory.CreateDirectory(Path.Combine(dbDir, "Hourly"))
         Dim cs As String = TestDb.ConnStr(DBmodule.db)
-        ' As 001_Autobackup4x writes them: the daily full backup, then the hourly one.
-        Dim full As New MySql.Data.MySqlClient.MySqlBackup(cs)
-        full.BackupRowsData = True : full.BackupTableStructure = True
-        full.Export(Path.Combine(dbDir, "SIMS Auto backup.bkp"))
+        ' Made by 001_Autobackup4x's own code: the daily full backup, then the hourly one.
+        Autobackup_4.x.XModule.server = TestDb.Server : Autobackup_4.x.XModule.uid = TestDb.User : Autobackup_4.x.XModule.pwd = TestDb.Password
+        Autobackup_4.x.XModule.Dir = dir
+        Autobackup_4.x.XModule.CreateBackup(DBmodule.db)
         TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
-        Dim hourly As New MelreTra_MySQL_Backup(cs)
-        hourly.ExportStart()
-        File.WriteAllText(Path.Combine(dbDir, "Hourly", "SIMS Partial Backup.bkp"), hourly.sb.ToString)
+        Autobackup_4.x.XModule.CreateHourly(DBmodule.db)
         TestDb.Exec("DROP DATABASE admin_restore_simsdb")
         File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><bkl>" & dir & "</bkl></Settings></config>")
         Dim w As New mysql_repair
