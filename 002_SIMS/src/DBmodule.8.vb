@@ -16,7 +16,8 @@ Partial Module DBmodule
     Function CLic(Valu As Byte(), xkn As String) As Boolean
         Dim k As New System.Text.UTF8Encoding()
         Try
-            Dim se As String = k.GetString(Valu)
+            ' A new school has no licence yet (profile.reg NULL): it reads as an empty text.
+            Dim se As String = k.GetString(If(Valu, New Byte() {}))
             ' The licence holds when its decrypted text equals xkn in upper case. That text is
             ' then split on "|": field 4 is the last licensed year, field 5 the capacity, and
             ' field 6 the module list.
@@ -300,7 +301,7 @@ Partial Module DBmodule
 
         With db
             For y = 0 To .Height - ne - 1
-                For x = 0 To .Width - ne - 1
+                For x As Integer = 0 To .Width - ne - 1
                     cf = .GetPixel(x, y)
                     cb = .GetPixel(x + ne, y + yep)
 
@@ -432,7 +433,7 @@ Partial Module DBmodule
 
             If dt.Rows.Count > 0 Then rs = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES " & se
 
-            Dim feeSum As Object = DSum("fee_setup", "amount", crit, False)
+            Dim feeSum As Object = DSum("fee_setup", "amount", crit & " AND (gender = 0 OR gender = " & gen & ") AND (status = 0 OR status = " & reptr & ")", False)
             If feeSum Is DBNull.Value Then
                 aday = 0
             Else
@@ -502,7 +503,7 @@ Partial Module DBmodule
         ' With dynamic exams the name comes from the exam table by id. An unknown id gives an
         ' empty string.
         If DynamicExams = True Then
-            For x = 0 To SDS.Tables("exam").Rows.Count - 1
+            For x As Integer = 0 To SDS.Tables("exam").Rows.Count - 1
                 If SDS.Tables("exam").Rows(x)("id") = seqval Then
                     seqname = SDS.Tables("exam").Rows(x)("e_name")
                     Exit For
