@@ -129,6 +129,8 @@ Partial Class MainForm
         Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick)})
         Me.mnuOnline.Name = "mnuOnline"
         Me.mnuOnline.Text = "Online"
+        ' online: SIMS Online (nothing else opens it)
+        Me.mnuOnline.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("SIMS Online", Nothing, AddressOf Me.MnuSimsOnlineClick)})
         Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAbout})
         Me.mnuHelp.Name = "mnuHelp"
         Me.mnuHelp.Text = "Help"

@@ -604,4 +604,13 @@ Public Class MainForm
         End Using
     End Sub
 #End Region
+
+#Region "online area"
+    ''' <summary>SIMS Online: activation, uploads of the lists, marks download, database backup online.</summary>
+    Sub MnuSimsOnlineClick(sender As Object, e As EventArgs)
+        Using f As New UploadLists
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+#End Region
 End Class
