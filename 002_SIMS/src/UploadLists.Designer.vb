@@ -76,7 +76,7 @@ Partial Class UploadLists
         Me.button1.Name = "button1"
         Me.button1.Size = New System.Drawing.Size(250, 33)
         Me.button1.TabIndex = 0
-        Me.button1.Text = "Upload students, subjects and classes"
+        Me.button1.Text = "Upload students and classes"
         Me.button1.UseVisualStyleBackColor = True
         AddHandler Me.button1.Click, AddressOf Me.Button1Click
         '

@@ -21,6 +21,7 @@ Public Partial Class UploadLists
         Dim active As Boolean = OnlineCode.Length > 3
         onlineRegistration1.Visible = Not active
         panel1.Visible = active
+        button9.Visible = active
         If active Then
             label1.Text = "Online access active - school code " & OnlineCode
         Else

@@ -69,6 +69,11 @@ Public Partial Class UploadReportCards
         ' New Byte(mbi) {} gives an upper bound of mbi, so each chunk is mspace.Length = 524,289
         ' bytes.
         Dim mb As Integer = 512, mbi As Integer = (1024 * 512), mspace() As Byte = New Byte(mbi) {}
+        ' Nothing to send when the generation wrote no data file (no design for the class).
+        If Not File.Exists(fn) Then
+            MsgBox("No report cards were generated for this class")
+            Exit Sub
+        End If
         Dim JC As New jSON3
         Dim mdata As Hashtable = jc.Decode(File.ReadAllText(mfn))
         ' When the metadata holds upos, the upload starts at that chunk.
