@@ -472,12 +472,10 @@ Public Class OnlineReport
         End If
         Using W As StreamWriter = New StreamWriter(fn, True)
             W.WriteLine("{""report"": {")
-            W.Write(paper.ToString)
-            W.WriteLine(", ")
-            W.Write(background.ToString)
-            W.WriteLine(", ")
-            W.Write(border.ToString)
-            W.WriteLine(", ")
+            ' A part left empty (no background image, no border) gets no separator either.
+            For Each part As StringBuilder In {paper, background, border}
+                If part.Length > 0 Then W.Write(part.ToString) : W.WriteLine(", ")
+            Next
 
             W.WriteLine("""template"":[" & pageTemplate.ToString & "]")
             W.WriteLine(", ")
