@@ -18,8 +18,10 @@ Public Partial Class ReportCardSending
     ''' <summary>The state kept in the meta file StudentSelect.generate and UploadReportCards write.</summary>
     Sub ShowState(sender As Object, e As EventArgs)
         Dim cseq As Integer = If(comboBox1.SelectedIndex = 1, 0, CurrentSeq)
+        ' The report window ranks, and names its files, by the class's ranking level (1 class, 2 series).
+        Dim level As Integer = ReportSettingsData("rankmode", cls, 3)
         Dim mfn As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\SIMS\reports\" & OnlineCode & "\" &
-            String.Format("{0}_{1}_{2}_{3}_{4}_{5}_meta.json", CurrentAcadYear, CurrentTerm, cls, ser, strm, cseq)
+            String.Format("{0}_{1}_{2}_{3}_{4}_{5}_meta.json", CurrentAcadYear, CurrentTerm, cls, If(level = 1, 0, ser), If(level < 3, 0, strm), cseq)
         If Not IO.File.Exists(mfn) Then
             label2.Text = "Not generated yet"
             Exit Sub
