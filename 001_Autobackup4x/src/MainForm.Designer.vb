@@ -204,7 +204,7 @@ Partial Class MainForm
 		'label5
 		'
 		Me.label5.AutoSize = true
-		Me.label5.BackColor = System.Drawing.SystemColors.ActiveCaptionText
+		Me.label5.BackColor = System.Drawing.Color.Black
 		Me.label5.Dock = System.Windows.Forms.DockStyle.Bottom
 		Me.label5.ForeColor = System.Drawing.Color.White
 		Me.label5.Location = New System.Drawing.Point(0, 157)

@@ -35,6 +35,9 @@ Public Class MainForm
 		Dim SR As System.Drawing.Size = Screen.PrimaryScreen.WorkingArea.Size
 		' fs was taken in the constructor; a 1920x1040 working area with a 342x209 form gives
 		' (1578, 831).
+		' Under Mono the autoscale in InitializeComponent raises SizeChanged, whose Show runs this
+		' Load before the constructor has taken fs.
+		If fs.IsEmpty Then fs = Me.Size
 		Me.Location = New Point(SR.Width - fs.Width, SR.Height - fs.Height)
 		
 		notifyIcon1.BalloonTipText = "SIMS Autobackup is running in the tray"
@@ -123,6 +126,9 @@ Public Class MainForm
 			' AppOpen must be cleared before Close, or MainFormFormClosing cancels the close and
 			' only minimizes.
 			XModule.AppOpen = false
+			' Mono's NotifyIcon does not join the components container, so the form's Dispose
+			' misses it and its finalizer can hang the exit.
+			notifyIcon1.Dispose()
 			Me.Close()
 		End If			
 	End Sub
