@@ -17,7 +17,7 @@ Public Class StudentsTests
         MainForm.SetGlobals()
         DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password : Version = "9.9.9"
         TestDb.Exec("CREATE DATABASE " & dbName & " CHARACTER SET utf8 COLLATE utf8_bin")
-        Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "002_SIMS", "src", "db upgrade", "schema.sql"))
+        Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "db upgrade", "schema.sql"))
         DB_Structure.DBSQL(Text.RegularExpressions.Regex.Split(schema, ";\s*\r?\n").Select(Function(s) Text.RegularExpressions.Regex.Replace(s, "(?m)^--.*$", "").Trim).Where(Function(s) s <> "").ToList, TestDb.ConnStr(dbName))
         db = dbName
         CheckSecurityTemplates()
