@@ -79,6 +79,7 @@ Public Class StudentsTests
     Private Sub SeedStudents()
         Seed("INSERT INTO students (snum, sname, gender_id, dob, doe, sections_id) VALUES ('S1', 'ABANDA PAUL', 1, '2015-01-02', '2030-09-01', 1), ('S2', 'BELLA MARIE', 2, '2015-03-04', '2030-09-01', 1), ('S3', 'CHIN ROSE', 2, '2014-05-06', '2029-09-01', 1);" &
              "INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, fees) VALUES ('S3', 1, 1, 1, 1, 0);" &
+             "ALTER TABLE fee_setup ADD COLUMN IF NOT EXISTS gender int(2) NOT NULL DEFAULT 0;" &  ' added on first use by Fee_Setup and Register_student
              "INSERT INTO fee_setup (acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, fee_items_i_id, amount, gender, status) VALUES" &
              " (2, 1, 1, 1, 1, 50000, 0, 0), (2, 1, 1, 1, 2, 5000, 2, 0), (2, 1, 1, 1, 3, 8000, 0, 1), (2, 1, 1, 2, 1, 60000, 0, 0);")
     End Sub

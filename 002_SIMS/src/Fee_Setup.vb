@@ -9,6 +9,8 @@ Public Class Fee_Setup
         Me.BackColor = clor
         FormStyle(Me, "")
         label1.Text = Classname(cls, ser, strm) & " - " & Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
+        ' As at registration (Register_student), the gender column is added on first use.
+        If Not DB_Structure.TableExists("fee_setup", "gender", "") Then DB_Structure.DBSQL("ALTER TABLE fee_setup ADD gender int(2) NOT NULL DEFAULT '0'", "", True)
         LoadCombo(comboBox1, "gender", "gender_" & lng, "id", 0, "", "id", "All students")
         Dim st As New DataTable
         st.Columns.Add("id", GetType(Integer))
