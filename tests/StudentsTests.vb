@@ -213,7 +213,7 @@ Public Class StudentsTests
 
     <Fact>
     Public Sub AnnualBudget_ShowsExecutedAndRemaining_AndIsSaved()
-        Seed("INSERT INTO budgethead (id, description, income) VALUES (2, 'Salaries', 0); INSERT INTO budget_limit (ay, bh_id, amount) VALUES (2, 2, 100000);" &
+        Seed("INSERT INTO budgethead (id, description, income) VALUES (2, 'Salaries', 0), (3, 'Repairs', 0); INSERT INTO budget_limit (ay, bh_id, amount) VALUES (2, 2, 100000);" &
              "INSERT INTO in_exp (acadyears_id, budgethead_id, description, amount) VALUES (2, 2, 'March', 70000), (1, 2, 'Last year', 5000)")
         Dim f As New Annual_Budget
         f.Show()

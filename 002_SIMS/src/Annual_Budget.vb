@@ -21,7 +21,7 @@ Public Class Annual_Budget
             Dim b As Decimal = xVal(.Cells(2).Value), x As Decimal = xVal(.Cells(3).Value)
             .Cells(2).Value = Money(b)
             .Cells(4).Value = Money(b - x)
-            .Cells(5).Value = IIf(b > 0, Format(x / b * 100, "0.0") & " %", "")
+            .Cells(5).Value = If(b > 0, Format(x / b * 100, "0.0") & " %", "")
         End With
     End Sub
 
@@ -32,7 +32,7 @@ Public Class Annual_Budget
             b += xVal(r.Cells(2).Value)
             x += xVal(r.Cells(3).Value)
         Next
-        label2.Tag = New String() {Money(b), Money(x), Money(b - x), IIf(b > 0, Format(x / b * 100, "0.0") & " %", "")}
+        label2.Tag = New String() {Money(b), Money(x), Money(b - x), If(b > 0, Format(x / b * 100, "0.0") & " %", "")}
         label2.Text = "Budgeted: " & label2.Tag(0) & "    Executed: " & label2.Tag(1) & "    Remaining: " & label2.Tag(2) & "    " & label2.Tag(3)
     End Sub
 
