@@ -41,10 +41,12 @@ Public Class AdminTests
         Dim busy As New HashSet(Of Form)
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If f.Modal AndAlso f.Visible AndAlso busy.Add(f) Then
-                                       act(f)
-                                       busy.Remove(f)
-                                   End If
+                                   ' Posted, so that a dialog act opens in turn is seen by the next tick.
+                                   Dim g As Form = f
+                                   If g.Modal AndAlso g.Visible AndAlso busy.Add(g) Then g.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                                            act(g)
+                                                                                                                            busy.Remove(g)
+                                                                                                                        End Sub))
                                Next
                            End Sub
         t.Start()
@@ -159,17 +161,16 @@ Public Class AdminTests
         Next
         UseDb("admin_restore_simsdb", tables.ToString & "INSERT INTO students VALUES ('S1','Ann')")
         Dim dir As String = Path.Combine(Path.GetTempPath(), "admin_bkl")
-        Dim dbDir As String = Path.Combine(dir, DBmodule.db)
-        Directory.CreateDirectory(Path.Combine(dbDir, "Hourly"))
-        Dim cs As String = TestDb.ConnStr(DBmodule.db)
-        ' As 001_Autobackup4x writes them: the daily full backup, then the hourly one.
-        Dim full As New MySql.Data.MySqlClient.MySqlBackup(cs)
-        full.BackupRowsData = True : full.BackupTableStructure = True
-        full.Export(Path.Combine(dbDir, "SIMS Auto backup.bkp"))
+        Directory.CreateDirectory(dir)
+        ' 001_Autobackup4x makes the daily full backup, then the hourly one (its module is Friend).
+        Dim ab As Type = Reflection.Assembly.Load("Autobackup4x").GetType("Autobackup_4.x.XModule")
+        For Each f As String() In {New String() {"server", TestDb.Server}, New String() {"uid", TestDb.User}, New String() {"pwd", TestDb.Password}, New String() {"Dir", dir}}
+            ab.GetField(f(0)).SetValue(Nothing, f(1))
+        Next
+        ab.GetMethod("CreateBackup").Invoke(Nothing, {DBmodule.db})
         TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
-        Dim hourly As New MelreTra_MySQL_Backup(cs)
-        hourly.ExportStart()
-        File.WriteAllText(Path.Combine(dbDir, "Hourly", "SIMS Partial Backup.bkp"), hourly.sb.ToString)
+        ab.GetMethod("CreateHourly").Invoke(Nothing, {DBmodule.db})
+        Assert.Equal("", ab.GetField("ErrorMsg").GetValue(Nothing))
         TestDb.Exec("DROP DATABASE admin_restore_simsdb")
         File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><bkl>" & dir & "</bkl></Settings></config>")
         Dim w As New mysql_repair
@@ -211,7 +212,7 @@ Public Class AdminTests
             Using a As New Npgsql.NpgsqlDataAdapter("SELECT * FROM classes ORDER BY id", c) : a.Fill(t) : End Using
             Assert.Equal(2, t.Rows.Count)
             Assert.Equal("O'Level", t.Rows(1)("cname"))
-            Assert.Equal(1500.5D, t.Rows(0)("fee"))
+            Assert.Equal(1500.5D, CDec(t.Rows(0)("fee")))
             Assert.Equal(True, t.Rows(0)("active"))
             Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
             Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
