@@ -15,7 +15,7 @@ Public Class AdminTests
         DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
         SaveSettings.SettingsFile = Path.Combine(Path.GetTempPath(), "admin_tests.simsettings")
         File.Delete(SaveSettings.SettingsFile)
-        LoggedIn = False : RoleID = 1 : Pics_in_schoolDB = False
+        LoggedIn = False : RoleID = 1 : Pics_in_schoolDB = False : CurrentAcadYear = 1
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -276,9 +276,11 @@ Public Class AdminTests
         Directory.Delete(dir, True)
     End Sub
 
-    ''' <summary>Answers the folder dialog with dir.</summary>
+    ''' <summary>Answers Mono's folder dialog with dir.</summary>
     Private Shared Sub SetFolder(d As Form, dir As String)
-        Throw New NotImplementedException(d.GetType.FullName)
+        Dim fb = CType(d.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), FolderBrowserDialog)
+        fb.SelectedPath = dir
+        d.DialogResult = DialogResult.OK
     End Sub
 
     <Fact>
