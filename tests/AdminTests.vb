@@ -217,6 +217,7 @@ Public Class AdminTests
             Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
             Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
         End Using
+        Npgsql.NpgsqlConnection.ClearAllPools()
         Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
             c.Open()
             Using cmd As New Npgsql.NpgsqlCommand("DROP DATABASE admin_mig", c) : cmd.ExecuteNonQuery() : End Using
