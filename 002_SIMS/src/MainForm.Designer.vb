@@ -104,12 +104,29 @@ Partial Class MainForm
         ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
         Me.mnuAcademic.Text = "Academic"
+        ' academic: the forms nothing else opens
+        Me.mnuAcademic.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Academic Years", Nothing, AddressOf Me.MnuAcadAcademicYearClick), New System.Windows.Forms.ToolStripMenuItem("Terms", Nothing, AddressOf Me.MnuAcadTermsClick), New System.Windows.Forms.ToolStripMenuItem("Sections, Classes, Series and Streams", Nothing, AddressOf Me.MnuAcadClassesSettingsClick), New System.Windows.Forms.ToolStripMenuItem("New Subject", Nothing, AddressOf Me.MnuAcadSubjectsAddClick), New System.Windows.Forms.ToolStripMenuItem("Subject Types", Nothing, AddressOf Me.MnuAcadsubjecttypesClick), New System.Windows.Forms.ToolStripMenuItem("Concurrent Subjects", Nothing, AddressOf Me.MnuAcadConcurrentClick), New System.Windows.Forms.ToolStripMenuItem("Staff", Nothing, AddressOf Me.MnuAcadStaffClick), New System.Windows.Forms.ToolStripMenuItem("Teachers' Subjects", Nothing, AddressOf Me.MnuAcadTeacherLoadClick), New System.Windows.Forms.ToolStripMenuItem("Import Staff", Nothing, AddressOf Me.MnuAcadStaffImportClick), New System.Windows.Forms.ToolStripMenuItem("Staff Days Off", Nothing, AddressOf Me.MnuAcadStaffoffdaysClick), New System.Windows.Forms.ToolStripMenuItem("Timetable", Nothing, AddressOf Me.MnuAcadTTFormClick), New System.Windows.Forms.ToolStripMenuItem("Class Timetable", Nothing, AddressOf Me.MnuAcadClassTimetableClick), New System.Windows.Forms.ToolStripMenuItem("Transcript Reference", Nothing, AddressOf Me.MnuAcadTReferenceClick), New System.Windows.Forms.ToolStripMenuItem("Check Registrations", Nothing, AddressOf Me.MnuAcadCheckregistrationinconsistenciesClick)})
+        ' end academic
         Me.mnuMarks.Name = "mnuMarks"
         Me.mnuMarks.Text = "Marks && Results"
+        ' marks: the forms of the marks area that nothing else opens
+        Me.mnuMarksGrading = New System.Windows.Forms.ToolStripMenuItem("Grading System", Nothing, AddressOf Me.MnuMarksGradingClick)
+        Me.mnuMarksWorkbooks = New System.Windows.Forms.ToolStripMenuItem("Import/Export Marks Workbooks", Nothing, AddressOf Me.MnuMarksWorkbooksClick)
+        Me.mnuMarksSMS = New System.Windows.Forms.ToolStripMenuItem("SMS Messaging", Nothing, AddressOf Me.MnuMarksSMSClick)
+        Me.mnuMarksPhone = New System.Windows.Forms.ToolStripMenuItem("Marks Entry by Phone", Nothing, AddressOf Me.MnuMarksPhoneClick)
+        Me.mnuMarks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMarksGrading, Me.mnuMarksWorkbooks, Me.mnuMarksSMS, Me.mnuMarksPhone})
+        ' end marks
         Me.mnuReports.Name = "mnuReports"
         Me.mnuReports.Text = "Reports"
+        ' reports area: report card settings, ID cards and transcripts (nothing else opens them)
+        Me.mnuReports.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {
+            New System.Windows.Forms.ToolStripMenuItem("Report card settings", Nothing, AddressOf Me.MnuReportSettingsClick),
+            New System.Windows.Forms.ToolStripMenuItem("Student ID cards", Nothing, AddressOf Me.MnuIDCardsClick),
+            New System.Windows.Forms.ToolStripMenuItem("Transcript...", Nothing, AddressOf Me.MnuTranscriptClick)})
         Me.mnuStudents.Name = "mnuStudents"
         Me.mnuStudents.Text = "Students && Finance"
+        ' students: the forms nothing else opens
+        Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick)})
         Me.mnuOnline.Name = "mnuOnline"
         Me.mnuOnline.Text = "Online"
         Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAbout})
@@ -276,6 +293,8 @@ Partial Class MainForm
     Friend mnuSecurity, mnuDbUsers, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
+    ' marks
+    Friend mnuMarksGrading, mnuMarksWorkbooks, mnuMarksSMS, mnuMarksPhone As System.Windows.Forms.ToolStripMenuItem
     Friend mnuReports As System.Windows.Forms.ToolStripMenuItem
     Friend mnuStudents As System.Windows.Forms.ToolStripMenuItem
     Friend mnuOnline As System.Windows.Forms.ToolStripMenuItem

@@ -425,6 +425,49 @@ Public Class MainForm
         End If
     End Sub
 
+#Region "students: mnuStudents items"
+    ''' <summary>Finance is closed to users other than the super administrator when ShieldFinance is set, as at registration.</summary>
+    Private Function FinanceAllowed() As Boolean
+        Return LoggedIn AndAlso (RoleID = 1 OrElse Not ShieldFinance(""))
+    End Function
+
+    Sub MnuNewStudentClick(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        ' Without a class the student form offers the class after saving (Direct_Register).
+        Dim f As New Student
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceiptsClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New payment_search
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBanksClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New Banks
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuFeeRepairClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New FeeInconsistencyRemoval
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuShieldFinanceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim f As New Shield_Finance
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
     Public Function LoadClassesHastable() As Hashtable
         Return ClassHashtable()
@@ -440,4 +483,125 @@ Public Class MainForm
         _marksControl.ImportWorkBook()
     End Sub
 
+#Region "academic: mnuAcademic items"
+    Private Sub ShowAcademic(f As Form)
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Sub MnuAcadAcademicYearClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Academic_Year)
+    End Sub
+    Sub MnuAcadTermsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Terms)
+    End Sub
+    Sub MnuAcadClassesSettingsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Classes_Settings)
+    End Sub
+    Sub MnuAcadSubjectsAddClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Subjects_Add)
+    End Sub
+    Sub MnuAcadsubjecttypesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New subject_types)
+    End Sub
+    Sub MnuAcadStaffImportClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_Import)
+    End Sub
+    Sub MnuAcadStaffoffdaysClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_off_days)
+    End Sub
+    Sub MnuAcadTTFormClick(sender As Object, e As EventArgs)
+        ShowAcademic(New TTForm)
+    End Sub
+    Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Class_Timetable)
+    End Sub
+    Sub MnuAcadTReferenceClick(sender As Object, e As EventArgs)
+        ShowAcademic(New T_Reference)
+    End Sub
+    Sub MnuAcadCheckregistrationinconsistenciesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Check_registration_inconsistencies)
+    End Sub
+    Sub MnuAcadConcurrentClick(sender As Object, e As EventArgs)
+        Dim g As New AddConcurrentGroup
+        g.ShowDialog(Me)
+        If g.OK Then
+            ' The new group is the highest gid; its classes are ticked in concurrent_subjects.
+            Dim f As New concurrent_subjects
+            f.gid = CInt(Val(DMax("concurrent_subjects", "gid", "", False).ToString))
+            ShowAcademic(f)
+        End If
+        g.Dispose()
+    End Sub
+    Sub MnuAcadStaffClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Select_Teacher)
+    End Sub
+    Sub MnuAcadTeacherLoadClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New AddTeacherSubject
+            f.teacher = t.SID
+            f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+#End Region
+
+#Region " marks: menu items "
+    Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
+        Dim f As New Grade
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksWorkbooksClick(sender As Object, e As EventArgs)
+        Dim f As New Import_Export_Workbook
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksSMSClick(sender As Object, e As EventArgs)
+        Dim f As New SMS_Main
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksPhoneClick(sender As Object, e As EventArgs)
+        Dim f As New Marks_Messaging
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
+#Region "reports area"
+    Sub MnuReportSettingsClick(sender As Object, e As EventArgs)
+        Using f As New ReportSettings
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Sub MnuIDCardsClick(sender As Object, e As EventArgs)
+        Using f As New Student_ID_Cards
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Transcript of one student: the years and classes of the student, one page per cycle.
+    ''' </summary>
+    Sub MnuTranscriptClick(sender As Object, e As EventArgs)
+        Dim sid As String = InputBox("Registration number of the student", "Transcript")
+        If sid = "" Then Return
+        Dim pages As New Dictionary(Of String, Hashtable)
+        For Each r As DataRow In ParamTable("SELECT acadyears_id, class_series_classes_id, cycle FROM registration INNER JOIN classes ON (class_series_classes_id=classes.id) WHERE students_snum=@p0 ORDER BY acadyears_id", sid).Rows
+            Dim cyc As String = r("cycle").ToString()
+            If Not pages.ContainsKey(cyc) Then pages(cyc) = New Hashtable
+            pages(cyc)(CInt(r("acadyears_id"))) = r("class_series_classes_id")
+        Next
+        Using t As New Transcript
+            t.PrintTranscript(sid, pages.Values.ToList())
+        End Using
+    End Sub
+#End Region
 End Class
