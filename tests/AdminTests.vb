@@ -161,16 +161,15 @@ Public Class AdminTests
         Next
         UseDb("admin_restore_simsdb", tables.ToString & "INSERT INTO students VALUES ('S1','Ann')")
         Dim dir As String = Path.Combine(Path.GetTempPath(), "admin_bkl")
-        Directory.CreateDirectory(dir)
-        ' 001_Autobackup4x makes the daily full backup, then the hourly one (its module is Friend).
-        Dim ab As Type = Reflection.Assembly.Load("Autobackup4x").GetType("Autobackup_4.x.XModule")
-        For Each f As String() In {New String() {"server", TestDb.Server}, New String() {"uid", TestDb.User}, New String() {"pwd", TestDb.Password}, New String() {"Dir", dir}}
-            ab.GetField(f(0)).SetValue(Nothing, f(1))
-        Next
-        ab.GetMethod("CreateBackup").Invoke(Nothing, {DBmodule.db})
+        Dim dbDir As String = Path.Combine(dir, DBmodule.db)
+        Directory.CreateDirectory(Path.Combine(dbDir, "Hourly"))
+        ' Made by 001_Autobackup4x's own code: the daily full backup, then the hourly one.
+        Autobackup_4.x.XModule.server = TestDb.Server : Autobackup_4.x.XModule.uid = TestDb.User : Autobackup_4.x.XModule.pwd = TestDb.Password
+        Autobackup_4.x.XModule.Dir = dir
+        Autobackup_4.x.XModule.CreateBackup(DBmodule.db)
         TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
-        ab.GetMethod("CreateHourly").Invoke(Nothing, {DBmodule.db})
-        Assert.Equal("", ab.GetField("ErrorMsg").GetValue(Nothing))
+        Autobackup_4.x.XModule.CreateHourly(DBmodule.db)
+        Assert.Equal("", Autobackup_4.x.XModule.ErrorMsg)
         TestDb.Exec("DROP DATABASE admin_restore_simsdb")
         File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><bkl>" & dir & "</bkl></Settings></config>")
         Dim w As New mysql_repair
