@@ -60,9 +60,17 @@ Public Class AdminTests
     ''' <summary>Notes and closes a message box (a No to a question).</summary>
     Private Sub CloseBoxes(f As Form)
         Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+        SyncLock boxes
+            boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+        End SyncLock
         f.Close()
     End Sub
+
+    Private Function HasBox(text As String) As Boolean
+        SyncLock boxes
+            Return boxes.Any(Function(b) b.Contains(text))
+        End SyncLock
+    End Function
 
     Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
         Return CType(parent.Controls.Find(name, True)(0), T)
@@ -252,7 +260,8 @@ Public Class AdminTests
                                      b.Show()
                                      b.Button1Click(Nothing, Nothing)
                                      Dim t0 As Date = Now
-                                     While Not boxes.Any(Function(x) x.Contains("backedup")) AndAlso Now < t0.AddSeconds(20)
+                                     ' The export reports from its own thread.
+                                     While Not HasBox("backedup") AndAlso Now < t0.AddSeconds(20)
                                          Application.DoEvents()
                                      End While
                                  End Sub)
