@@ -313,6 +313,8 @@ Public Class mysql_repair
 						remains -= 1
 					Else
 						'fail
+						' Stopped first, or the ticks behind the message box show it again.
+						timer1.Enabled = False
 						MsgBox("Repair produre failed to complete. Contact SIMS technical services")
 						gotoStage(3)
 					End If
@@ -332,7 +334,7 @@ Public Class mysql_repair
 							MsgBox("MySQL database startup timed out. Factory reset may not have been successful." & vbNewLine & "Contact SIMS technical services")
 							Me.Close()
 						End If
-						If MySQLConnected() Then
+						If MySQLConnected(True) Then
 							'start a thread to restore the database
 							timer1.Enabled = False
 							gotoStage(4)
@@ -461,10 +463,11 @@ Public Class mysql_repair
 		End Using
 	End Sub
 	
-	Public Function MySQLConnected() As Boolean
+	Public Function MySQLConnected(Optional noDatabase As Boolean = False) As Boolean
 		Dim retval As Boolean = False
-		' Any exception while opening counts as not connected.
-		Using mainCon As New TalneVel
+		' Any exception while opening counts as not connected. After a factory reset the school's
+		' database is not there yet, so that stage asks for the server alone.
+		Using mainCon As New TalneVel(If(noDatabase, "server=" & server & ";uid=" & uid & ";pwd=" & pwd & ";", ""))
 			Try
 				mainCon.OpenConnection()
 				If mainCon.Connection.State = ConnectionState.Open Then
