@@ -58,6 +58,10 @@ Namespace Global.System.Data.SQLite
             _cn.ChangeDatabase(databaseName)
         End Sub
 
+        Public Overrides Function GetSchema(ByVal collectionName As String) As DataTable
+            Return _cn.GetSchema(collectionName)
+        End Function
+
         Public Overrides Sub Open()
             _cn.Open()
         End Sub
