@@ -436,9 +436,30 @@ Partial Public Class DataMigration
                                 Dbs.Tables(i).columns.Add(col)
                             Next
 
-                        Case 5
-                            gdb.SQL = ""
+                        Case 5 'postgresql
+                            ' The columns in their order, with the key columns of the table's primary key.
+                            gdb.SQL = "SELECT c.column_name, c.udt_name, c.character_maximum_length, c.numeric_precision, c.numeric_scale, c.is_nullable, c.column_default, " &
+                                "EXISTS (SELECT 1 FROM information_schema.table_constraints t JOIN information_schema.key_column_usage k ON k.constraint_name = t.constraint_name AND k.table_name = t.table_name " &
+                                "WHERE t.constraint_type = 'PRIMARY KEY' AND t.table_name = c.table_name AND k.column_name = c.column_name) AS pk " &
+                                "FROM information_schema.columns c WHERE c.table_schema = 'public' AND c.table_name = @t ORDER BY c.ordinal_position"
+                            gdb.InitializeCommand()
+                            gdb.AddParameter("@t", DbType.String, 255, Dbs.Tables(i).TableName)
                             gdb.FillDataTable(dt, False)
+                            For ir As Integer = 0 To dt.Rows.Count - 1
+                                Dim col As New DatabaseSchemaClass.Column(dt.Rows(ir).Item("column_name").ToString())
+                                col.Type = dt.Rows(ir).Item("udt_name").ToString
+                                If col.Type = "varchar" Or col.Type = "bpchar" Then col.size = dt.Rows(ir).Item("character_maximum_length").ToString
+                                If col.Type = "numeric" Then col.size = dt.Rows(ir).Item("numeric_precision").ToString & "," & dt.Rows(ir).Item("numeric_scale").ToString
+                                If col.size = "," Then col.size = ""
+                                col.Nullable = (dt.Rows(ir).Item("is_nullable").ToString = "YES")
+                                col.PrimaryKey = CBool(dt.Rows(ir).Item("pk"))
+                                ' A serial column's default is its sequence; other defaults lose their "::type" cast.
+                                Dim def As String = dt.Rows(ir).Item("column_default").ToString
+                                col.AutoNumber = def.StartsWith("nextval(")
+                                If Not col.AutoNumber And def.Contains("::") Then def = def.Substring(0, def.LastIndexOf("::"))
+                                If Not col.AutoNumber Then col.DefaultValue = def
+                                Dbs.Tables(i).columns.Add(col)
+                            Next
                         Case 1, 2
                             gdb.SQL = ""
                             gdb.FillDataTable(dt, False)

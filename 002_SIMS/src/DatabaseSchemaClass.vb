@@ -88,6 +88,9 @@ Public Class DatabaseSchemaClass
                 Case "BLOB", "TINYBLOB", "MEDIUMBLOB", "LONGBLOB", "BINARY", "VARBINARY" : t = "BYTEA" : s = ""
             End Select
         End If
+        ' From PostgreSQL: bpchar is CHAR, bytea a blob elsewhere.
+        If t = "BPCHAR" Then t = "CHAR"
+        If t = "BYTEA" And type <> 5 Then t = "LONGBLOB"
         If s.Length > 0 Then t &= "(" & s & ")"
         Return t
     End Function
