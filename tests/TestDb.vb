@@ -27,4 +27,37 @@ Public Module TestDb
             End Using
         End Using
     End Function
+
+    ''' <summary>A school database made from the shipped base schema, with the program's globals pointed at it.</summary>
+    Public Sub SchoolDb(ByVal name As String)
+        Exec("DROP DATABASE IF EXISTS `" & name & "`; CREATE DATABASE `" & name & "` CHARACTER SET utf8 COLLATE utf8_bin")
+        Dim text As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "db upgrade", "schema.sql"))
+        For Each q As String In System.Text.RegularExpressions.Regex.Split(text, ";\s*\r?\n")
+            q = System.Text.RegularExpressions.Regex.Replace(q, "(?m)^--.*$", "").Trim
+            If q <> "" Then Exec(q, name)
+        Next
+        SIMS.DBmodule.server = Server : SIMS.DBmodule.uid = User : SIMS.DBmodule.pwd = Password : SIMS.DBmodule.db = name
+    End Sub
+
+    ''' <summary>Runs body while every modal window the program opens on this thread is noted (its text) and closed.</summary>
+    Public Function WithDialogs(ByVal body As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If f.Modal AndAlso f.Visible Then
+                                       Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       seen.Add(If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            body()
+        Finally
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
 End Module

@@ -15,7 +15,7 @@ Public Class MainForm
     Private _parentsControl As student_parents
     Private _progress As ProcessProgress
     Private current As Control
-    Private dbs As DataTable
+    Friend dbs As DataTable
 
     Public Sub New()
         InitializeComponent()
@@ -120,9 +120,9 @@ Public Class MainForm
     End Sub
 
     Sub BtnInstallClick(sender As Object, e As EventArgs)
-        Dim f As New Install_form
-        f.ShowDialog(Me)
-        f.Dispose()
+        Dim name As String = InputX(Me, "Name of the new school database (it must contain ""simsdb"")").Trim
+        If name = "" Then Exit Sub
+        If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
     End Sub
 
