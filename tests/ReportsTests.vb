@@ -1,0 +1,249 @@
+Imports System.Drawing.Printing
+Imports System.Reflection
+Imports SIMS
+
+''' <summary>
+''' 002_SIMS report cards and printouts. The page handlers are drawn onto a bitmap's Graphics as
+''' ImgPrintDocument does, for one class of three students in database reports_simsdb_test
+''' (made from the base schema, dropped after each test).
+''' </summary>
+Public Class ReportsTests
+    Implements IDisposable
+    Const DbName As String = "reports_simsdb_test"
+
+    Private ReadOnly boxes As New List(Of String)
+    Private ReadOnly closer As New Windows.Forms.Timer With {.Interval = 200}
+
+    Public Sub New()
+        ' Message boxes and dialogs the printouts open are noted and closed (Cancel).
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.Modal AndAlso f.Visible Then
+                                            Dim t = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                            boxes.Add(If(t Is Nothing, f.Text, CStr(t.GetValue(f))))
+                                            Console.WriteLine("dialog: " & boxes.Last)
+                                            f.DialogResult = DialogResult.Cancel
+                                            f.Close()
+                                        End If
+                                    Next
+                                End Sub
+        closer.Start()
+        MainForm.SetGlobals()
+        ReportsStart.SetPrintGlobals()
+        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
+        DBmodule.Version = "9.9.9"
+        TestDb.Exec("DROP DATABASE IF EXISTS " & DbName & "; CREATE DATABASE " & DbName & " CHARACTER SET utf8 COLLATE utf8_bin")
+        DBmodule.db = DbName
+        Dim sql As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "db upgrade", "schema.sql"))
+        For Each s As String In System.Text.RegularExpressions.Regex.Split(sql, ";\s*\r?\n")
+            Dim q As String = System.Text.RegularExpressions.Regex.Replace(s, "(?m)^--.*$", "").Trim
+            If q <> "" Then TestDb.Exec(q, DbName)
+        Next
+        CheckSecurityTemplates() : CheckIDcardTable() : UPdataDB(1)
+        TestDb.Exec("INSERT INTO sections (id, identifier) VALUES (1, 'GEN');" &
+            "INSERT INTO classes (id, classname, level, cycle, sections_id) VALUES (1, 'Form 1', 1, 1, 1);" &
+            "INSERT INTO series (id, series_name, fullname, sections_id) VALUES (1, 'G', 'General', 1); INSERT INTO streams (id, name) VALUES (1, 'A');" &
+            "INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 1);" &
+            "INSERT INTO subjects (id, subject_title, sections_id) VALUES (1, 'Mathematics', 1), (2, 'English', 1), (3, 'Sports', 1);" &
+            "INSERT INTO subject_offers (subjects_id, classes_id, ay_id, series_id, subject_type_id, coef) VALUES (1, 1, 1, 1, 1, 4), (2, 1, 1, 1, 1, 2), (3, 1, 1, 1, 2, 1);" &
+            "INSERT INTO grading (cycle, lm, grade, remark_en, remark_fr) VALUES (1, 15, 'A', 'Very good', 'TB'), (1, 10, 'B', 'Average', 'Passable'), (1, 0, 'C', 'Weak', 'Faible');" &
+            "INSERT INTO students (snum, UID, sname, gender_id, dob) VALUES ('S1', 'U1', 'ANNA', 2, '2010-01-02'), ('S2', 'U2', 'BOB', 1, '2010-03-04'), ('S3', 'U3', 'CARL', 1, '2010-05-06');" &
+            "INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES ('S1', 1, 1, 1, 1), ('S2', 1, 1, 1, 1), ('S3', 1, 1, 1, 1);" &
+            "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, coef, seq1, seq2) VALUES" &
+            " ('1', 'S1', 1, 1, 4, 16, 18), (1, 'S1', 2, 1, 2, 10, 12), (1, 'S1', 3, 1, 1, 14, 14)," &
+            " (1, 'S2', 1, 1, 4, 8, 10), (1, 'S2', 2, 1, 2, 12, 12), (1, 'S2', 3, 1, 1, NULL, NULL), (1, 'S3', 1, 1, 4, 17, 17), (1, 'S3', 2, 1, 2, 9, 11), (1, 'S3', 3, 1, 1, 10, 12);", DbName)
+        ReadProfile()
+        CurrentAcadYear = 1 : CurrentTerm = 1 : CurrentSeq = 1 : sch = 1 : lng = "en" : exm = False : _pm = 10
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        closer.Dispose()
+        TestDb.Exec("DROP DATABASE IF EXISTS " & DbName)
+    End Sub
+
+    ''' <summary>Runs a PrintPage handler page after page on an A4 bitmap, as ImgPrintDocument does.</summary>
+    Private Function Pages(handler As PrintPageEventHandler, Optional landscape As Boolean = False) As List(Of Bitmap)
+        Dim list As New List(Of Bitmap)
+        Dim size As New Size(If(landscape, 1169, 827), If(landscape, 827, 1169))
+        Do
+            Dim bmp As New Bitmap(size.Width, size.Height)
+            Dim e As New PrintPageEventArgs(Graphics.FromImage(bmp), New Rectangle(40, 40, size.Width - 80, size.Height - 80), New Rectangle(Point.Empty, size), New PageSettings)
+            handler(Nothing, e)
+            list.Add(bmp)
+            If Not e.HasMorePages OrElse list.Count > 20 Then Exit Do
+        Loop
+        Return list
+    End Function
+
+    Private Shared Function Field(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Function Students(cols As Integer) As DataTable
+        Dim dt As New DataTable
+        For i As Integer = 0 To cols - 1
+            dt.Columns.Add(CStr(i))
+        Next
+        dt.Rows.Add({True, "S1", "ANNA", "02 Jan 2010", False, "15.90", "1st", "3", "12.50", "0", "", "", "U1", "", ""}.Take(cols).ToArray())
+        dt.Rows.Add({True, "S2", "BOB", "04 Mar 2010", False, "10.33", "3rd", "3", "12.50", "0", "", "", "U2", "", ""}.Take(cols).ToArray())
+        dt.Rows.Add({True, "S3", "CARL", "06 May 2010", False, "14.00", "2nd", "3", "12.50", "0", "", "", "U3", "", ""}.Take(cols).ToArray())
+        Return dt
+    End Function
+
+    <Fact>
+    Public Sub TerminalCardOnePagePerStudentWithWeightedAverage()
+        Using rc As New ReportCards
+            rc.StudTable = Students(15)
+            rc.Initialize()
+            Dim pg = Pages(AddressOf rc.ReportCard)
+            Assert.Equal(3, pg.Count)
+            ' Last card (CARL): term 1 averages 17, 10, 11 with coefficients 4, 2, 1.
+            Assert.Equal(7.0, CDbl(Field(rc, "cf")))
+            Assert.Equal(17 * 4 + 10 * 2 + 11 * 1, CDbl(Field(rc, "sm")), 2)
+            ' Ties share the lower place: English averages 11, 12, 10 rank 11 second.
+            Assert.Equal(Position(2), rc.SubjRank2("11", 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SequenceCardsTwoPerPage()
+        Using sc As New Printting.SequenceReportCards
+            sc.StudTable = Students(9)
+            sc.two_cols = True
+            sc.GetType().GetMethod("Read4Ranks", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sc, Nothing)
+            Assert.Equal(2, Pages(AddressOf sc.ReportCard).Count)
+            ' CARL, sequence 1: 17, 9, 10 with coefficients 4, 2, 1.
+            Assert.Equal(17 * 4 + 9 * 2 + 10, CDbl(Field(sc, "sm")), 2)
+            Assert.Equal(Position(3), sc.SubjRank2("9", 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomDesignSurvivesSaveAndTotalsEvaluate()
+        Dim rc As New RCStructure
+        Dim t As New BoundTextShape With {.AllowUiUpdate = False, .datfield = "studentname"}
+        rc.Drawings.Add(t)
+        rc.ReportBody.Colums.Add(New ReportDetail.RCColumn With {.AllowUiUpdate = False, .DataField1 = "Title", .Total1Field = "sum(coeff*term1Avg)/sum(coeff)"})
+        Dim back As New RCStructure
+        back.ReportFromString(rc.ReportToString(), False)
+        Assert.Equal(5, back.Drawings(0).ShapeType)
+        Assert.Equal("Bound Textbox", back.Drawings(0).Nm)
+        Dim subjects As New DataTable
+        subjects.Columns.Add("coeff", GetType(Decimal)) : subjects.Columns.Add("term1Avg", GetType(Decimal))
+        subjects.Rows.Add(4, 17) : subjects.Rows.Add(2, 10) : subjects.Rows.Add(1, DBNull.Value)
+        Dim ev As New Eval.Evaluator With {.DT = subjects}
+        Assert.Equal(New Printing.Margins(40, 40, 40, 40), back.PaperMargins)
+        ' The row without an average still counts its coefficient in sum(coeff): 88 / 7.
+        Assert.Equal(12.57, Math.Round(CDbl(ev.Eval(back.ReportBody.Colums(0).Total1Field)), 2))
+    End Sub
+
+    <Fact>
+    Public Sub EvaluatorOperatorsAndFunctions()
+        Dim dt As New DataTable
+        dt.Columns.Add("first") : dt.Columns.Add("mark", GetType(Decimal))
+        dt.Rows.Add("Ann", 12.5D) : dt.Rows.Add("Bob", DBNull.Value)
+        Dim ev As New Eval.Evaluator With {.DT = dt}
+        Assert.Equal(14.0, ev.Eval("2 + 3 * 4"))
+        Assert.Equal(20.0, ev.Eval("(2 + 3) * 4"))
+        Assert.Equal(-8.0, ev.Eval("-2 ^ 3"))
+        Assert.Equal(True, ev.EvalRow("mark >= 10 and not first = 'Bob'", 0))
+        Assert.Equal("Ann 12.5", ev.EvalRow("first + ' ' + mark", 0))
+        Assert.Equal(DBNull.Value, ev.EvalRow("mark * 2", 1))
+        Assert.Equal("pass", ev.EvalRow("iif(mark >= 10, 'pass', 'fail')", 0))
+        Assert.Equal(True, ev.EvalRow("isnull(mark)", 1))
+        Assert.Equal(1, ev.Eval("count(mark)"))
+        Assert.Equal("12.50", ev.EvalRow("format(mark, '0.00')", 0))
+        Assert.Equal("CWA", ev.Eval("cba_remark(16.5, true, 'en')"))
+        GTable = New DataTable
+        GTable.Columns.Add("lm", GetType(Decimal)) : GTable.Columns.Add("grade") : GTable.Columns.Add("remark_en") : GTable.Columns.Add("points")
+        GTable.Rows.Add(15, "A", "Very good", 4) : GTable.Rows.Add(10, "B", "Average", 3)
+        Assert.Equal("B", ev.EvalRow("grade(mark)", 0))
+        Assert.Equal("3", ev.EvalRow("gradepoint(mark)", 0))
+        Assert.Equal("Average", ev.EvalRow("remark(mark, 'en')", 0))
+        Assert.Throws(Of Exception)(Function() ev.Eval("nosuchfield + 1"))
+        Assert.Equal("", ev.EvalString(""))
+    End Sub
+
+    <Fact>
+    Public Sub AmountInWords()
+        Assert.Equal("one hundred and twenty-five thousand", Num2Word.num2words(125000D))
+        Assert.Equal("two million and five", Num2Word.num2words(2000005D))
+        Assert.Equal("zero", Num2Word.num2words(0D))
+    End Sub
+
+    <Fact>
+    Public Sub PdfOfPagesThroughITextSharp()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "reports_test.pdf")
+        Using rc As New ReportCards
+            rc.StudTable = Students(15)
+            rc.Initialize()
+            Dim pd As New pdfPrintDocument
+            pd.PrinterSettings.PrintFileName = file
+            AddHandler pd.PrintPage, AddressOf rc.ReportCard
+            pd.print()
+        End Using
+        Dim pdf As String = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(file))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(pdf, "/Type\s*/Page[^s]").Count)
+    End Sub
+
+    <Fact>
+    Public Sub TemplateDesignsGetRowsToSaveInto()
+        TestDb.Exec("INSERT INTO reportcardtemplates (id, tname) VALUES (2, 'Second')", DbName)
+        Using f As New ReportCardDesigns With {.Template = 2}
+            f.GetType().GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        End Using
+        Assert.Equal(13L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM reportcarddesign WHERE id BETWEEN 13 AND 24 OR id = 1002", DbName)))
+        Assert.True(SaveReportCardDesign(16, New RCStructure().ReportToString()))
+        Assert.StartsWith("MelreTra", LoadReportCardDesign(16))
+    End Sub
+
+    <Fact>
+    Public Sub ClassListOfSeveralClasses()
+        TestDb.Exec("INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2); UPDATE registration SET class_series_streams_id = 2 WHERE students_snum = 'S3'", DbName)
+        Using cl As New ClassLists
+            cl.classes = New List(Of String) From {"1-1-1", "1-1-2"}
+            cl.colRat = New Hashtable From {{"serial", 2}, {"uniqueID", 5}, {"regnum", 4}, {"gender", 2}, {"status", 2}, {"dob", 5}}
+            cl.AcadYear = 1
+            For j As Integer = 0 To 5
+                MKS.Columns.Add(CStr(j))
+            Next
+            cl.GetType().GetField("PR", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cl, New RectangleF(0, 0, 827, 1169))
+            cl.calculateColums(False)
+            Assert.Equal(2, Pages(AddressOf cl.ClassList).Count)
+            Assert.Equal("CARL", MKS.Rows(0)(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GeneralStatisticsPerClass()
+        Using ps As New PrintStatistics With {.StatType = "Seq"}
+            ps.PrintStat()
+            Assert.Single(Pages(AddressOf ps.StatisticPage, True))
+            Dim r As DataRow = CType(Field(ps, "Classes"), DataTable).Rows(0)
+            Assert.Equal("3", r(8).ToString())
+            Assert.Equal("2", r(14).ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IdCardsOfADesignedTemplateExportToFiles()
+        TestDb.Exec("INSERT INTO ids (idid, h, w, nm, bw, bcolor, linecolor, side) VALUES (3, 200, 320, 'Card', 0, '-1', '-16777216', 1), (3, 200, 320, 'Back', 0, '-1', '-16777216', 2);" &
+            "INSERT INTO iditem (temp_id, side, pos, nm, txt, textalign, fnt, fcolor, bw, rec, bcolor, linecolor, borderrad, itemtype, imagedata, textdata, drawshape, rendermode) VALUES" &
+            " (3, 1, 0, 'DataLabel1', '', '1', 'Arial, 10pt', '-16777216', 0, '10, 10, 200, 20', '0', '-16777216', 0, 'DataLabel', 0, 1, 0, 0)", DbName)
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "reports_ids")
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Dim dt As New DataTable
+        dt.Columns.Add("snum") : dt.Columns.Add("name")
+        dt.Rows.Add("S1", "ANNA") : dt.Rows.Add("S2", "BOB")
+        Using f As New ExportIDs2Files With {.DT = dt, .fn = dir, .cls = "F1", .template = 3, .quality = 2}
+            f.ExportingIDs()
+        End Using
+        Using front As Image = Image.FromFile(Path.Combine(dir, "resource", "F1", "S1a.jpg"))
+            Assert.Equal(New Size(640, 400), front.Size)
+        End Using
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(dir, "IDs_F1.simsids"))
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+    End Sub
+End Class
