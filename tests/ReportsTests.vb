@@ -246,4 +246,12 @@ Public Class ReportsTests
         ds.ReadXml(Path.Combine(dir, "IDs_F1.simsids"))
         Assert.Equal(2, ds.Tables(0).Rows.Count)
     End Sub
+
+    <Fact>
+    Public Sub BookletCoverPerStudent()
+        Using bc As New ReportBookletCover With {.ClassesList = New List(Of String) From {"1-1-1"}}
+            bc.GetType().GetMethod("ReadClasses", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bc, Nothing)
+            Assert.Equal(3, Pages(AddressOf bc.Cover).Count)
+        End Using
+    End Sub
 End Class
