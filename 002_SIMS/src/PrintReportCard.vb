@@ -212,9 +212,17 @@ Public Class PrintReportCard
                     ' Output goes to Directory\Term n\DocName.pdf. The term folder is created on
                     ' first use.
                     Dim FolderPath = Directory
-                    FolderPath = Directory & "\Term " & CurrentTerm
+                    FolderPath = System.IO.Path.Combine(Directory, "Term " & CurrentTerm)
                     If Not System.IO.Directory.Exists(FolderPath) Then
                         System.IO.Directory.CreateDirectory(FolderPath)
+                    End If
+                    ' Without the Windows PDF printer the pages go to a PDF through pdfPrintDocument.
+                    If Not PrinterInstalled(New PrinterSettings, "Microsoft Print to PDF") Then
+                        Dim pdf As New pdfPrintDocument
+                        AddHandler pdf.PrintPage, AddressOf ReportCard
+                        pdf.PrinterSettings.PrintFileName = System.IO.Path.Combine(FolderPath, DocName & ".pdf")
+                        pdf.print()
+                        Return
                     End If
 
                     Dim stmp As New Drawing.Printing.PrintDocument

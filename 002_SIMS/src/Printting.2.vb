@@ -102,9 +102,17 @@ Partial Public Class Printting
                     Dim supdir As String = DBmodule.PrintDirectory
                     ' Batch output goes to a "Term N" folder under the print directory, created if
                     ' missing. The file is named after DocumentName plus ".pdf".
-                    Dim updir As String = DBmodule.PrintDirectory & "\Term " & DBmodule.CurrentTerm
+                    Dim updir As String = Path.Combine(DBmodule.PrintDirectory, "Term " & DBmodule.CurrentTerm)
                     If Not Directory.Exists(updir) Then Directory.CreateDirectory(updir)
                     Dim fname As String = printDocument1.DocumentName
+                    ' Without the Windows PDF printer the pages go to a PDF through pdfPrintDocument.
+                    If Not DBmodule.PrinterInstalled(printDocument1.PrinterSettings, "Microsoft Print to PDF") Then
+                        Dim pdf As New pdfPrintDocument
+                        AddHandler pdf.PrintPage, AddressOf ReportCard
+                        pdf.PrinterSettings.PrintFileName = Path.Combine(updir, fname & ".pdf")
+                        pdf.print()
+                        Exit Sub
+                    End If
                     'Microsoft Print to PDF
                     printDocument1.PrinterSettings.PrinterName = "Microsoft Print to PDF"
                     printDocument1.PrinterSettings.PrintToFile = True

@@ -9,6 +9,7 @@ Partial Public Class Printting
         Public Sub ReportCard(sender As Object, e As Printing.PrintPageEventArgs)
             Dim g As Graphics = e.Graphics
             Dim page As RectangleF = PR
+            If page.Width <= 0 OrElse page.Height <= 0 Then page = g.VisibleClipBounds
             If page.Width <= 0 OrElse page.Height <= 0 Then page = e.PageBounds
             Dim en As Boolean = (lng = "en")
             _seqName = If(exm, If(en, "EXAMINATION ", "COMPOSITION ") & CurrentTerm, If(en, "SEQUENCE ", "SEQUENCE ") & CurrentSeq)

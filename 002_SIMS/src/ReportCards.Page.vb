@@ -9,7 +9,8 @@ Partial Public Class ReportCards
     Public Sub ReportCard(sender As Object, e As Printing.PrintPageEventArgs)
         Dim g As Graphics = e.Graphics
         Dim page As RectangleF = PR
-        If page.Width <= 0 OrElse page.Height <= 0 Then page = e.PageBounds
+        If page.Width <= 0 OrElse page.Height <= 0 Then page = g.VisibleClipBounds
+            If page.Width <= 0 OrElse page.Height <= 0 Then page = e.PageBounds
         _width = page.Width
         _length = page.Height
         _m = 30

@@ -43,8 +43,16 @@ Partial Public Class ReportCards
                 ' PrintDirectory\Term N and returns.
                 If Batch Then
                     Dim dirpath As String = PrintDirectory
-                    dirpath = PrintDirectory & "\Term " & CurrentTerm
+                    dirpath = Path.Combine(PrintDirectory, "Term " & CurrentTerm)
                     If Not Directory.Exists(dirpath) Then Directory.CreateDirectory(dirpath)
+                    ' Without the Windows PDF printer the pages go to a PDF through pdfPrintDocument.
+                    If Not PrinterInstalled(printDocument1.PrinterSettings, "Microsoft Print to PDF") Then
+                        Dim pdf As New pdfPrintDocument
+                        AddHandler pdf.PrintPage, AddressOf ReportCard
+                        pdf.PrinterSettings.PrintFileName = Path.Combine(dirpath, docName.Replace("/", "_").Replace("-", "_") & ".pdf")
+                        pdf.print()
+                        Exit Sub
+                    End If
 
                     printDocument1.PrinterSettings.PrinterName = "Microsoft Print to PDF"
                     SetA4Paper(printDocument1)
