@@ -212,6 +212,46 @@ Public Class MainForm
         _exit = True
     End Sub
 
+#Region "admin: the administration menu"
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
+        mnuSecurity.Visible = SecurityVal(63)
+        mnuDbUsers.Visible = SecurityVal(65)
+        mnuBackupPictures.Visible = SecurityVal(64)
+        mnuRestorePictures.Visible = SecurityVal(64)
+        mnuReceivePhotos.Visible = SecurityVal(64)
+    End Sub
+
+    Sub MnuSecurityClick(sender As Object, e As EventArgs)
+        Dim f As New SecurityTemplate
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuDbUsersClick(sender As Object, e As EventArgs)
+        Dim f As New Database_Users
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Backup_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuRestorePicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Restore_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceivePhotosClick(sender As Object, e As EventArgs)
+        mnuReceivePhotos.Checked = Not mnuReceivePhotos.Checked
+        If mnuReceivePhotos.Checked Then StartReceivingPhotos() Else AbortReceivingPhotos()
+    End Sub
+#End Region
+
     Sub MnuLogoutClick(sender As Object, e As EventArgs)
         If Not LeaveMarks() Then Exit Sub
         focusLogin()
@@ -385,6 +425,49 @@ Public Class MainForm
         End If
     End Sub
 
+#Region "students: mnuStudents items"
+    ''' <summary>Finance is closed to users other than the super administrator when ShieldFinance is set, as at registration.</summary>
+    Private Function FinanceAllowed() As Boolean
+        Return LoggedIn AndAlso (RoleID = 1 OrElse Not ShieldFinance(""))
+    End Function
+
+    Sub MnuNewStudentClick(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        ' Without a class the student form offers the class after saving (Direct_Register).
+        Dim f As New Student
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceiptsClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New payment_search
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBanksClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New Banks
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuFeeRepairClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New FeeInconsistencyRemoval
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuShieldFinanceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim f As New Shield_Finance
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
     Public Function LoadClassesHastable() As Hashtable
         Return ClassHashtable()
@@ -399,6 +482,97 @@ Public Class MainForm
     Public Sub ImportMarksFromExcelWorkbookToolStripMenuItemClick(sender As Object, e As EventArgs)
         _marksControl.ImportWorkBook()
     End Sub
+
+#Region "academic: mnuAcademic items"
+    Private Sub ShowAcademic(f As Form)
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Sub MnuAcadAcademicYearClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Academic_Year)
+    End Sub
+    Sub MnuAcadTermsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Terms)
+    End Sub
+    Sub MnuAcadClassesSettingsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Classes_Settings)
+    End Sub
+    Sub MnuAcadSubjectsAddClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Subjects_Add)
+    End Sub
+    Sub MnuAcadsubjecttypesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New subject_types)
+    End Sub
+    Sub MnuAcadStaffImportClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_Import)
+    End Sub
+    Sub MnuAcadStaffoffdaysClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_off_days)
+    End Sub
+    Sub MnuAcadTTFormClick(sender As Object, e As EventArgs)
+        ShowAcademic(New TTForm)
+    End Sub
+    Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Class_Timetable)
+    End Sub
+    Sub MnuAcadTReferenceClick(sender As Object, e As EventArgs)
+        ShowAcademic(New T_Reference)
+    End Sub
+    Sub MnuAcadCheckregistrationinconsistenciesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Check_registration_inconsistencies)
+    End Sub
+    Sub MnuAcadConcurrentClick(sender As Object, e As EventArgs)
+        Dim g As New AddConcurrentGroup
+        g.ShowDialog(Me)
+        If g.OK Then
+            ' The new group is the highest gid; its classes are ticked in concurrent_subjects.
+            Dim f As New concurrent_subjects
+            f.gid = CInt(Val(DMax("concurrent_subjects", "gid", "", False).ToString))
+            ShowAcademic(f)
+        End If
+        g.Dispose()
+    End Sub
+    Sub MnuAcadStaffClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Select_Teacher)
+    End Sub
+    Sub MnuAcadTeacherLoadClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New AddTeacherSubject
+            f.teacher = t.SID
+            f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+#End Region
+
+#Region " marks: menu items "
+    Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
+        Dim f As New Grade
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksWorkbooksClick(sender As Object, e As EventArgs)
+        Dim f As New Import_Export_Workbook
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksSMSClick(sender As Object, e As EventArgs)
+        Dim f As New SMS_Main
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksPhoneClick(sender As Object, e As EventArgs)
+        Dim f As New Marks_Messaging
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
 
 #Region "reports area"
     Sub MnuReportSettingsClick(sender As Object, e As EventArgs)
