@@ -46,7 +46,8 @@ Public Class ShellTests
         TestDb.SchoolDb(Name)
         Try
             Dim mf As New MainForm
-            mf.Show()
+            Assert.Empty(TestDb.WithDialogs(Sub() mf.Show()))
+            Assert.Equal("New School", mf.dbLink.Text)
             Assert.True(mf.Login("admin", "admin"))
             ' The upgrade notice of TestGrade (no subjects offered yet) is the one window expected.
             Dim shown = TestDb.WithDialogs(Sub() mf.StartSession())

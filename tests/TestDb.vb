@@ -37,6 +37,10 @@ Public Module TestDb
             If q <> "" Then Exec(q, name)
         Next
         SIMS.DBmodule.server = Server : SIMS.DBmodule.uid = User : SIMS.DBmodule.pwd = Password : SIMS.DBmodule.db = name
+        ' The program's own settings store, in a file of the test's, pointing at the same database.
+        SIMS.SaveSettings.SettingsFile = Path.Combine(Path.GetTempPath(), name & ".simsettings")
+        File.WriteAllText(SIMS.SaveSettings.SettingsFile, "<config><Settings><server>" & Server & "</server><uid>" & User & "</uid><pwd>" &
+                          SIMS.LicCrypt.Encrypt(Password, "abcdefgh") & "</pwd><db>" & name & "</db><lang>en</lang></Settings></config>")
     End Sub
 
     ''' <summary>Runs body while every modal window the program opens on this thread is noted (its text) and closed.</summary>

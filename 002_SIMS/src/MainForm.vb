@@ -42,6 +42,7 @@ Public Class MainForm
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
+        ReportsStart.SetPrintGlobals()
     End Sub
 
     Sub MainFormLoad(sender As Object, e As EventArgs)
@@ -79,7 +80,7 @@ Public Class MainForm
             Dim p As DataTable = getdatatable("SELECT * FROM profile WHERE id = 1", name, False)
             Dim o As DataTable = getdatatable("SELECT val FROM settings WHERE id = 76", name, False)
             Dim school As String = name, ro As Boolean = False
-            If p.Rows.Count > 0 Then
+            If p.Rows.Count > 0 AndAlso p.Columns.Contains("sch_name") Then
                 Dim s As String() = p.Rows(0)("sch_name").ToString.Split("|"c)(0).Split("*"c)
                 If s(s.Length - 1) <> "" Then school = s(s.Length - 1)
                 If p.Columns.Contains("online_read_only") AndAlso Not IsDBNull(p.Rows(0)("online_read_only")) Then ro = CBool(p.Rows(0)("online_read_only"))
