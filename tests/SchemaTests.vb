@@ -1,5 +1,9 @@
 Imports SIMS
 
+' SIMS keeps its session in module globals (server, db, ...) and these tests close stray windows:
+' no test of this assembly may run beside another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class SchemaTests
     Const Name As String = "schema_simsdb_test"
 

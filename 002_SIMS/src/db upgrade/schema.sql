@@ -397,6 +397,22 @@ CREATE TABLE IF NOT EXISTS `periods` (
   PRIMARY KEY (`id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8 COLLATE=utf8_bin;
 
+-- Departments: created by Subjects_panel, but read before that by the syllabus coverage forms.
+CREATE TABLE IF NOT EXISTS `dept` (
+  `id` int(11) NOT NULL AUTO_INCREMENT,
+  `nm` varchar(255) COLLATE utf8_bin NOT NULL,
+  `section_id` int(11) NOT NULL,
+  `shared` tinyint(1) NOT NULL DEFAULT '0',
+  `hod` varchar(45) COLLATE utf8_bin DEFAULT NULL,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8 COLLATE=utf8_bin;
+
+CREATE TABLE IF NOT EXISTS `dept_subj` (
+  `dept_id` int(11) NOT NULL,
+  `subj_id` int(11) NOT NULL,
+  PRIMARY KEY (`dept_id`,`subj_id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8 COLLATE=utf8_bin;
+
 CREATE TABLE IF NOT EXISTS `security_question` (
   `id` int(11) NOT NULL,
   `question` varchar(255) NOT NULL,
