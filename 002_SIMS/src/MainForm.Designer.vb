@@ -267,6 +267,7 @@ Partial Class MainForm
         Me.Controls.Add(Me.toolStrip1)
         Me.Controls.Add(Me.menuStrip1)
         Me.MainMenuStrip = Me.menuStrip1
+        Me.AcceptButton = Me.btnLogin
         Me.Name = "MainForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "SIMS"

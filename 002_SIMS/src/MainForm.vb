@@ -53,7 +53,8 @@ Public Class MainForm
             If TypeOf r Is Boolean Then Exit For
             r = TestConnect()
         Next
-        If Not TypeOf r Is Boolean Then
+        ' An unknown database means the server answers: a blank server gets its first school from the login screen.
+        If Not TypeOf r Is Boolean AndAlso Not r.ToString.Contains("Unknown database") Then
             If MsgBox("The database server does not answer:" & vbCrLf & r.ToString & vbCrLf & vbCrLf & "Open the repair wizard?", MsgBoxStyle.YesNo, "SIMS") = MsgBoxResult.Yes Then
                 Dim f As New mysql_repair
                 f.ShowDialog(Me)
@@ -121,7 +122,7 @@ Public Class MainForm
     End Sub
 
     Sub BtnInstallClick(sender As Object, e As EventArgs)
-        Dim name As String = InputX(Me, "Name of the new school database (it must contain ""simsdb"")").Trim
+        Dim name As String = InputX(Me, "New school database name (with ""simsdb"")").Trim
         If name = "" Then Exit Sub
         If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
