@@ -52,7 +52,9 @@ Public Module AcademicData
                     rd.Command.Parameters.AddWithValue("@" & (i + 1), If(values(i), DBNull.Value))
                 Next
                 rd.OpenConnection()
-                dt.Load(rd.Command.ExecuteReader())
+                Using da As New MySqlDataAdapter(rd.Command)
+                    da.Fill(dt)
+                End Using
                 rd.CloseConnection()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error reading data")

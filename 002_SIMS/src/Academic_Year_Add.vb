@@ -1,5 +1,5 @@
 ''' <summary>
-''' Adds or edits one acadyears row. academic_year is kept as "YYYY-YYYY": the classes panel reads
+''' Adds or edits one acadyears row. academic_year is kept as "YYYY-YYYY" or "YYYY/YYYY": the classes panel reads
 ''' its first four and last four characters.
 ''' </summary>
 Public Partial Class Academic_Year_Add
@@ -22,17 +22,20 @@ Public Partial Class Academic_Year_Add
             End If
         Else
             ' A new year follows the latest one: 2024-2025 gives 2025-2026.
-            Dim y As Integer = Date.Today.Year
+            Dim y As Integer = Date.Today.Year, sep As String = "-"
             Dim last As String = Dlookup("MAX(academic_year)", "acadyears", "", False).ToString
-            If last Like "####-####" Then y = CInt(last.Substring(5, 4))
-            textBox1.Text = y & "-" & (y + 1)
+            If last Like "####?####" Then
+                y = CInt(last.Substring(5, 4))
+                sep = last.Substring(4, 1)
+            End If
+            textBox1.Text = y & sep & (y + 1)
             dateTimePicker1.Value = New Date(y, 9, 1)
         End If
     End Sub
 
     Sub Button1Click(sender As Object, e As EventArgs)
         Dim yr As String = textBox1.Text.Trim
-        If Not yr Like "####-####" Then
+        If Not yr Like "####[-/]####" Then
             MsgBox("Enter the academic year as YYYY-YYYY, e.g. 2024-2025", MsgBoxStyle.Critical)
             Exit Sub
         End If

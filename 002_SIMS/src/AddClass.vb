@@ -28,6 +28,12 @@ Public Partial Class AddClass
 		Else
 			Label3.Text = "Series"
 		End If
+		' The lists below read the SDS cache, which nothing fills before: refresh it here.
+		If SDS.Tables("staff") Is Nothing Then SDS.Tables.Add("staff")
+		LoadData("classes", "sections_id=" & sch, "level")
+		LoadData("series", "sections_id=" & sch, "series_name")
+		LoadData("streams", "", "name")
+		LoadData("staff", "del=false", "tname")
 		If Not Edit Then
 			Me.Text = "Add Class"
 			LoadCmb(ComboBox2, "classes","classname", "id", -1, False)

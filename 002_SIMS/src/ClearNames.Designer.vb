@@ -46,7 +46,6 @@ Partial Class ClearNames
         Me.dataGridView1.Size = New System.Drawing.Size(450, 330)
         Me.dataGridView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3, Me.Column4})
-        Me.dataGridView1.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
         '
         'Column1
         '

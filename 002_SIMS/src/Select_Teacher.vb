@@ -75,8 +75,8 @@ Public Class Select_Teacher
 	Sub Button3Click(sender As Object, e As EventArgs)
 		Dim New_Teacher As New Staff
 		New_Teacher.loadMonths
-		LoadCmb (New_Teacher.comboBox5,"salute","salutation_" & lng,"id",-1,False)
-		LoadCmb (New_Teacher.comboBox2,"gender","gender_" & lng,"id",-1,False)
+		LoadCombo (New_Teacher.comboBox5,"salute","salutation_" & lng,"id",-1)
+		LoadCombo (New_Teacher.comboBox2,"gender","gender_" & lng,"id",-1)
 		LoadCombo (New_Teacher.comboBox6,"roles","description_" & lng,"id",-1,"id >" & RoleID,"id","")
 		New_Teacher.WithDefaults = True
 		New_Teacher.ShowDialog(Me)
@@ -90,8 +90,8 @@ Public Class Select_Teacher
 		Dim n As New Staff
 		n.Edit = True
 		n.loadMonths
-		LoadCmb (n.comboBox5,"salute","salutation_" & lng,"id",-1,False)
-		LoadCmb (n.comboBox2,"gender","gender_" & lng,"id",-1,False)
+		LoadCombo (n.comboBox5,"salute","salutation_" & lng,"id",-1)
+		LoadCombo (n.comboBox2,"gender","gender_" & lng,"id",-1)
 		dim idn as String = listBox1.SelectedValue
 		' Editing one's own record offers only the current role; any other record offers only
 		' roles above RoleID.

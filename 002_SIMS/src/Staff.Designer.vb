@@ -47,10 +47,6 @@ Partial Class Staff
         Me.textBox9 = New System.Windows.Forms.TextBox()
         Me.label12 = New System.Windows.Forms.Label()
         Me.comboBox7 = New System.Windows.Forms.ComboBox()
-        Me.label13 = New System.Windows.Forms.Label()
-        Me.textBox10 = New System.Windows.Forms.TextBox()
-        Me.label14 = New System.Windows.Forms.Label()
-        Me.textBox11 = New System.Windows.Forms.TextBox()
         Me.checkBox1 = New System.Windows.Forms.CheckBox()
         Me.checkBox2 = New System.Windows.Forms.CheckBox()
         Me.dataGridView1 = New System.Windows.Forms.DataGridView()
@@ -67,7 +63,7 @@ Partial Class Staff
         Me.tabControl1.Name = "tabControl1"
         Me.tabControl1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.tabControl1.Location = New System.Drawing.Point(8, 8)
-        Me.tabControl1.Size = New System.Drawing.Size(590, 560)
+        Me.tabControl1.Size = New System.Drawing.Size(590, 500)
         Me.tabControl1.Controls.Add(Me.tabPage1)
         Me.tabControl1.Controls.Add(Me.tabPage2)
         '
@@ -103,10 +99,6 @@ Partial Class Staff
         Me.tabPage1.Controls.Add(Me.textBox9)
         Me.tabPage1.Controls.Add(Me.label12)
         Me.tabPage1.Controls.Add(Me.comboBox7)
-        Me.tabPage1.Controls.Add(Me.label13)
-        Me.tabPage1.Controls.Add(Me.textBox10)
-        Me.tabPage1.Controls.Add(Me.label14)
-        Me.tabPage1.Controls.Add(Me.textBox11)
         Me.tabPage1.Controls.Add(Me.checkBox1)
         Me.tabPage1.Controls.Add(Me.checkBox2)
         '
@@ -305,31 +297,13 @@ Partial Class Staff
         Me.comboBox7.Location = New System.Drawing.Point(160, 400)
         Me.comboBox7.Size = New System.Drawing.Size(100, 26)
         '
-        'label13
         '
-        Me.label13.Name = "label13"
-        Me.label13.AutoSize = True
-        Me.label13.Location = New System.Drawing.Point(15, 438)
-        Me.label13.Text = "E-mail"
         '
-        'textBox10
         '
-        Me.textBox10.Name = "textBox10"
-        Me.textBox10.Location = New System.Drawing.Point(160, 435)
-        Me.textBox10.Size = New System.Drawing.Size(380, 24)
         '
-        'label14
         '
-        Me.label14.Name = "label14"
-        Me.label14.AutoSize = True
-        Me.label14.Location = New System.Drawing.Point(15, 473)
-        Me.label14.Text = "Telephone"
         '
-        'textBox11
         '
-        Me.textBox11.Name = "textBox11"
-        Me.textBox11.Location = New System.Drawing.Point(160, 470)
-        Me.textBox11.Size = New System.Drawing.Size(200, 24)
         '
         'checkBox1
         '
@@ -355,10 +329,9 @@ Partial Class Staff
         Me.dataGridView1.Location = New System.Drawing.Point(8, 8)
         Me.dataGridView1.RowHeadersVisible = False
         Me.dataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.dataGridView1.Size = New System.Drawing.Size(560, 470)
+        Me.dataGridView1.Size = New System.Drawing.Size(560, 410)
         Me.dataGridView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3})
-        Me.dataGridView1.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
         '
         'Column1
         '
@@ -383,7 +356,7 @@ Partial Class Staff
         'button3
         '
         Me.button3.Name = "button3"
-        Me.button3.Location = New System.Drawing.Point(8, 485)
+        Me.button3.Location = New System.Drawing.Point(8, 425)
         Me.button3.Size = New System.Drawing.Size(140, 34)
         Me.button3.Text = "Role defaults"
         Me.button3.UseVisualStyleBackColor = True
@@ -393,7 +366,7 @@ Partial Class Staff
         'button1
         '
         Me.button1.Name = "button1"
-        Me.button1.Location = New System.Drawing.Point(400, 578)
+        Me.button1.Location = New System.Drawing.Point(400, 515)
         Me.button1.Size = New System.Drawing.Size(90, 34)
         Me.button1.Text = "Save"
         Me.button1.UseVisualStyleBackColor = True
@@ -403,7 +376,7 @@ Partial Class Staff
         'button2
         '
         Me.button2.Name = "button2"
-        Me.button2.Location = New System.Drawing.Point(500, 578)
+        Me.button2.Location = New System.Drawing.Point(500, 515)
         Me.button2.Size = New System.Drawing.Size(90, 34)
         Me.button2.Text = "Close"
         Me.button2.UseVisualStyleBackColor = True
@@ -414,7 +387,7 @@ Partial Class Staff
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9!, 18!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(606, 622)
+        Me.ClientSize = New System.Drawing.Size(606, 560)
         Me.Controls.Add(Me.tabControl1)
         Me.Controls.Add(Me.button1)
         Me.Controls.Add(Me.button2)
@@ -463,10 +436,6 @@ Partial Class Staff
     Private textBox9 As System.Windows.Forms.TextBox
     Private label12 As System.Windows.Forms.Label
     Private comboBox7 As System.Windows.Forms.ComboBox
-    Private label13 As System.Windows.Forms.Label
-    Private textBox10 As System.Windows.Forms.TextBox
-    Private label14 As System.Windows.Forms.Label
-    Private textBox11 As System.Windows.Forms.TextBox
     Private checkBox1 As System.Windows.Forms.CheckBox
     Private checkBox2 As System.Windows.Forms.CheckBox
     Private dataGridView1 As System.Windows.Forms.DataGridView

@@ -84,8 +84,6 @@ Public Partial Class Staff
         textBox8.Text = r("uname").ToString
         textBox9.Text = r("upassword").ToString
         comboBox7.Text = r("lang").ToString
-        textBox10.Text = r("email").ToString
-        textBox11.Text = r("tel1").ToString
         checkBox1.Checked = Not IsDBNull(r("allowed")) AndAlso CBool(r("allowed"))
         checkBox2.Checked = Not IsDBNull(r("pwr")) AndAlso CBool(r("pwr"))
         LoadRights()
@@ -142,10 +140,10 @@ Public Partial Class Staff
             Exit Sub
         End If
         dataGridView1.EndEdit()
-        ' @1 tnum ... @17 tel1
+        ' @1 tnum ... @14 pwr
         Dim q As String = If(Edit,
-            "UPDATE staff SET sections_id=@2, gender_id=@3, tname=@4, dob=@5, pob=@6, dh=@7, allowed=@8, salute_id=@9, roles_id=@10, uname=@11, upassword=@12, lang=@13, pwr=@14, email=@15, tel1=@16 WHERE tnum=@1;",
-            "INSERT INTO staff (tnum, sections_id, gender_id, tname, dob, pob, dh, allowed, del, salute_id, roles_id, uname, upassword, lang, pwr, email, tel1) VALUES (@1, @2, @3, @4, @5, @6, @7, @8, 0, @9, @10, @11, @12, @13, @14, @15, @16);")
+            "UPDATE staff SET sections_id=@2, gender_id=@3, tname=@4, dob=@5, pob=@6, dh=@7, allowed=@8, salute_id=@9, roles_id=@10, uname=@11, upassword=@12, lang=@13, pwr=@14 WHERE tnum=@1;",
+            "INSERT INTO staff (tnum, sections_id, gender_id, tname, dob, pob, dh, allowed, del, salute_id, roles_id, uname, upassword, lang, pwr) VALUES (@1, @2, @3, @4, @5, @6, @7, @8, 0, @9, @10, @11, @12, @13, @14);")
         ' Administrators and staff of all sections work in every section, the others in their own.
         q &= "DELETE FROM section_staff WHERE tnum=@1; INSERT IGNORE INTO section_staff (section_id, tnum) SELECT id, @1 FROM sections WHERE @14 OR @10 = 1 OR id = @2;"
         If tabPage2.Enabled Then
@@ -156,7 +154,7 @@ Public Partial Class Staff
         End If
         If AcadRun(q, num, comboBox4.SelectedValue, comboBox2.SelectedValue, CapitalizeNames(textBox2.Text.Trim), GetDate(textBox3, comboBox1, textBox4), textBox5.Text.Trim,
                      If(GetDate(textBox6, comboBox3, textBox7), Date.Today), checkBox1.Checked, comboBox5.SelectedValue, comboBox6.SelectedValue, textBox8.Text.Trim, textBox9.Text,
-                     If(comboBox7.Text = "", lng, comboBox7.Text), checkBox2.Checked, textBox10.Text.Trim, textBox11.Text.Trim) Then
+                     If(comboBox7.Text = "", lng, comboBox7.Text), checkBox2.Checked) Then
             OK = True
             Me.Close()
         End If

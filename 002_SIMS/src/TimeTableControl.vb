@@ -44,7 +44,7 @@ Public Class TimeTableControl
         For Each d As DataRow In days.Rows
             gen.AddPeriod(CInt(d("id")), teaching)
         Next
-        Dim cs As String = "INNER JOIN class_series ON (classes_id=subject_offers.classes_id AND series_id=subject_offers.series_id) INNER JOIN classes c ON (c.id=class_series.classes_id AND c.sections_id=@2 AND class_series.visible = true)"
+        Dim cs As String = "INNER JOIN class_series ON (class_series.classes_id=subject_offers.classes_id AND class_series.series_id=subject_offers.series_id) INNER JOIN classes c ON (c.id=class_series.classes_id AND c.sections_id=@2 AND class_series.visible = true)"
         Dim subs As DataTable = AcadTable("SELECT CONCAT(class_series.classes_id, '-', class_series.series_id, '-', streams_id) AS k, subject_offers.subjects_id AS s, ppd, dpw, subject_title AS t FROM subject_offers INNER JOIN subjects ON (subjects.id=subjects_id) " & cs & " WHERE ay_id=@1 AND ppd > 0 AND dpw > 0" &
             " UNION ALL SELECT CONCAT(cls, '-', ser, '-', streams_id), ssid, ppd, dpw, ssname FROM sub_subject_offers INNER JOIN class_series ON (classes_id=cls AND series_id=ser) INNER JOIN classes c ON (c.id=cls AND c.sections_id=@2 AND class_series.visible = true) WHERE ppd > 0 AND dpw > 0", CurrentAcadYear, sch)
         Dim teachers As New Dictionary(Of String, String)

@@ -1,0 +1,269 @@
+Imports SIMS
+
+''' <summary>
+''' 002_SIMS academic structure: one test per job, then the rules they rest on. Each test makes a
+''' school database (academic_*) from the base schema brought up to date by UPdataDB, with one
+''' section, class, series and stream, and drops it afterwards.
+''' </summary>
+Public Class AcademicTests
+    Implements IDisposable
+    Private ReadOnly name As String = "academic_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+    Private ReadOnly boxes As New List(Of String)
+    ''' <summary>What a ConfirmDelete box (password, "OK") is answered with.</summary>
+    Private typed As String = ""
+
+    Public Sub New()
+        MainForm.SetGlobals()
+        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
+        TestDb.Exec("CREATE DATABASE `" & name & "` CHARACTER SET utf8 COLLATE utf8_bin")
+        Dim schema As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "002_SIMS", "src", "db upgrade", "schema.sql"))
+        For Each s As String In System.Text.RegularExpressions.Regex.Split(schema, ";\s*\r?\n")
+            Dim q As String = System.Text.RegularExpressions.Regex.Replace(s, "(?m)^--.*$", "").Trim
+            If q <> "" Then TestDb.Exec(q, name)
+        Next
+        DBmodule.db = name
+        CurrentAcadYear = 1 : CurrentTerm = 1 : CurrentSeq = 1 : sch = 1 : RoleID = 1 : AccessLevel = "Admin"
+        CurrUserNum = "T0001" : LoggedIn = False : sec_school = True : exm = False : lng = "en"
+        CheckSecurityTemplates()
+        CheckIDcardTable()
+        Quietly(Sub() DB_Structure.UPdataDB(1))
+        Exec("INSERT INTO sections (id, identifier) VALUES (1, 'General'); INSERT INTO series (id, series_name, sections_id) VALUES (1, '-', 1);" &
+             "INSERT INTO streams (id, name) VALUES (1, '-'), (2, 'B'); INSERT INTO classes (id, classname, level, sections_id) VALUES (1, 'Form 1', 1, 1), (2, 'Form 2', 2, 1);" &
+             "INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 1), (2, 1, 1); INSERT INTO subjects (id, subject_title, sections_id) VALUES (1, 'English', 1), (2, 'French', 1);" &
+             "INSERT INTO students (snum, sname, gender_id) VALUES ('S1', 'Ann', 2), ('S2', 'Bob', 1);")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestDb.Exec("DROP DATABASE IF EXISTS `" & name & "`; DROP DATABASE IF EXISTS `" & name & "_pictures`")
+    End Sub
+
+    Private Sub Exec(sql As String)
+        TestDb.Exec(sql, name)
+    End Sub
+
+    Private Function Q(sql As String) As Integer
+        Return CInt(TestDb.Scalar(sql, name))
+    End Function
+
+    Private Sub Register(snum As String, cls As Integer)
+        Exec(String.Format("INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES ('{0}', 1, {1}, 1, 1)", snum, cls))
+    End Sub
+
+    ''' <summary>
+    ''' Runs body while every modal window it opens is answered: message boxes get Yes (their text
+    ''' is kept in boxes), ConfirmDelete gets typed, Connected_Data Delete, other dialogs are closed.
+    ''' </summary>
+    Private Sub Quietly(body As Action)
+        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If Not f.Modal Then Continue For
+                                   If TypeOf f Is Connected_Data Then
+                                       Ctl(Of Button)(f, "button1").PerformClick()
+                                   ElseIf TypeOf f Is ConfirmDelete Then
+                                       CType(f, ConfirmDelete).textBox1.Text = typed
+                                       CType(f, ConfirmDelete).Button1.PerformClick()
+                                   Else
+                                       Dim fld = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       boxes.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
+                                       f.DialogResult = DialogResult.Yes
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            body()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
+        Return CType(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Shows f (its Load runs), lets set fill it, then clicks its Save.</summary>
+    Private Sub Save(f As Form, set_ As Action, Optional button As String = "button1")
+        Quietly(Sub()
+                    f.Show()
+                    set_()
+                    Ctl(Of Button)(f, button).PerformClick()
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job1_ClassDeleteIsRefusedWhileSubjectsOrStudentsExist()
+        Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
+        Dim mf As New MainForm
+        mf.switch2Classes(True)
+        Dim lv As ListView = Ctl(Of ListView)(mf._classesControl, "listView3")
+        Dim del = Sub()
+                      lv.Items(0).Selected = True
+                      mf._classesControl.GetType.GetField("ind", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(mf._classesControl, 0)
+                      typed = "admin"
+                      Quietly(Sub() mf._classesControl.DeleteClass(Nothing, Nothing))
+                  End Sub
+        Assert.Equal(2, lv.Items.Count)
+        del()
+        Assert.Contains(boxes, Function(b) b.Contains("has 1 subjects"))
+        Exec("DELETE FROM subject_offers")
+        Register("S1", 1)
+        del()
+        Assert.Contains(boxes, Function(b) b.Contains("has 1 students registered"))
+        Assert.Equal(2, Q("SELECT COUNT(*) FROM class_series"))
+        Exec("DELETE FROM registration")
+        del()
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM class_series"))
+        Assert.Equal(1, lv.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Job2_CompulsorySubjectGivesResultsAndCopiesAndMergeFillsEmptyMarks()
+        Register("S1", 1) : Register("S2", 1)
+        Dim a As New AddSubjects With {.cls = 1, .ser = 1, .Tag = ""}
+        Save(a, Sub() Ctl(Of ComboBox)(a, "comboBox1").SelectedValue = 1)
+        Assert.True(a.OK)
+        Assert.Equal(2, Q("SELECT COUNT(*) FROM results WHERE subjects_id=1"))
+        Dim c As New CopySubjectsFrom With {.cls = 2, .ser = 1}
+        Save(c, Sub()
+                    Ctl(Of ComboBox)(c, "comboBox1").SelectedValue = "1-1"
+                    c.ComboBox1SelectionChangeCommitted(Nothing, Nothing)
+                End Sub)
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM subject_offers WHERE classes_id=2 AND subjects_id=1"))
+        ' Merge English into French: French keeps its own marks, takes English's where it has none.
+        Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (2, 1, 1, 1); UPDATE results SET seq1=12, seq2=13 WHERE subjects_id=1;" &
+             "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, seq1) VALUES (1, 'S1', 2, 1, 15), (1, 'S2', 2, 1, NULL)")
+        Dim m As New Subject_Merge With {.cls = 1, .ser = 1}
+        Save(m, Sub()
+                    Ctl(Of ComboBox)(m, "comboBox1").SelectedValue = 1
+                    Ctl(Of ComboBox)(m, "comboBox2").SelectedValue = 2
+                End Sub, "button2")
+        Assert.Equal(15, Q("SELECT seq1 FROM results WHERE subjects_id=2 AND registration_students_snum='S1'"))
+        Assert.Equal(12, Q("SELECT seq1 FROM results WHERE subjects_id=2 AND registration_students_snum='S2'"))
+        Assert.Equal(13, Q("SELECT seq2 FROM results WHERE subjects_id=2 AND registration_students_snum='S1'"))
+    End Sub
+
+    <Fact>
+    Public Sub Job3_YearsAndStructureAreAddedAndLinkedRecordsBlockDeletion()
+        Dim y As New Academic_Year_Add
+        Save(y, Sub() Ctl(Of TextBox)(y, "textBox1").Text = "2031-2032")
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM acadyears WHERE academic_year='2031-2032'"))
+        Dim s As New Series_Add
+        Save(s, Sub() Ctl(Of TextBox)(s, "textBox1").Text = "A")
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM series WHERE series_name='A' AND sections_id=1"))
+        ' A section with classes is not deletable; a new, empty one is.
+        Dim used As New Connected_Data("sections") With {.key = "1"}
+        Quietly(Sub() used.Show())
+        Assert.False(Ctl(Of Button)(used, "button1").Enabled)
+        Exec("INSERT INTO sections (id, identifier) VALUES (2, 'Technical')")
+        Dim free As New Connected_Data("sections") With {.key = "2"}
+        Save(free, Sub() free.Text = "")
+        Assert.True(free.ok)
+        ' subject_types deletes from its real table.
+        Exec("DELETE FROM subject_offers")
+        Dim st As New subject_types
+        Quietly(Sub()
+                    st.Show()
+                    st.GetType.GetField("pp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(st, New DataGridViewCellEventArgs(1, 0))
+                    st.DeleteToolStripMenuItemClick(Nothing, Nothing)
+                End Sub)
+        Assert.Equal(0, Q("SELECT COUNT(*) FROM subject_type WHERE id=1"))
+    End Sub
+
+    <Fact>
+    Public Sub Job4_StaffRightsAreReadBackAtLoginAndAWorkingDayIsKept()
+        Dim f As New Staff With {.WithDefaults = True}
+        f.loadMonths()
+        LoadCombo(f.comboBox5, "salute", "salutation_en", "id", -1)
+        LoadCombo(f.comboBox2, "gender", "gender_en", "id", -1)
+        LoadCombo(f.comboBox6, "roles", "description_en", "id", -1, "id > 1", "id")
+        Save(f, Sub()
+                    Ctl(Of TextBox)(f, "textBox2").Text = "Jane Teacher"
+                    f.comboBox2.SelectedValue = 2
+                    Dim rights As DataGridView = Ctl(Of DataGridView)(f, "dataGridView1")
+                    For Each r As DataGridViewRow In rights.Rows
+                        r.Cells(0).Value = (CInt(r.Cells(2).Value) = 42)
+                    Next
+                End Sub)
+        Dim tnum As String = TestDb.Scalar("SELECT tnum FROM staff WHERE tnum <> 'T0001'", name).ToString
+        RoleID = 5
+        LoadSecurity(tnum)
+        Assert.True(SecurityVal(42))
+        Assert.False(SecurityVal(43))
+        ' A teacher off every day is refused; off on day 1 is saved as "1".
+        Dim od As New Staff_off_days
+        Dim g As DataGridView = Ctl(Of DataGridView)(od, "dataGridView1")
+        Dim row As Integer = -1
+        Save(od, Sub()
+                     For Each r As DataGridViewRow In g.Rows
+                         If r.Cells(0).Value.ToString = tnum Then row = r.Index
+                     Next
+                     For c As Integer = 2 To g.Columns.Count - 1
+                         g.Rows(row).Cells(c).Value = True
+                     Next
+                 End Sub, "button2")
+        Assert.Contains(boxes, Function(b) b.Contains("at least one working day"))
+        Quietly(Sub()
+                    For c As Integer = 3 To g.Columns.Count - 1
+                        g.Rows(row).Cells(c).Value = False
+                    Next
+                    Ctl(Of Button)(od, "button2").PerformClick()
+                End Sub)
+        Assert.StartsWith("1-2[-3[", TestDb.Scalar("SELECT off_days FROM staff WHERE tnum='" & tnum & "'", name).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub Job5_TimetableKeepsTeachersDaysAndPeriodsOff()
+        Dim p As New Add_Period With {.p = 1}
+        For Each pp As String In {"P1", "P2", "P3"}
+            p = New Add_Period With {.p = 1}
+            Save(p, Sub() Ctl(Of TextBox)(p, "textBox1").Text = pp)
+        Next
+        Exec("UPDATE periods SET time_start=SEC_TO_TIME(id * 3600); INSERT INTO periods (pp, time_start, break, tt_profiles_id) VALUES ('Break', '23:00', 1, 1);" &
+             "INSERT INTO staff (tnum, tname) VALUES ('T9', 'Off Monday');" &
+             "INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id, ppd, dpw) VALUES (1, 1, 1, 1, 1, 5), (2, 1, 1, 1, 1, 5);" &
+             "INSERT INTO class_teachers VALUES (1, 1, 1, 1, 1, 'T9'), (1, 1, 1, 1, 2, 'T0001')")
+        Dim p1 As Integer = Q("SELECT MIN(id) FROM periods")
+        ' T9 is off on Monday (day 1) and in period P1 on Tuesday (day 2).
+        Exec("UPDATE staff SET off_days='1-2[" & p1 & "-3[-4[-5[' WHERE tnum='T9'")
+        Dim tt As DataTable = Nothing
+        Quietly(Sub() tt = New TimeTableControl().Generate(1))
+        Dim mon As Integer = Q("SELECT id FROM weekdays WHERE day_id=1"), tue As Integer = Q("SELECT id FROM weekdays WHERE day_id=2")
+        Assert.Empty(tt.Select("Staff='T9' AND Day=" & mon))
+        Assert.Empty(tt.Select("Staff='T9' AND Day=" & tue & " AND Period=" & p1))
+        Assert.Equal(4, tt.Select("Staff='T9'").Length)
+        Assert.Equal(5, tt.Select("Staff='T0001'").Length)
+        Assert.Equal(5, tt.Select("Mark='*'").Length)
+    End Sub
+
+    <Fact>
+    Public Sub Job6_CoverageOfAnExamIsFoundAndPassFailAreCounted()
+        exm = True : CurrentTerm = 2
+        Register("S1", 1) : Register("S2", 1)
+        Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1);" &
+             "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, exam2) VALUES (1, 'S1', 1, 1, 14), (1, 'S2', 1, 1, 3)")
+        Dim f As New SyllCoverageForm With {.SubjectID = 1, .cls = 1, .Ser = 1, .Strm = 1}
+        Save(f, Sub()
+                    For i As Integer = 1 To 9
+                        Ctl(Of NumericUpDown)(f, "numericUpDown" & i).Value = i
+                    Next
+                End Sub)
+        ' The key the subjects panel checks before opening the marks (term & "3").
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM syllabus_coverage WHERE seq=23 AND tt=7"))
+        Dim sc As New SyllabusCoverage With {.sj = "1", .VP = True}
+        Quietly(Sub() sc.Show())
+        Dim row As coverage = Ctl(Of coverage)(sc, "subj0")
+        Assert.Equal(4, Val(row.labsx(7)))
+        Assert.Equal({"0", "1", "1"}, {row.labsx(15), row.labsx(16), row.labsx(17)})
+        Assert.Equal({"1", "0", "1"}, {row.labsx(21), row.labsx(22), row.labsx(23)})
+    End Sub
+
+    <Fact>
+    Public Sub Job7_CarteScolaireMapIsSavedAsTheClassName()
+        Dim f As New Carte_scolaire_classMaps With {.lev = 1}
+        f.map("6e A") = ""
+        Save(f, Sub() Ctl(Of DataGridView)(f, "dataGridView1").Rows(0).Cells(1).Value = "1-1")
+        Assert.Equal("1-1", getCarteScolaireMaps()("6e A"))
+    End Sub
+End Class
