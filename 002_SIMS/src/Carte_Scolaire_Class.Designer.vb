@@ -35,7 +35,7 @@ Partial Class Carte_Scolaire_Class
         Me.panel1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.panel1.AutoScroll = True
         Me.panel1.Location = New System.Drawing.Point(10, 40)
-        Me.panel1.Size = New System.Drawing.Size(620, 360)
+        Me.panel1.Size = New System.Drawing.Size(820, 360)
         '
         'label2
         '
@@ -48,7 +48,7 @@ Partial Class Carte_Scolaire_Class
         'button1
         '
         Me.button1.Name = "button1"
-        Me.button1.Location = New System.Drawing.Point(530, 412)
+        Me.button1.Location = New System.Drawing.Point(730, 412)
         Me.button1.Size = New System.Drawing.Size(90, 34)
         Me.button1.Text = "Close"
         Me.button1.UseVisualStyleBackColor = True
@@ -59,7 +59,7 @@ Partial Class Carte_Scolaire_Class
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9!, 18!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(640, 460)
+        Me.ClientSize = New System.Drawing.Size(840, 460)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.panel1)
         Me.Controls.Add(Me.label2)
