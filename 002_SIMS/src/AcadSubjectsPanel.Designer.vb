@@ -289,6 +289,7 @@ Partial Class AcadSubjectsPanel
 		Me.linkLabel5.TabIndex = 0
 		Me.linkLabel5.TabStop = true
 		Me.linkLabel5.Text = "Add Subject"
+		AddHandler Me.linkLabel5.LinkClicked, AddressOf Me.LinkLabel9LinkClicked
 		'
 		'panel16
 		'
