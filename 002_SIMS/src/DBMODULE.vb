@@ -53,12 +53,12 @@ Partial Module DBmodule
     Public Dtp As DateTimePicker
     Public dtBox As TextBox
 
-    Public culture As CultureInfo
+    Public culture As CultureInfo = CultureInfo.GetCultureInfo("en-GB") ' dates are typed day/month/year
     Public SDS As DataSet
     Public clx As DataTable
     Public classes_cache As DataTable
     Public lstate As String
-    Public GTable As DataTable
+    Public GTable As New DataTable
     Public intRowsAffected As Long
     Public MKS As DataTable
     Public xslt() As String
@@ -82,7 +82,7 @@ Partial Module DBmodule
 
 
     Public _displaySectionName As Boolean
-    Public BadFilenameChar As String
+    Public BadFilenameChar As String = "\/:*?""<>|"
     Public DateOfPrinting As Date
     Public useCoolPrintPreview As Boolean
     Public BookLetCoverOnA4 As Boolean ' an option for redesigning our book cover to comply with letter and A4 page size requirements

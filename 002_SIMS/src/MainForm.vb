@@ -212,6 +212,46 @@ Public Class MainForm
         _exit = True
     End Sub
 
+#Region "admin: the administration menu"
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
+        mnuSecurity.Visible = SecurityVal(63)
+        mnuDbUsers.Visible = SecurityVal(65)
+        mnuBackupPictures.Visible = SecurityVal(64)
+        mnuRestorePictures.Visible = SecurityVal(64)
+        mnuReceivePhotos.Visible = SecurityVal(64)
+    End Sub
+
+    Sub MnuSecurityClick(sender As Object, e As EventArgs)
+        Dim f As New SecurityTemplate
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuDbUsersClick(sender As Object, e As EventArgs)
+        Dim f As New Database_Users
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Backup_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuRestorePicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Restore_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceivePhotosClick(sender As Object, e As EventArgs)
+        mnuReceivePhotos.Checked = Not mnuReceivePhotos.Checked
+        If mnuReceivePhotos.Checked Then StartReceivingPhotos() Else AbortReceivingPhotos()
+    End Sub
+#End Region
+
     Sub MnuLogoutClick(sender As Object, e As EventArgs)
         If Not LeaveMarks() Then Exit Sub
         focusLogin()
@@ -385,6 +425,49 @@ Public Class MainForm
         End If
     End Sub
 
+#Region "students: mnuStudents items"
+    ''' <summary>Finance is closed to users other than the super administrator when ShieldFinance is set, as at registration.</summary>
+    Private Function FinanceAllowed() As Boolean
+        Return LoggedIn AndAlso (RoleID = 1 OrElse Not ShieldFinance(""))
+    End Function
+
+    Sub MnuNewStudentClick(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        ' Without a class the student form offers the class after saving (Direct_Register).
+        Dim f As New Student
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceiptsClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New payment_search
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBanksClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New Banks
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuFeeRepairClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New FeeInconsistencyRemoval
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuShieldFinanceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim f As New Shield_Finance
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
     Public Function LoadClassesHastable() As Hashtable
         Return ClassHashtable()
@@ -465,4 +548,60 @@ Public Class MainForm
     End Sub
 #End Region
 
+#Region " marks: menu items "
+    Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
+        Dim f As New Grade
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksWorkbooksClick(sender As Object, e As EventArgs)
+        Dim f As New Import_Export_Workbook
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksSMSClick(sender As Object, e As EventArgs)
+        Dim f As New SMS_Main
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuMarksPhoneClick(sender As Object, e As EventArgs)
+        Dim f As New Marks_Messaging
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
+#Region "reports area"
+    Sub MnuReportSettingsClick(sender As Object, e As EventArgs)
+        Using f As New ReportSettings
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Sub MnuIDCardsClick(sender As Object, e As EventArgs)
+        Using f As New Student_ID_Cards
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Transcript of one student: the years and classes of the student, one page per cycle.
+    ''' </summary>
+    Sub MnuTranscriptClick(sender As Object, e As EventArgs)
+        Dim sid As String = InputBox("Registration number of the student", "Transcript")
+        If sid = "" Then Return
+        Dim pages As New Dictionary(Of String, Hashtable)
+        For Each r As DataRow In ParamTable("SELECT acadyears_id, class_series_classes_id, cycle FROM registration INNER JOIN classes ON (class_series_classes_id=classes.id) WHERE students_snum=@p0 ORDER BY acadyears_id", sid).Rows
+            Dim cyc As String = r("cycle").ToString()
+            If Not pages.ContainsKey(cyc) Then pages(cyc) = New Hashtable
+            pages(cyc)(CInt(r("acadyears_id"))) = r("class_series_classes_id")
+        Next
+        Using t As New Transcript
+            t.PrintTranscript(sid, pages.Values.ToList())
+        End Using
+    End Sub
+#End Region
 End Class

@@ -4,6 +4,7 @@ Imports System.Threading
 
 Public Module NetworkPictures
     Dim th As Thread
+    Dim ServerSocket As TcpListener
     Dim listenInterface As IPAddress = IPAddress.Any
     ''' <summary>
     ''' Listens on every local interface at port 51041.
@@ -13,18 +14,23 @@ Public Module NetworkPictures
 	
 	Public Sub StartReceivingPhotos()
 		If Not th Is Nothing Then
-			
+			If th.IsAlive Then Exit Sub
 		End If
+		th = New Thread(AddressOf AcceptFiles)
+		th.IsBackground = True
+		th.Start()
 	End Sub
 	Public Sub AbortReceivingPhotos()
 		Try
-			
+			' Stopping the listener ends the wait for the next phone.
+			ServerSocket.Stop()
+			th.Abort()
 		Catch ex As Exception
 			
 		End Try
 	End Sub
 	Public Sub AcceptFiles()
-		Dim ServerSocket As TcpListener = New TcpListener(listenInterface, listenPort)
+		ServerSocket = New TcpListener(listenInterface, listenPort)
 		Try
 			ServerSocket.Start()
 			Dim counter = 0
