@@ -391,7 +391,6 @@ Partial Public Class AcadClassesPanel
     Sub ToolStripMenuItem4Click(sender As Object, e As EventArgs)
         Dim cls As New Check_competency_inconsistency()
         cls.ShowDialog(Me.FindForm)
-        cls.ShowDialog()
         cls.Dispose()
     End Sub
 

@@ -45,9 +45,10 @@ Public Partial Class Check_competency_inconsistency
     End Sub
 
     Sub UpdateMarks()
-        ' Each results row of the current year is recalculated once, and total is that row count,
+        ' Each results row of the current year in a competency-based class is recalculated once
+        ' (other classes' exam marks are not made of competencies), and total is that row count,
         ' so progress is per row.
-        Dim dtComp As DataTable = getdatatable("SELECT registration_acadyears_id as ay, registration_students_snum as snum, subjects_id as subj FROM results WHERE registration_acadyears_id=" & CurrentAcadYear, "", True, 0)
+        Dim dtComp As DataTable = getdatatable("SELECT registration_acadyears_id as ay, registration_students_snum as snum, subjects_id as subj FROM results WHERE registration_acadyears_id=" & CurrentAcadYear & " AND classes_id IN (SELECT clsx FROM classesx WHERE comp_basedx AND ayx=" & CurrentAcadYear & ")", "", True, 0)
 
         total = dtComp.Rows.Count
         Dim success = False
