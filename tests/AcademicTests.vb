@@ -214,6 +214,27 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
+    Public Sub Job4_StaffImportAddsNewNamesOnlyFromTheFirstRow()
+        Dim xlsx As String = Path.Combine(Path.GetTempPath(), name & ".xlsx")
+        Using p As New OfficeOpenXml.ExcelPackage
+            Dim ws = p.Workbook.Worksheets.Add("staff")
+            ws.Cells("A1").Value = "Paul Newman" : ws.Cells("B1").Value = "M"
+            ws.Cells("A2").Value = "Administrator" : ws.Cells("B2").Value = "M"
+            p.SaveAs(New FileInfo(xlsx))
+        End Using
+        Dim f As New Staff_Import
+        Quietly(Sub()
+                    f.Show()
+                    f.GetType.GetField("workFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, xlsx)
+                    f.ReadOrderedData(0, New Hashtable From {{2, 0}, {3, 1}})
+                    f.Button2Click(Nothing, Nothing)
+                End Sub)
+        File.Delete(xlsx)
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM staff WHERE LOWER(tname)='paul newman'"))
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM staff WHERE tname='Administrator'"))
+    End Sub
+
+    <Fact>
     Public Sub Job5_TimetableKeepsTeachersDaysAndPeriodsOff()
         Dim p As New Add_Period With {.p = 1}
         For Each pp As String In {"P1", "P2", "P3"}

@@ -497,7 +497,7 @@ skip:
                                     bb = bb.Replace("  ", " ")
                                     Select Case j
                                         Case 2
-                                            If bb.Length > 3 Then nTable.Rows(i - 1).Item(2) = GetExistingNum(bb)
+                                            If bb.Length > 3 Then nTable.Rows(i - 1).Item(1) = GetExistingNum(bb)
                                     End Select
                                 End If
                                 nTable.Rows(i - 1).Item(j) = bb.Trim
@@ -509,7 +509,6 @@ skip:
             Catch ex As Exception
                 MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Error Reading sheet")
             End Try
-            MsgBox(nTable.Rows.Count)
             Dim checkEmpty As Boolean = True
             For i As Integer = nTable.Rows.Count - 1 To 0 Step -1
                 checkEmpty = True
@@ -524,27 +523,25 @@ skip:
             For i As Integer = 0 To nTable.Rows.Count - 1
                 dataGridView1.Rows.Add()
                 For j As Integer = 0 To nTable.Columns.Count - 1
-                    If i = 0 Then
-                        If j = 2 Then
-                            Dim lstd As String = nTable.Rows(i).Item(j).ToString().ToLower().Trim()
-                            If lstd = "name" Or lstd.StartsWith("name ") Then dataGridView1.Rows(i).Cells(0).Value = False
-                        End If
-                    Else
-                        If j = 3 Then
-                            If Trim(nTable.Rows(i).Item(j).ToString()) = "" Then
-                                dataGridView1.Rows(i).Cells(j).Value = "M"
-                            Else
-                                dataGridView1.Rows(i).Cells(j).Value = nTable.Rows(i).Item(j)
-                            End If
-                        ElseIf j = 4 Then
-                            If Trim(nTable.Rows(i).Item(j).ToString()) = "" Then
-                                dataGridView1.Rows(i).Cells(j).Value = "0001-01-01"
-                            Else
-                                dataGridView1.Rows(i).Cells(j).Value = nTable.Rows(i).Item(j)
-                            End If
+                    ' The first row is a sheet row like the others, unticked when it is the header.
+                    If i = 0 And j = 2 Then
+                        Dim lstd As String = nTable.Rows(i).Item(j).ToString().ToLower().Trim()
+                        If lstd = "name" Or lstd.StartsWith("name ") Then dataGridView1.Rows(i).Cells(0).Value = False
+                    End If
+                    If j = 3 Then
+                        If Trim(nTable.Rows(i).Item(j).ToString()) = "" Then
+                            dataGridView1.Rows(i).Cells(j).Value = "M"
                         Else
                             dataGridView1.Rows(i).Cells(j).Value = nTable.Rows(i).Item(j)
                         End If
+                    ElseIf j = 4 Then
+                        If Trim(nTable.Rows(i).Item(j).ToString()) = "" Then
+                            dataGridView1.Rows(i).Cells(j).Value = "0001-01-01"
+                        Else
+                            dataGridView1.Rows(i).Cells(j).Value = nTable.Rows(i).Item(j)
+                        End If
+                    Else
+                        dataGridView1.Rows(i).Cells(j).Value = nTable.Rows(i).Item(j)
                     End If
                 Next
             Next
