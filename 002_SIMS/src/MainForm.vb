@@ -546,6 +546,20 @@ Public Class MainForm
         End If
         t.Dispose()
     End Sub
+    Sub MnuAcadStudentMarksClick(sender As Object, e As EventArgs)
+        ' A student found by name, then his marks of the current term.
+        Dim t As New Select_Student
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Students_subjects_edit
+            f.SID = t.SID
+            f.t = CurrentTerm
+            f.label2.Text = t.TN
+            f.label4.Text = CurrentClass(t.SID, 1)
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
 #End Region
 
 #Region " marks: menu items "
