@@ -15,7 +15,7 @@ Public Class MainForm
     Private _parentsControl As student_parents
     Private _progress As ProcessProgress
     Private current As Control
-    Private dbs As DataTable
+    Friend dbs As DataTable
 
     Public Sub New()
         InitializeComponent()
@@ -42,6 +42,7 @@ Public Class MainForm
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
+        ReportsStart.SetPrintGlobals()
     End Sub
 
     Sub MainFormLoad(sender As Object, e As EventArgs)
@@ -52,7 +53,8 @@ Public Class MainForm
             If TypeOf r Is Boolean Then Exit For
             r = TestConnect()
         Next
-        If Not TypeOf r Is Boolean Then
+        ' An unknown database means the server answers: a blank server gets its first school from the login screen.
+        If Not TypeOf r Is Boolean AndAlso Not r.ToString.Contains("Unknown database") Then
             If MsgBox("The database server does not answer:" & vbCrLf & r.ToString & vbCrLf & vbCrLf & "Open the repair wizard?", MsgBoxStyle.YesNo, "SIMS") = MsgBoxResult.Yes Then
                 Dim f As New mysql_repair
                 f.ShowDialog(Me)
@@ -79,7 +81,7 @@ Public Class MainForm
             Dim p As DataTable = getdatatable("SELECT * FROM profile WHERE id = 1", name, False)
             Dim o As DataTable = getdatatable("SELECT val FROM settings WHERE id = 76", name, False)
             Dim school As String = name, ro As Boolean = False
-            If p.Rows.Count > 0 Then
+            If p.Rows.Count > 0 AndAlso p.Columns.Contains("sch_name") Then
                 Dim s As String() = p.Rows(0)("sch_name").ToString.Split("|"c)(0).Split("*"c)
                 If s(s.Length - 1) <> "" Then school = s(s.Length - 1)
                 If p.Columns.Contains("online_read_only") AndAlso Not IsDBNull(p.Rows(0)("online_read_only")) Then ro = CBool(p.Rows(0)("online_read_only"))
@@ -120,9 +122,9 @@ Public Class MainForm
     End Sub
 
     Sub BtnInstallClick(sender As Object, e As EventArgs)
-        Dim f As New Install_form
-        f.ShowDialog(Me)
-        f.Dispose()
+        Dim name As String = InputX(Me, "New school database name (with ""simsdb"")").Trim
+        If name = "" Then Exit Sub
+        If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
     End Sub
 
@@ -542,6 +544,20 @@ Public Class MainForm
             Dim f As New AddTeacherSubject
             f.teacher = t.SID
             f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+    Sub MnuAcadStudentMarksClick(sender As Object, e As EventArgs)
+        ' A student found by name, then his marks of the current term.
+        Dim t As New Select_Student
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Students_subjects_edit
+            f.SID = t.SID
+            f.t = CurrentTerm
+            f.label2.Text = t.TN
+            f.label4.Text = CurrentClass(t.SID, 1)
             ShowAcademic(f)
         End If
         t.Dispose()
