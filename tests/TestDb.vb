@@ -1,8 +1,5 @@
 Imports MySql.Data.MySqlClient
 
-' The tests share the program's globals (DBmodule's server, db, user) and its open forms: one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>The local MariaDB that .ci/run starts: login sims/sims on 127.0.0.1.</summary>
 Public Module TestDb
     Public Const Server As String = "127.0.0.1"
