@@ -99,7 +99,8 @@ Partial Class MainForm
         Me.mnuBackupPictures = New System.Windows.Forms.ToolStripMenuItem("Export student photos", Nothing, AddressOf Me.MnuBackupPicturesClick)
         Me.mnuRestorePictures = New System.Windows.Forms.ToolStripMenuItem("Import student photos", Nothing, AddressOf Me.MnuRestorePicturesClick)
         Me.mnuReceivePhotos = New System.Windows.Forms.ToolStripMenuItem("Receive photos from phones (port 51041)", Nothing, AddressOf Me.MnuReceivePhotosClick)
-        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
+        Me.mnuContacts = New System.Windows.Forms.ToolStripMenuItem("Staff contacts", Nothing, AddressOf Me.MnuContactsClick)
+        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuContacts, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
         AddHandler Me.mnuAdmin.DropDownOpening, AddressOf Me.MnuAdminDropDownOpening
         ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
@@ -291,7 +292,7 @@ Partial Class MainForm
     Friend mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
     ' admin
-    Friend mnuSecurity, mnuDbUsers, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend mnuSecurity, mnuDbUsers, mnuContacts, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
     ' marks

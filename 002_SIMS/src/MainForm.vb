@@ -215,10 +215,11 @@ Public Class MainForm
     End Sub
 
 #Region "admin: the administration menu"
-    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings, 45 edit teacher.</summary>
     Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
         mnuSecurity.Visible = SecurityVal(63)
         mnuDbUsers.Visible = SecurityVal(65)
+        mnuContacts.Visible = SecurityVal(45)
         mnuBackupPictures.Visible = SecurityVal(64)
         mnuRestorePictures.Visible = SecurityVal(64)
         mnuReceivePhotos.Visible = SecurityVal(64)
@@ -234,6 +235,18 @@ Public Class MainForm
         Dim f As New Database_Users
         f.ShowDialog(Me)
         f.Dispose()
+    End Sub
+
+    ''' <summary>A staff member's contacts: the member is chosen in the teachers' list.</summary>
+    Sub MnuContactsClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Contact With {.tid = t.SID}
+            f.ShowDialog(Me)
+            f.Dispose()
+        End If
+        t.Dispose()
     End Sub
 
     Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
