@@ -34,7 +34,7 @@ Public Class MainForm
         SecurityX = New Hashtable
         classes_cache = New DataTable
         SDS = New DataSet
-        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam"}
+        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam", "gender", "staff"}
             SDS.Tables.Add(t)
         Next
         lng = SaveSettings.GetSetting("lang", "en")
@@ -172,7 +172,7 @@ Public Class MainForm
             Case Else : AccessLevel = "User"
         End Select
         sch = If(dt.Columns.Contains("sections_id") AndAlso Val(r("sections_id").ToString) > 0, CInt(r("sections_id")), CInt(Val(SaveSettings.GetSetting("sch", "1"))))
-        lng = SaveSettings.GetSetting("lang", "en")
+        lng = If(dt.Columns.Contains("lang") AndAlso r("lang").ToString <> "", r("lang").ToString, SaveSettings.GetSetting("lang", "en"))
         LoggedIn = True
         Return True
     End Function
@@ -203,6 +203,14 @@ Public Class MainForm
         _progress.Dispose()
         TestGrade()
         Cache_All_Classes()
+        ' The lists the forms' combo boxes read from the cache.
+        LoadData("classes", "sections_id=" & sch, "level")
+        LoadData("series", "sections_id=" & sch, "series_name")
+        LoadData("streams", "", "name")
+        LoadData("sections", "", "")
+        LoadData("gender", "", "")
+        LoadData("subject_type", "", "")
+        LoadData("staff", "del=false", "tname")
         statusLabel.Text = SchData(1) & "   |   " & db & "   |   " & CurrUsername & "   |   " & lstate
         Me.Text = "SIMS - " & SchData(1)
         menuStrip1.Visible = True

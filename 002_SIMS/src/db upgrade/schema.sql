@@ -175,6 +175,8 @@ CREATE TABLE IF NOT EXISTS `staff` (
   `del` tinyint(1) NOT NULL DEFAULT 0,
   `lang` varchar(5) DEFAULT 'en',
   `pwr` tinyint(1) NOT NULL DEFAULT 0,
+  `email` varchar(100) DEFAULT NULL,
+  `tel1` varchar(30) DEFAULT NULL,
   `photo` mediumblob,
   `upd` tinyint(1) DEFAULT 1,
   PRIMARY KEY (`tnum`)
