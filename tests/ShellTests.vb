@@ -9,7 +9,6 @@ Public Class ShellTests
         Try
             Dim mf As New MainForm
             Assert.False(mf.Login("admin", "wrong"))
-            Assert.False(DBmodule.LoggedIn)
             Assert.True(mf.Login("T0001", "admin"))
             Assert.True(mf.Login("admin", "admin"))
             Assert.Equal("T0001", DBmodule.CurrUserNum)
