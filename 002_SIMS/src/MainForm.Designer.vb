@@ -99,13 +99,14 @@ Partial Class MainForm
         Me.mnuBackupPictures = New System.Windows.Forms.ToolStripMenuItem("Export student photos", Nothing, AddressOf Me.MnuBackupPicturesClick)
         Me.mnuRestorePictures = New System.Windows.Forms.ToolStripMenuItem("Import student photos", Nothing, AddressOf Me.MnuRestorePicturesClick)
         Me.mnuReceivePhotos = New System.Windows.Forms.ToolStripMenuItem("Receive photos from phones (port 51041)", Nothing, AddressOf Me.MnuReceivePhotosClick)
-        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
+        Me.mnuContacts = New System.Windows.Forms.ToolStripMenuItem("Staff contacts", Nothing, AddressOf Me.MnuContactsClick)
+        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuContacts, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
         AddHandler Me.mnuAdmin.DropDownOpening, AddressOf Me.MnuAdminDropDownOpening
         ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
         Me.mnuAcademic.Text = "Academic"
         ' academic: the forms nothing else opens
-        Me.mnuAcademic.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Academic Years", Nothing, AddressOf Me.MnuAcadAcademicYearClick), New System.Windows.Forms.ToolStripMenuItem("Terms", Nothing, AddressOf Me.MnuAcadTermsClick), New System.Windows.Forms.ToolStripMenuItem("Sections, Classes, Series and Streams", Nothing, AddressOf Me.MnuAcadClassesSettingsClick), New System.Windows.Forms.ToolStripMenuItem("New Subject", Nothing, AddressOf Me.MnuAcadSubjectsAddClick), New System.Windows.Forms.ToolStripMenuItem("Subject Types", Nothing, AddressOf Me.MnuAcadsubjecttypesClick), New System.Windows.Forms.ToolStripMenuItem("Concurrent Subjects", Nothing, AddressOf Me.MnuAcadConcurrentClick), New System.Windows.Forms.ToolStripMenuItem("Staff", Nothing, AddressOf Me.MnuAcadStaffClick), New System.Windows.Forms.ToolStripMenuItem("Teachers' Subjects", Nothing, AddressOf Me.MnuAcadTeacherLoadClick), New System.Windows.Forms.ToolStripMenuItem("Import Staff", Nothing, AddressOf Me.MnuAcadStaffImportClick), New System.Windows.Forms.ToolStripMenuItem("Staff Days Off", Nothing, AddressOf Me.MnuAcadStaffoffdaysClick), New System.Windows.Forms.ToolStripMenuItem("Timetable", Nothing, AddressOf Me.MnuAcadTTFormClick), New System.Windows.Forms.ToolStripMenuItem("Class Timetable", Nothing, AddressOf Me.MnuAcadClassTimetableClick), New System.Windows.Forms.ToolStripMenuItem("Transcript Reference", Nothing, AddressOf Me.MnuAcadTReferenceClick), New System.Windows.Forms.ToolStripMenuItem("Check Registrations", Nothing, AddressOf Me.MnuAcadCheckregistrationinconsistenciesClick)})
+        Me.mnuAcademic.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Academic Years", Nothing, AddressOf Me.MnuAcadAcademicYearClick), New System.Windows.Forms.ToolStripMenuItem("Terms", Nothing, AddressOf Me.MnuAcadTermsClick), New System.Windows.Forms.ToolStripMenuItem("Sections, Classes, Series and Streams", Nothing, AddressOf Me.MnuAcadClassesSettingsClick), New System.Windows.Forms.ToolStripMenuItem("New Subject", Nothing, AddressOf Me.MnuAcadSubjectsAddClick), New System.Windows.Forms.ToolStripMenuItem("Subject Types", Nothing, AddressOf Me.MnuAcadsubjecttypesClick), New System.Windows.Forms.ToolStripMenuItem("Concurrent Subjects", Nothing, AddressOf Me.MnuAcadConcurrentClick), New System.Windows.Forms.ToolStripMenuItem("Staff", Nothing, AddressOf Me.MnuAcadStaffClick), New System.Windows.Forms.ToolStripMenuItem("Teachers' Subjects", Nothing, AddressOf Me.MnuAcadTeacherLoadClick), New System.Windows.Forms.ToolStripMenuItem("Import Staff", Nothing, AddressOf Me.MnuAcadStaffImportClick), New System.Windows.Forms.ToolStripMenuItem("Staff Days Off", Nothing, AddressOf Me.MnuAcadStaffoffdaysClick), New System.Windows.Forms.ToolStripMenuItem("Timetable", Nothing, AddressOf Me.MnuAcadTTFormClick), New System.Windows.Forms.ToolStripMenuItem("Class Timetable", Nothing, AddressOf Me.MnuAcadClassTimetableClick), New System.Windows.Forms.ToolStripMenuItem("Transcript Reference", Nothing, AddressOf Me.MnuAcadTReferenceClick), New System.Windows.Forms.ToolStripMenuItem("Check Registrations", Nothing, AddressOf Me.MnuAcadCheckregistrationinconsistenciesClick), New System.Windows.Forms.ToolStripMenuItem("Student's Marks", Nothing, AddressOf Me.MnuAcadStudentMarksClick)})
         ' end academic
         Me.mnuMarks.Name = "mnuMarks"
         Me.mnuMarks.Text = "Marks && Results"
@@ -267,6 +268,7 @@ Partial Class MainForm
         Me.Controls.Add(Me.toolStrip1)
         Me.Controls.Add(Me.menuStrip1)
         Me.MainMenuStrip = Me.menuStrip1
+        Me.AcceptButton = Me.btnLogin
         Me.Name = "MainForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "SIMS"
@@ -290,7 +292,7 @@ Partial Class MainForm
     Friend mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
     ' admin
-    Friend mnuSecurity, mnuDbUsers, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend mnuSecurity, mnuDbUsers, mnuContacts, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
     ' marks
