@@ -31,6 +31,7 @@ Public Class StudentsTests
             "INSERT INTO fee_items (i_id, description, default_amount) VALUES (1, 'Tuition', 50000), (2, 'Uniform', 5000), (3, 'Exam fee', 8000), (4, 'Bus', 50000);", dbName)
         CurrentAcadYear = 2 : sch = 1 : lng = "en" : Lim = 0 : RoleID = 1 : Pics_in_schoolDB = True
         Cache_All_Classes()
+        LoadData("sections") : LoadData("gender")  ' as the start of a session does
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -52,9 +52,6 @@ Partial Module DBmodule
         If IsNothing(cmb.SelectedValue) Then selval = -1 Else selval = cmb.SelectedValue
 
         Dim dt As New DataTable
-        ' Nothing fills these lists beforehand (gender, sections): they are read on first use.
-        If SDS.Tables(tbl) Is Nothing Then SDS.Tables.Add(tbl)
-        If SDS.Tables(tbl).Rows.Count = 0 Then LoadData(tbl)
 
         If empty_first_entry Then
             Dim dr As DataRow
