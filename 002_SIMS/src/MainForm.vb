@@ -417,6 +417,7 @@ Public Class MainForm
         If _inExpControl Is Nothing Then _inExpControl = New income_Expenditure
         ShowPanel(_inExpControl)
         _inExpControl.Income = income
+        _inExpControl.LoadGroups()
         _inExpControl.LoadIn_Exp()
     End Sub
 
