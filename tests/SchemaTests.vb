@@ -25,6 +25,10 @@ Public Class SchemaTests
     ''' <summary>Runs act on the wizard once it shows; any other window (an error message) is noted in
     ''' shown and closed, so that a fault fails the test instead of waiting for a click.</summary>
     Private Shared Function OnWizard(ByVal act As Action(Of Form), ByVal shown As List(Of String)) As Timer
+        ' Windows that earlier tests left open are not this run's.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            f.Close()
+        Next
         Dim t As New Timer With {.Interval = 300}
         Dim done As Boolean = False
         AddHandler t.Tick, Sub()
