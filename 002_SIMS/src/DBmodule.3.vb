@@ -44,7 +44,7 @@ Partial Module DBmodule
                         ' rows takes at least 60 s.
                         Thread.Sleep(3000)
                     Next
-                Catch vbEX As Exception
+                Catch vbEX As Exception When Not TypeOf vbEX Is ThreadAbortException ' the program is closing
                     MessageBox.Show(vbEX.Message, "Error Sending SMS")
                 End Try
             End If

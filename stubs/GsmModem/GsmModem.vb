@@ -21,7 +21,7 @@ Public Class GsmModem
 
     Public Sub Start()
         File.Delete(port) : File.Delete(port & ".modem")
-        socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & port & " pty,raw,echo=0,link=" & port & ".modem") With {.UseShellExecute = False})
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,ignoreeof,link=" & port & " pty,raw,echo=0,ignoreeof,link=" & port & ".modem") With {.UseShellExecute = False})
         For i = 1 To 50
             If File.Exists(port) AndAlso File.Exists(port & ".modem") Then Exit For
             Thread.Sleep(100)
@@ -45,7 +45,12 @@ Public Class GsmModem
                             fs.Flush()
                         End Sub
             Do
-                Dim c As Integer = fs.ReadByte()
+                Dim c As Integer
+                Try
+                    c = fs.ReadByte()
+                Catch ex As IOException ' socat has gone: the modem is unplugged
+                    c = -1
+                End Try
                 If c < 0 Then Exit Do
                 If number IsNot Nothing Then
                     If c = 26 Then
