@@ -209,7 +209,7 @@ Partial Public Class AcadClassesPanel
         End If
     End Function
     Sub Label1Click(sender As Object, e As EventArgs)
-        HideShowClassesToolStripMenuItemClick(Nothing, Nothing)
+        ShowHideClassesToolStripMenuItemClick(Nothing, Nothing)
     End Sub
 
     Sub AddStreamToolStripMenuItemClick(sender As Object, e As EventArgs)
@@ -391,7 +391,6 @@ Partial Public Class AcadClassesPanel
     Sub ToolStripMenuItem4Click(sender As Object, e As EventArgs)
         Dim cls As New Check_competency_inconsistency()
         cls.ShowDialog(Me.FindForm)
-        cls.ShowDialog()
         cls.Dispose()
     End Sub
 

@@ -301,7 +301,7 @@ Partial Module DBmodule
 
         With db
             For y = 0 To .Height - ne - 1
-                For x = 0 To .Width - ne - 1
+                For x As Integer = 0 To .Width - ne - 1
                     cf = .GetPixel(x, y)
                     cb = .GetPixel(x + ne, y + yep)
 
@@ -433,7 +433,7 @@ Partial Module DBmodule
 
             If dt.Rows.Count > 0 Then rs = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES " & se
 
-            Dim feeSum As Object = DSum("fee_setup", "amount", crit, False)
+            Dim feeSum As Object = DSum("fee_setup", "amount", crit & " AND (gender = 0 OR gender = " & gen & ") AND (status = 0 OR status = " & reptr & ")", False)
             If feeSum Is DBNull.Value Then
                 aday = 0
             Else
@@ -503,7 +503,7 @@ Partial Module DBmodule
         ' With dynamic exams the name comes from the exam table by id. An unknown id gives an
         ' empty string.
         If DynamicExams = True Then
-            For x = 0 To SDS.Tables("exam").Rows.Count - 1
+            For x As Integer = 0 To SDS.Tables("exam").Rows.Count - 1
                 If SDS.Tables("exam").Rows(x)("id") = seqval Then
                     seqname = SDS.Tables("exam").Rows(x)("e_name")
                     Exit For

@@ -148,8 +148,10 @@ Partial Public Class DataMigration
         Dim CurrPro As Integer = comboBox1.SelectedValue
         ' The hashtable always holds all four keys, so fields a provider does not show reach the
         ' constructor as "".
-        Using ld As New TalneVel(def("server"), def("db"), def("uid"), def("pwd"), CurrPro)
+        Using ld As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), CurrPro)
             Try
+                ' Taken before opening: once open, the drivers leave the password out of it.
+                Dim srcConnStr As String = ld.Connection.ConnectionString
                 ld.OpenConnection()
                 Dim notes() As String = {Nothing, Nothing, Nothing, "Table", Nothing}
                 dt = ld.Connection.GetSchema("TABLES")
@@ -159,6 +161,9 @@ Partial Public Class DataMigration
                         ' Provider 0 is read through OLE DB (see ReadColumns), and its system
                         ' tables named MSys... are filtered out of the table list.
                         dv.RowFilter = "NOT (TABLE_NAME like 'MSys%')"
+                    Case 4
+                        ' MySQL lists the tables of every database on the server.
+                        dv.RowFilter = "TABLE_SCHEMA = '" & def("db") & "'"
                 End Select
 
                 dt = dv.ToTable
@@ -171,7 +176,7 @@ Partial Public Class DataMigration
                     Dim tb As New DatabaseSchemaClass.table(dt.Rows(i)("TABLE_NAME"))
                     Dbs.Tables.Add(tb)
                 Next
-                ReadColumns(ld.Connection.ConnectionString, CurrPro)
+                ReadColumns(srcConnStr, CurrPro)
                 For i As Integer = 0 To dt.Rows.Count - 1
                 Next
                 ld.CloseConnection()
@@ -179,7 +184,7 @@ Partial Public Class DataMigration
                 MessageBox.Show(ex.Message, "Error Reading Source Database")
             End Try
         End Using
-        Using mg As New TalneVel(curr("server"), curr("db"), curr("uid"), curr("pwd"), comboBox2.SelectedValue)
+        Using mg As New TalneVel2(curr("server"), curr("db"), curr("uid"), curr("pwd"), comboBox2.SelectedValue)
 
             Try
 
@@ -190,9 +195,10 @@ Partial Public Class DataMigration
                 For i As Integer = 0 To dt.Rows.Count - 1
                     Dim tn As String = dt.Rows(i).Item("TABLE_NAME")
                     Dim tables As New DataTable
+                    mg.ExecuteTransaction(Dbs.GetTableSchema(Dbs.Tables(i), comboBox2.SelectedValue))
                     ' Each table's rows are read over a fresh source connection, built from the
                     ' same input values as the schema pass.
-                    Using ldf As New TalneVel(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
+                    Using ldf As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
                         Try
                             ldf.SQL = "SELECT * FROM " & tn
                             ldf.FillDataTable(tables, False)
@@ -246,6 +252,10 @@ Partial Public Class DataMigration
                                             bb = bb.Replace("'", "''")
                                             Q.Append("'" & bb & "'")
                                         Case "byte[]"
+                                            Dim hx As String = ConvertByteArrayToHexString(tables.Rows(r)(c))
+                                            hx = If(hx = "", "", hx.Substring(2))
+                                            ' PostgreSQL reads bytea from '\x..'; MySQL and SQLite take X'..'.
+                                            Q.Append(If(comboBox2.SelectedValue = 5, "'\x" & hx & "'", "X'" & hx & "'"))
                                         Case "int16", "int32", "int64", "single", "uint16", "uint32", "uint64", "decimal", "double"
                                             Q.Append(tables.Rows(r)(c).ToString)
                                         Case "datetime"
@@ -270,7 +280,7 @@ Partial Public Class DataMigration
                                         Case Else
                                             Dim v As String = tables.Rows(r)(c).ToString()
                                             v = v.Replace("'", "''")
-                                            Q.Append(ct & "'" & v & "'")
+                                            Q.Append("'" & v & "'")
                                     End Select
                                 Catch ex As Exception
                                     MessageBox.Show(ex.Message, ct & " - Error Converting Types")
@@ -280,8 +290,7 @@ Partial Public Class DataMigration
                         Q.Append(")")
                     Next
                     Q.Append(";")
-                    If tables.Rows.Count > 0 AndAlso tables.Rows.Count = 1 Then
-                    End If
+                    If tables.Rows.Count > 0 Then mg.ExecuteTransaction(Q.ToString)
                 Next
 
                 mg.CommitTransaction()
@@ -300,7 +309,7 @@ Partial Public Class DataMigration
     ''' </summary>
     Public Sub ReadColumns(connstr As String, type As Integer)
         For i As Integer = 0 To Dbs.Tables.Count - 1
-            Using gdb As New TalneVel(connstr, type)
+            Using gdb As New TalneVel2(connstr, type)
 
                 Try
 
@@ -320,7 +329,6 @@ Partial Public Class DataMigration
                             dv.Sort = "ORDINAL_POSITION ASC"
                             dt = dv.ToTable
 
-                            DisplayTable(dt)
                             Dim cln As New Collections.Hashtable
                             For ir As Integer = 0 To dt.Rows.Count - 1
                                 Dim col As New DatabaseSchemaClass.Column(dt.Rows(ir).Item("COLUMN_NAME").ToString())
@@ -391,6 +399,13 @@ Partial Public Class DataMigration
 
                                 col.PrimaryKey = IIf(dt.Rows(ir).Item("Key").ToString = "PRI", True, False)
                                 col.DefaultValue = dt.Rows(ir).Item("Default").ToString
+                                ' SHOW COLUMNS gives defaults unquoted, and GetTableSchema writes them as
+                                ' they are: text is quoted here, current_timestamp() made standard.
+                                If col.DefaultValue.ToLower.StartsWith("current_timestamp") Then
+                                    col.DefaultValue = "CURRENT_TIMESTAMP"
+                                ElseIf col.DefaultValue <> "" Then
+                                    col.DefaultValue = "'" & col.DefaultValue.Replace("'", "''") & "'"
+                                End If
                                 ' Only an Extra value exactly equal to "auto_increment" marks the
                                 ' column as auto-numbered.
                                 col.AutoNumber = IIf(dt.Rows(ir).Item("Extra").ToString = "auto_increment", True, False)
@@ -440,10 +455,6 @@ Partial Public Class DataMigration
 
                     End Select
                     dt.TableName = Dbs.Tables(i).TableName
-                    If i < 4 Then
-                        MsgBox(Dbs.GetCreateSQL(comboBox2.SelectedValue))
-                        DisplayTable(dt)
-                    End If
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Error Reading Database Fields")
                 End Try

@@ -15,7 +15,7 @@ Public Class MainForm
     Private _parentsControl As student_parents
     Private _progress As ProcessProgress
     Private current As Control
-    Private dbs As DataTable
+    Friend dbs As DataTable
 
     Public Sub New()
         InitializeComponent()
@@ -34,7 +34,7 @@ Public Class MainForm
         SecurityX = New Hashtable
         classes_cache = New DataTable
         SDS = New DataSet
-        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam"}
+        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam", "gender", "staff"}
             SDS.Tables.Add(t)
         Next
         lng = SaveSettings.GetSetting("lang", "en")
@@ -42,6 +42,7 @@ Public Class MainForm
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
+        ReportsStart.SetPrintGlobals()
     End Sub
 
     Sub MainFormLoad(sender As Object, e As EventArgs)
@@ -52,7 +53,8 @@ Public Class MainForm
             If TypeOf r Is Boolean Then Exit For
             r = TestConnect()
         Next
-        If Not TypeOf r Is Boolean Then
+        ' An unknown database means the server answers: a blank server gets its first school from the login screen.
+        If Not TypeOf r Is Boolean AndAlso Not r.ToString.Contains("Unknown database") Then
             If MsgBox("The database server does not answer:" & vbCrLf & r.ToString & vbCrLf & vbCrLf & "Open the repair wizard?", MsgBoxStyle.YesNo, "SIMS") = MsgBoxResult.Yes Then
                 Dim f As New mysql_repair
                 f.ShowDialog(Me)
@@ -79,7 +81,7 @@ Public Class MainForm
             Dim p As DataTable = getdatatable("SELECT * FROM profile WHERE id = 1", name, False)
             Dim o As DataTable = getdatatable("SELECT val FROM settings WHERE id = 76", name, False)
             Dim school As String = name, ro As Boolean = False
-            If p.Rows.Count > 0 Then
+            If p.Rows.Count > 0 AndAlso p.Columns.Contains("sch_name") Then
                 Dim s As String() = p.Rows(0)("sch_name").ToString.Split("|"c)(0).Split("*"c)
                 If s(s.Length - 1) <> "" Then school = s(s.Length - 1)
                 If p.Columns.Contains("online_read_only") AndAlso Not IsDBNull(p.Rows(0)("online_read_only")) Then ro = CBool(p.Rows(0)("online_read_only"))
@@ -120,9 +122,9 @@ Public Class MainForm
     End Sub
 
     Sub BtnInstallClick(sender As Object, e As EventArgs)
-        Dim f As New Install_form
-        f.ShowDialog(Me)
-        f.Dispose()
+        Dim name As String = InputX(Me, "New school database name (with ""simsdb"")").Trim
+        If name = "" Then Exit Sub
+        If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
     End Sub
 
@@ -170,7 +172,7 @@ Public Class MainForm
             Case Else : AccessLevel = "User"
         End Select
         sch = If(dt.Columns.Contains("sections_id") AndAlso Val(r("sections_id").ToString) > 0, CInt(r("sections_id")), CInt(Val(SaveSettings.GetSetting("sch", "1"))))
-        lng = SaveSettings.GetSetting("lang", "en")
+        lng = If(dt.Columns.Contains("lang") AndAlso r("lang").ToString <> "", r("lang").ToString, SaveSettings.GetSetting("lang", "en"))
         LoggedIn = True
         Return True
     End Function
@@ -201,6 +203,14 @@ Public Class MainForm
         _progress.Dispose()
         TestGrade()
         Cache_All_Classes()
+        ' The lists the forms' combo boxes read from the cache.
+        LoadData("classes", "sections_id=" & sch, "level")
+        LoadData("series", "sections_id=" & sch, "series_name")
+        LoadData("streams", "", "name")
+        LoadData("sections", "", "")
+        LoadData("gender", "", "")
+        LoadData("subject_type", "", "")
+        LoadData("staff", "del=false", "tname")
         statusLabel.Text = SchData(1) & "   |   " & db & "   |   " & CurrUsername & "   |   " & lstate
         Me.Text = "SIMS - " & SchData(1)
         menuStrip1.Visible = True
@@ -211,6 +221,46 @@ Public Class MainForm
     Public Sub abort()
         _exit = True
     End Sub
+
+#Region "admin: the administration menu"
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
+        mnuSecurity.Visible = SecurityVal(63)
+        mnuDbUsers.Visible = SecurityVal(65)
+        mnuBackupPictures.Visible = SecurityVal(64)
+        mnuRestorePictures.Visible = SecurityVal(64)
+        mnuReceivePhotos.Visible = SecurityVal(64)
+    End Sub
+
+    Sub MnuSecurityClick(sender As Object, e As EventArgs)
+        Dim f As New SecurityTemplate
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuDbUsersClick(sender As Object, e As EventArgs)
+        Dim f As New Database_Users
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Backup_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuRestorePicturesClick(sender As Object, e As EventArgs)
+        Dim f As New Restore_Pictures
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceivePhotosClick(sender As Object, e As EventArgs)
+        mnuReceivePhotos.Checked = Not mnuReceivePhotos.Checked
+        If mnuReceivePhotos.Checked Then StartReceivingPhotos() Else AbortReceivingPhotos()
+    End Sub
+#End Region
 
     Sub MnuLogoutClick(sender As Object, e As EventArgs)
         If Not LeaveMarks() Then Exit Sub
@@ -385,6 +435,49 @@ Public Class MainForm
         End If
     End Sub
 
+#Region "students: mnuStudents items"
+    ''' <summary>Finance is closed to users other than the super administrator when ShieldFinance is set, as at registration.</summary>
+    Private Function FinanceAllowed() As Boolean
+        Return LoggedIn AndAlso (RoleID = 1 OrElse Not ShieldFinance(""))
+    End Function
+
+    Sub MnuNewStudentClick(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        ' Without a class the student form offers the class after saving (Direct_Register).
+        Dim f As New Student
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuReceiptsClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New payment_search
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuBanksClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New Banks
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuFeeRepairClick(sender As Object, e As EventArgs)
+        If Not FinanceAllowed() Then Exit Sub
+        Dim f As New FeeInconsistencyRemoval
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuShieldFinanceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim f As New Shield_Finance
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+#End Region
+
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
     Public Function LoadClassesHastable() As Hashtable
         Return ClassHashtable()
@@ -399,6 +492,85 @@ Public Class MainForm
     Public Sub ImportMarksFromExcelWorkbookToolStripMenuItemClick(sender As Object, e As EventArgs)
         _marksControl.ImportWorkBook()
     End Sub
+
+#Region "academic: mnuAcademic items"
+    Private Sub ShowAcademic(f As Form)
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+    Sub MnuAcadAcademicYearClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Academic_Year)
+    End Sub
+    Sub MnuAcadTermsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Terms)
+    End Sub
+    Sub MnuAcadClassesSettingsClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Classes_Settings)
+    End Sub
+    Sub MnuAcadSubjectsAddClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Subjects_Add)
+    End Sub
+    Sub MnuAcadsubjecttypesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New subject_types)
+    End Sub
+    Sub MnuAcadStaffImportClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_Import)
+    End Sub
+    Sub MnuAcadStaffoffdaysClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Staff_off_days)
+    End Sub
+    Sub MnuAcadTTFormClick(sender As Object, e As EventArgs)
+        ShowAcademic(New TTForm)
+    End Sub
+    Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Class_Timetable)
+    End Sub
+    Sub MnuAcadTReferenceClick(sender As Object, e As EventArgs)
+        ShowAcademic(New T_Reference)
+    End Sub
+    Sub MnuAcadCheckregistrationinconsistenciesClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Check_registration_inconsistencies)
+    End Sub
+    Sub MnuAcadConcurrentClick(sender As Object, e As EventArgs)
+        Dim g As New AddConcurrentGroup
+        g.ShowDialog(Me)
+        If g.OK Then
+            ' The new group is the highest gid; its classes are ticked in concurrent_subjects.
+            Dim f As New concurrent_subjects
+            f.gid = CInt(Val(DMax("concurrent_subjects", "gid", "", False).ToString))
+            ShowAcademic(f)
+        End If
+        g.Dispose()
+    End Sub
+    Sub MnuAcadStaffClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Select_Teacher)
+    End Sub
+    Sub MnuAcadTeacherLoadClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New AddTeacherSubject
+            f.teacher = t.SID
+            f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+    Sub MnuAcadStudentMarksClick(sender As Object, e As EventArgs)
+        ' A student found by name, then his marks of the current term.
+        Dim t As New Select_Student
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Students_subjects_edit
+            f.SID = t.SID
+            f.t = CurrentTerm
+            f.label2.Text = t.TN
+            f.label4.Text = CurrentClass(t.SID, 1)
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+#End Region
 
 #Region " marks: menu items "
     Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
@@ -426,4 +598,34 @@ Public Class MainForm
     End Sub
 #End Region
 
+#Region "reports area"
+    Sub MnuReportSettingsClick(sender As Object, e As EventArgs)
+        Using f As New ReportSettings
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Sub MnuIDCardsClick(sender As Object, e As EventArgs)
+        Using f As New Student_ID_Cards
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Transcript of one student: the years and classes of the student, one page per cycle.
+    ''' </summary>
+    Sub MnuTranscriptClick(sender As Object, e As EventArgs)
+        Dim sid As String = InputBox("Registration number of the student", "Transcript")
+        If sid = "" Then Return
+        Dim pages As New Dictionary(Of String, Hashtable)
+        For Each r As DataRow In ParamTable("SELECT acadyears_id, class_series_classes_id, cycle FROM registration INNER JOIN classes ON (class_series_classes_id=classes.id) WHERE students_snum=@p0 ORDER BY acadyears_id", sid).Rows
+            Dim cyc As String = r("cycle").ToString()
+            If Not pages.ContainsKey(cyc) Then pages(cyc) = New Hashtable
+            pages(cyc)(CInt(r("acadyears_id"))) = r("class_series_classes_id")
+        Next
+        Using t As New Transcript
+            t.PrintTranscript(sid, pages.Values.ToList())
+        End Using
+    End Sub
+#End Region
 End Class
