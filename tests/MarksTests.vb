@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports OfficeOpenXml
 Imports SIMS
 
@@ -6,71 +5,45 @@ Imports SIMS
 Module MarksDb
     Public Const Name As String = "marks_simsdb_test"
 
-    Public Sub Drop()
-        If CInt(TestDb.Scalar("SELECT COUNT(*) FROM information_schema.schemata WHERE schema_name = '" & Name & "'")) > 0 Then TestDb.Exec("DROP DATABASE " & Name)
-    End Sub
-
     Public Sub Fresh()
-        Drop()
-        TestDb.Exec("CREATE DATABASE " & Name & " CHARACTER SET utf8mb4")
-        For Each s As String In MarksSchema.Statements()
-            TestDb.Exec(s, Name)
-        Next
-        TestDb.Exec("INSERT INTO acadyears (id, academic_year) VALUES (1, '2025/2026');" &
-            "INSERT INTO sections (id, identifier) VALUES (1, 'GEN'); INSERT INTO classes (id, classname, level, sections_id, cycle) VALUES (1, 'Form 1', 1, 1, 1);" &
-            "INSERT INTO series (id, series_name) VALUES (1, '-'); INSERT INTO streams (id, name) VALUES (1, 'A'); INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 1);" &
-            "INSERT INTO subjects (id, subject_title) VALUES (1, 'Mathematics'), (2, 'English');" &
+        MainForm.SetGlobals()
+        TestDb.SchoolDb(Name)
+        DBmodule.CurrentAcadYear = 1 : DBmodule.CurrentTerm = 1 : DBmodule.CurrentSeq = 1 : DBmodule.exm = False : DBmodule.exam_p = 50
+        DBmodule.lng = "en" : DBmodule._pm = 10 : DBmodule.AccessLevel = "Admin" : DBmodule.RoleID = 1 : DBmodule.CurrUserNum = "T1" : DBmodule.sch = 1
+        DBmodule.Schoolnames = {"GOVERNMENT HIGH SCHOOL", "GHS", "GHS", "GHS"}
+        TestDb.WithDialogs(Sub()
+                               CheckSecurityTemplates() : CheckIDcardTable() : DB_Structure.UPdataDB(1)
+                           End Sub)
+        TestDb.Exec("INSERT INTO sections (id, identifier) VALUES (1, 'GEN'); INSERT INTO classes (id, classname, level, sections_id, cycle) VALUES (1, 'Form 1', 1, 1, 1);" &
+            "INSERT INTO series (id, series_name, sections_id) VALUES (1, '-', 1); INSERT INTO streams (id, name) VALUES (1, 'A'); INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 1);" &
+            "INSERT INTO subjects (id, subject_title, sections_id) VALUES (1, 'Mathematics', 1), (2, 'English', 1);" &
             "INSERT INTO subject_offers (ay_id, classes_id, series_id, subjects_id, coef) VALUES (1, 1, 1, 1, 3), (1, 1, 1, 2, 2);" &
+            "UPDATE subject_offers SET seq1percent = 25, seq2percent = 25, ex1percent = 50;" &
             "INSERT INTO students (snum, sname, dob) VALUES ('S1', 'Alice', '2010-01-05'), ('S2', 'Bob', '2010-02-06'), ('S3', 'Carl', '2010-03-07');" &
             "INSERT INTO registration (acadyears_id, students_snum, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES (1, 'S1', 1, 1, 1), (1, 'S2', 1, 1, 1), (1, 'S3', 1, 1, 1);" &
             "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, coef, seq1, seq2, exam1) VALUES " &
             "(1, 'S1', 1, 1, 3, 12, 14, 10), (1, 'S2', 1, 1, 3, 8, 6, 9), (1, 'S3', 1, 1, 3, 15, 11, 16), (1, 'S1', 2, 1, 2, 16, NULL, 8), (1, 'S2', 2, 1, 2, NULL, NULL, NULL), (1, 'S3', 2, 1, 2, NULL, NULL, NULL);" &
             "INSERT INTO grading (cycle, lm, grade, remark_en, remark_fr, points) VALUES (1, 16, 'A', 'Very good', 'Tres bien', 4), (1, 14, 'B', 'Good', 'Bien', 3), (1, 10, 'C', 'Fair', 'Passable', 2);" &
-            "INSERT INTO remark (id, remark_en, remark_fr, third, lb, ub) VALUES (1, 'Promoted', 'Admis', 0, 10, 20), (2, 'Warned', 'Averti', 0, 0, 10);" &
+            "UPDATE remark SET lb = 10, ub = 20 WHERE id = 1; UPDATE remark SET lb = 0, ub = 10 WHERE id = 2; UPDATE remark SET lb = 0, ub = 0 WHERE id = 3;" &
             "INSERT INTO settings (id, val) VALUES (1, '10');" &
             "INSERT INTO staff (tnum, tname, upassword) VALUES ('T1', 'Mr Maths', 'pw'), ('T2', 'Ms English', 'pw');" &
-            "INSERT INTO class_teachers (subjects_id, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, staff_tnum) VALUES (1, 1, 1, 1, 1, 'T1'), (2, 1, 1, 1, 1, 'T2');" &
-            "INSERT INTO profile (id, acadyear_lock) VALUES (1, 0); INSERT IGNORE INTO gender (id, gender_en, gender_fr) VALUES (1, 'Male', 'Masculin');" &
-            "INSERT IGNORE INTO subject_type (id, Type_en, Type_fr) VALUES (1, 'Core', 'Base');", Name)
-        MainForm.SetGlobals()
-        DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password : DBmodule.db = Name
-        DBmodule.CurrentAcadYear = 1 : DBmodule.CurrentTerm = 1 : DBmodule.CurrentSeq = 1 : DBmodule.exm = False : DBmodule.exam_p = 50
-        DBmodule.lng = "en" : DBmodule._pm = 10 : DBmodule.AccessLevel = "Admin" : DBmodule.RoleID = 1 : DBmodule.CurrUserNum = "T1" : DBmodule.sch = 1
-        DBmodule.Schoolnames = {"GOVERNMENT HIGH SCHOOL", "GHS", "GHS", "GHS"}
+            "INSERT INTO class_teachers (subjects_id, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, staff_tnum) VALUES (1, 1, 1, 1, 1, 'T1'), (2, 1, 1, 1, 1, 'T2');", Name)
     End Sub
 
     Public Function Value(sql As String) As Object
         Return TestDb.Scalar(sql, Name)
     End Function
 
-    ''' <summary>The values of sql with {0} replaced by each item, joined by commas (string results of computed columns do not read back through this driver).</summary>
+    ''' <summary>The values of sql with {0} replaced by each item, joined by commas.</summary>
     Public Function Values(sql As String, ParamArray items As String()) As String
         Return String.Join(",", items.Select(Function(i) Value(String.Format(sql, i)).ToString))
     End Function
 
     ''' <summary>A private field of the program's object (grids and tables the forms keep to themselves).</summary>
     Public Function Field(o As Object, n As String) As Object
-        Return o.GetType().GetField(n, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
+        Return o.GetType().GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(o)
     End Function
 
-    ''' <summary>Closes the message boxes, timed messages and print dialogs the code opens while f runs.</summary>
-    Public Sub Dismissing(f As Action)
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               For Each w As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If w.Modal Then
-                                       Console.WriteLine("closed [" & w.Text & "] " & String.Join(" ", w.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(w)))))
-                                       w.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            f()
-        Finally
-            t.Stop()
-        End Try
-    End Sub
 End Module
 
 Public Class MarksTests
@@ -81,7 +54,7 @@ Public Class MarksTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        MarksDb.Drop()
+        TestDb.Exec("DROP DATABASE IF EXISTS " & MarksDb.Name & "; DROP DATABASE IF EXISTS " & MarksDb.Name & "_pictures")
     End Sub
 
     ' Job 1 and the marks rules: typed marks are saved, a mark outside 0-20 keeps the stored one, a blank clears it.
@@ -99,7 +72,7 @@ Public Class MarksTests
         row("S1").Cells("as1").Value = "12.5"
         row("S2").Cells("as1").Value = "25"
         row("S3").Cells("as2").Value = ""
-        MarksDb.Dismissing(Sub() mf.SmClick(mf.sm1, EventArgs.Empty))
+        TestDb.WithDialogs(Sub() mf.SmClick(mf.sm1, EventArgs.Empty))
         Assert.Equal(12.5D, CDec(MarksDb.Value("SELECT seq1 FROM results WHERE registration_students_snum='S1' AND subjects_id=1")))
         Assert.Equal(8D, CDec(MarksDb.Value("SELECT seq1 FROM results WHERE registration_students_snum='S2' AND subjects_id=1")))
         Assert.IsType(Of DBNull)(MarksDb.Value("SELECT seq2 FROM results WHERE registration_students_snum='S3' AND subjects_id=1"))
@@ -110,19 +83,21 @@ Public Class MarksTests
     Public Sub GradesAndDecisionsByRange()
         Dim ng As New NewGrade With {.cycle = 1, .insert = True, .suprm = 10}
         ng.textBox1.Text = "D" : ng.textBox2.Text = "5" : ng.textBox3.Text = "Weak"
-        ng.Button1Click(Nothing, Nothing)
+        Assert.Empty(TestDb.WithDialogs(Sub() ng.Button1Click(Nothing, Nothing)))
         Assert.True(ng.OK)
         Assert.Equal({"A", "B", "C", "D", ""}, {MGrade(16), MGrade(15.99), MGrade(10), MGrade(7), MGrade(4)})
         Dim bad As New NewGrade With {.cycle = 1, .insert = True, .suprm = 5}
         bad.textBox1.Text = "E" : bad.textBox2.Text = "6"
-        MarksDb.Dismissing(Sub() bad.Button1Click(Nothing, Nothing))
+        TestDb.WithDialogs(Sub() bad.Button1Click(Nothing, Nothing))
         Assert.False(bad.OK)
 
         Dim dr As New Decision_Ranges
         dr.sData.Columns.Add("snum") : dr.sData.Columns.Add("av", GetType(Decimal))
         dr.sData.Rows.Add("S1", 12.4D) : dr.sData.Rows.Add("S2", 7D) : dr.sData.Rows.Add("S3", 10D)
-        dr.Decision_RangesLoad(Nothing, Nothing)
-        dr.Button2Click(Nothing, Nothing)
+        Assert.Empty(TestDb.WithDialogs(Sub()
+                                            dr.Decision_RangesLoad(Nothing, Nothing)
+                                            dr.Button2Click(Nothing, Nothing)
+                                        End Sub))
         Assert.True(dr.OK)
         Assert.Equal("1,2,1", MarksDb.Values("SELECT ccd1 FROM registration WHERE students_snum = '{0}'", "S1", "S2", "S3"))
     End Sub
@@ -167,7 +142,7 @@ Public Class MarksTests
     <Fact>
     Public Sub MasterSheetAveragesAndRanks()
         Using ms As New MasterSheet With {.cls = 1, .ser = 1, .strm = 1}
-            MarksDb.Dismissing(Sub() ms.PrintMasterSheet(3))
+            TestDb.WithDialogs(Sub() ms.PrintMasterSheet(3))
             Dim dt As DataTable = CType(MarksDb.Field(ms, "DT"), DataTable)
             Dim n As Integer = dt.Columns.Count
             Dim st = Function(s As String) dt.Rows.Cast(Of DataRow).First(Function(r) r(0).ToString = s)
@@ -181,7 +156,7 @@ Public Class MarksTests
     <Fact>
     Public Sub ResultSummaryShowsAverages()
         Dim f As New StudentResultSummary
-        MarksDb.Dismissing(Sub() f.TerminalStatsLoad(Nothing, Nothing))
+        TestDb.WithDialogs(Sub() f.TerminalStatsLoad(Nothing, Nothing))
         Dim g As DataGridView = CType(f.Controls.Find("dataGridView1", True)(0), DataGridView)
         Dim s1 As String = String.Join("|", g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(1).FormattedValue.ToString = "S1").Cells.Cast(Of DataGridViewCell).Select(Function(c) c.FormattedValue.ToString))
         ' Seq 1: (12x3 + 16x2)/5; Exam 1: (10x3 + 8x2)/5.
@@ -199,8 +174,8 @@ Public Class MarksTests
         Dim r As DataGridViewRow = g.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells(0).Value.ToString = "S1")
         Assert.Equal(11.17D, CDec(r.Cells(2).Value))
         r.Cells(4).Value = "4" : r.Cells(6).Value = True : r.Cells(9).Value = 1
-        MarksDb.Dismissing(Sub() cc.Button1Click(Nothing, Nothing))
-        Assert.Equal("4,True,1", MarksDb.Values("SELECT {0} FROM registration WHERE students_snum='S1'", "abs1", "warn1", "ccd1"))
+        TestDb.WithDialogs(Sub() cc.Button1Click(Nothing, Nothing))
+        Assert.Equal("4,1,1", MarksDb.Values("SELECT {0} FROM registration WHERE students_snum='S1'", "abs1", "warn1", "ccd1"))
     End Sub
 
     ' Job 8: the per-subject honour roll reads the subjects of each class and their best students.
