@@ -15,7 +15,7 @@ Public Class AdminTests
         DBmodule.server = TestDb.Server : DBmodule.uid = TestDb.User : DBmodule.pwd = TestDb.Password
         SaveSettings.SettingsFile = Path.Combine(Path.GetTempPath(), "admin_tests.simsettings")
         File.Delete(SaveSettings.SettingsFile)
-        LoggedIn = False : RoleID = 1 : Pics_in_schoolDB = False
+        LoggedIn = False : RoleID = 1 : Pics_in_schoolDB = False : CurrentAcadYear = 1
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -41,10 +41,12 @@ Public Class AdminTests
         Dim busy As New HashSet(Of Form)
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If f.Modal AndAlso f.Visible AndAlso busy.Add(f) Then
-                                       act(f)
-                                       busy.Remove(f)
-                                   End If
+                                   ' Posted, so that a dialog act opens in turn is seen by the next tick.
+                                   Dim g As Form = f
+                                   If g.Modal AndAlso g.Visible AndAlso busy.Add(g) Then g.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                                            act(g)
+                                                                                                                            busy.Remove(g)
+                                                                                                                        End Sub))
                                Next
                            End Sub
         t.Start()
@@ -58,9 +60,17 @@ Public Class AdminTests
     ''' <summary>Notes and closes a message box (a No to a question).</summary>
     Private Sub CloseBoxes(f As Form)
         Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+        SyncLock boxes
+            boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+        End SyncLock
         f.Close()
     End Sub
+
+    Private Function HasBox(text As String) As Boolean
+        SyncLock boxes
+            Return boxes.Any(Function(b) b.Contains(text))
+        End SyncLock
+    End Function
 
     Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
         Return CType(parent.Controls.Find(name, True)(0), T)
@@ -161,13 +171,13 @@ Public Class AdminTests
         Dim dir As String = Path.Combine(Path.GetTempPath(), "admin_bkl")
         Dim dbDir As String = Path.Combine(dir, DBmodule.db)
         Directory.CreateDirectory(Path.Combine(dbDir, "Hourly"))
-        Dim cs As String = TestDb.ConnStr(DBmodule.db)
         ' Made by 001_Autobackup4x's own code: the daily full backup, then the hourly one.
         Autobackup_4.x.XModule.server = TestDb.Server : Autobackup_4.x.XModule.uid = TestDb.User : Autobackup_4.x.XModule.pwd = TestDb.Password
         Autobackup_4.x.XModule.Dir = dir
         Autobackup_4.x.XModule.CreateBackup(DBmodule.db)
         TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
         Autobackup_4.x.XModule.CreateHourly(DBmodule.db)
+        Assert.Equal("", Autobackup_4.x.XModule.ErrorMsg)
         TestDb.Exec("DROP DATABASE admin_restore_simsdb")
         File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><bkl>" & dir & "</bkl></Settings></config>")
         Dim w As New mysql_repair
@@ -209,11 +219,12 @@ Public Class AdminTests
             Using a As New Npgsql.NpgsqlDataAdapter("SELECT * FROM classes ORDER BY id", c) : a.Fill(t) : End Using
             Assert.Equal(2, t.Rows.Count)
             Assert.Equal("O'Level", t.Rows(1)("cname"))
-            Assert.Equal(1500.5D, t.Rows(0)("fee"))
+            Assert.Equal(1500.5D, CDec(t.Rows(0)("fee")))
             Assert.Equal(True, t.Rows(0)("active"))
             Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
             Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
         End Using
+        Npgsql.NpgsqlConnection.ClearAllPools()
         Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
             c.Open()
             Using cmd As New Npgsql.NpgsqlCommand("DROP DATABASE admin_mig", c) : cmd.ExecuteNonQuery() : End Using
@@ -249,7 +260,8 @@ Public Class AdminTests
                                      b.Show()
                                      b.Button1Click(Nothing, Nothing)
                                      Dim t0 As Date = Now
-                                     While Not boxes.Any(Function(x) x.Contains("backedup")) AndAlso Now < t0.AddSeconds(20)
+                                     ' The export reports from its own thread.
+                                     While Not HasBox("backedup") AndAlso Now < t0.AddSeconds(20)
                                          Application.DoEvents()
                                      End While
                                  End Sub)
@@ -273,9 +285,11 @@ Public Class AdminTests
         Directory.Delete(dir, True)
     End Sub
 
-    ''' <summary>Answers the folder dialog with dir.</summary>
+    ''' <summary>Answers Mono's folder dialog with dir.</summary>
     Private Shared Sub SetFolder(d As Form, dir As String)
-        Throw New NotImplementedException(d.GetType.FullName)
+        Dim fb = CType(d.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), FolderBrowserDialog)
+        fb.SelectedPath = dir
+        d.DialogResult = DialogResult.OK
     End Sub
 
     <Fact>

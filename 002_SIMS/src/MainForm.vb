@@ -15,7 +15,7 @@ Public Class MainForm
     Private _parentsControl As student_parents
     Private _progress As ProcessProgress
     Private current As Control
-    Private dbs As DataTable
+    Friend dbs As DataTable
 
     Public Sub New()
         InitializeComponent()
@@ -34,7 +34,7 @@ Public Class MainForm
         SecurityX = New Hashtable
         classes_cache = New DataTable
         SDS = New DataSet
-        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam"}
+        For Each t As String In New String() {"classes", "sections", "series", "streams", "subject_type", "exam", "gender", "staff"}
             SDS.Tables.Add(t)
         Next
         lng = SaveSettings.GetSetting("lang", "en")
@@ -42,6 +42,7 @@ Public Class MainForm
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
+        ReportsStart.SetPrintGlobals()
     End Sub
 
     Sub MainFormLoad(sender As Object, e As EventArgs)
@@ -52,7 +53,8 @@ Public Class MainForm
             If TypeOf r Is Boolean Then Exit For
             r = TestConnect()
         Next
-        If Not TypeOf r Is Boolean Then
+        ' An unknown database means the server answers: a blank server gets its first school from the login screen.
+        If Not TypeOf r Is Boolean AndAlso Not r.ToString.Contains("Unknown database") Then
             If MsgBox("The database server does not answer:" & vbCrLf & r.ToString & vbCrLf & vbCrLf & "Open the repair wizard?", MsgBoxStyle.YesNo, "SIMS") = MsgBoxResult.Yes Then
                 Dim f As New mysql_repair
                 f.ShowDialog(Me)
@@ -79,7 +81,7 @@ Public Class MainForm
             Dim p As DataTable = getdatatable("SELECT * FROM profile WHERE id = 1", name, False)
             Dim o As DataTable = getdatatable("SELECT val FROM settings WHERE id = 76", name, False)
             Dim school As String = name, ro As Boolean = False
-            If p.Rows.Count > 0 Then
+            If p.Rows.Count > 0 AndAlso p.Columns.Contains("sch_name") Then
                 Dim s As String() = p.Rows(0)("sch_name").ToString.Split("|"c)(0).Split("*"c)
                 If s(s.Length - 1) <> "" Then school = s(s.Length - 1)
                 If p.Columns.Contains("online_read_only") AndAlso Not IsDBNull(p.Rows(0)("online_read_only")) Then ro = CBool(p.Rows(0)("online_read_only"))
@@ -120,9 +122,9 @@ Public Class MainForm
     End Sub
 
     Sub BtnInstallClick(sender As Object, e As EventArgs)
-        Dim f As New Install_form
-        f.ShowDialog(Me)
-        f.Dispose()
+        Dim name As String = InputX(Me, "New school database name (with ""simsdb"")").Trim
+        If name = "" Then Exit Sub
+        If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
     End Sub
 
@@ -170,7 +172,7 @@ Public Class MainForm
             Case Else : AccessLevel = "User"
         End Select
         sch = If(dt.Columns.Contains("sections_id") AndAlso Val(r("sections_id").ToString) > 0, CInt(r("sections_id")), CInt(Val(SaveSettings.GetSetting("sch", "1"))))
-        lng = SaveSettings.GetSetting("lang", "en")
+        lng = If(dt.Columns.Contains("lang") AndAlso r("lang").ToString <> "", r("lang").ToString, SaveSettings.GetSetting("lang", "en"))
         LoggedIn = True
         Return True
     End Function
@@ -201,6 +203,14 @@ Public Class MainForm
         _progress.Dispose()
         TestGrade()
         Cache_All_Classes()
+        ' The lists the forms' combo boxes read from the cache.
+        LoadData("classes", "sections_id=" & sch, "level")
+        LoadData("series", "sections_id=" & sch, "series_name")
+        LoadData("streams", "", "name")
+        LoadData("sections", "", "")
+        LoadData("gender", "", "")
+        LoadData("subject_type", "", "")
+        LoadData("staff", "del=false", "tname")
         statusLabel.Text = SchData(1) & "   |   " & db & "   |   " & CurrUsername & "   |   " & lstate
         Me.Text = "SIMS - " & SchData(1)
         menuStrip1.Visible = True
@@ -213,10 +223,11 @@ Public Class MainForm
     End Sub
 
 #Region "admin: the administration menu"
-    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings.</summary>
+    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings, 45 edit teacher.</summary>
     Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
         mnuSecurity.Visible = SecurityVal(63)
         mnuDbUsers.Visible = SecurityVal(65)
+        mnuContacts.Visible = SecurityVal(45)
         mnuBackupPictures.Visible = SecurityVal(64)
         mnuRestorePictures.Visible = SecurityVal(64)
         mnuReceivePhotos.Visible = SecurityVal(64)
@@ -232,6 +243,18 @@ Public Class MainForm
         Dim f As New Database_Users
         f.ShowDialog(Me)
         f.Dispose()
+    End Sub
+
+    ''' <summary>A staff member's contacts: the member is chosen in the teachers' list.</summary>
+    Sub MnuContactsClick(sender As Object, e As EventArgs)
+        Dim t As New Select_Teacher
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Contact With {.tid = t.SID}
+            f.ShowDialog(Me)
+            f.Dispose()
+        End If
+        t.Dispose()
     End Sub
 
     Sub MnuBackupPicturesClick(sender As Object, e As EventArgs)
@@ -394,6 +417,7 @@ Public Class MainForm
         If _inExpControl Is Nothing Then _inExpControl = New income_Expenditure
         ShowPanel(_inExpControl)
         _inExpControl.Income = income
+        _inExpControl.LoadGroups()
         _inExpControl.LoadIn_Exp()
     End Sub
 
@@ -542,6 +566,20 @@ Public Class MainForm
             Dim f As New AddTeacherSubject
             f.teacher = t.SID
             f.acadyear = CurrentAcadYear
+            ShowAcademic(f)
+        End If
+        t.Dispose()
+    End Sub
+    Sub MnuAcadStudentMarksClick(sender As Object, e As EventArgs)
+        ' A student found by name, then his marks of the current term.
+        Dim t As New Select_Student
+        t.ShowDialog(Me)
+        If t.selected AndAlso t.SID <> "" Then
+            Dim f As New Students_subjects_edit
+            f.SID = t.SID
+            f.t = CurrentTerm
+            f.label2.Text = t.TN
+            f.label4.Text = CurrentClass(t.SID, 1)
             ShowAcademic(f)
         End If
         t.Dispose()
