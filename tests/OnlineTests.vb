@@ -93,12 +93,13 @@ Public Class OnlineTests
         Return oc
     End Function
 
-    ''' <summary>Runs the window messages until cond holds, answering message boxes and closing finished upload dialogs as a user would.</summary>
+    ''' <summary>Runs the window messages until cond holds, closing message boxes, finished upload dialogs and any other window that shows up, as a user would.</summary>
     Private Shared Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
         Using closer As New Timer With {.Interval = 300}
             AddHandler closer.Tick, Sub()
                                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                            If f.GetType.Name = "MessageBoxForm" OrElse (TypeOf f Is ClassListProgress AndAlso f.Controls.Find("button1", True)(0).Text = "Close") Then f.Close()
+                                            If TypeOf f Is UploadLists OrElse (TypeOf f Is ClassListProgress AndAlso f.Controls.Find("button1", True)(0).Text <> "Close") Then Continue For
+                                            If f.Visible Then f.Close()
                                         Next
                                     End Sub
             closer.Start()
