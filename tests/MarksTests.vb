@@ -173,7 +173,7 @@ Public Class MarksTests
         Dim g As DataGridView = CType(cc.Controls.Find("dataGridView1", True)(0), DataGridView)
         Dim r As DataGridViewRow = g.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells(0).Value.ToString = "S1")
         Assert.Equal(11.17D, CDec(r.Cells(2).Value))
-        r.Cells(4).Value = "4" : r.Cells(6).Value = True : r.Cells(9).Value = 1
+        r.Cells(4).Value = "4" : r.Cells(6).Value = True : r.Cells(9).Value = "Good work"
         TestDb.WithDialogs(Sub() cc.Button1Click(Nothing, Nothing))
         Assert.Equal("4,1,1", MarksDb.Values("SELECT {0} FROM registration WHERE students_snum='S1'", "abs1", "warn1", "ccd1"))
     End Sub
@@ -193,7 +193,7 @@ Public Class MarksTests
     ' Job 9: the queue keeps numbers longer than 8 characters, sends through the modem, and retries a refused message.
     <Fact>
     Public Sub SmsQueueSendsThroughModem()
-        Dim port As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_modem")
+        Dim port As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_modem" & Process.GetCurrentProcess().Id)
         Dim log As String = port & ".log"
         IO.File.Delete(log)
         Dim m As New GsmModem.GsmModem(port, log, "+237000000000")
@@ -211,6 +211,7 @@ Public Class MarksTests
             Assert.Equal({"+237670000001" & vbTab & "Results are out", "+237670000002" & vbTab & "Results are out"}, IO.File.ReadAllLines(log))
         Finally
             m.Stop()
+            IO.File.Delete(log)
         End Try
     End Sub
 

@@ -9,6 +9,7 @@ Public Class ClassCouncil
     Public cls, ser, strm As Integer
     Public cn As String = ""
     Private loaded As Boolean = False
+    Private ReadOnly decisions As New Dictionary(Of String, Integer)
 
     Private ReadOnly Property Term As Integer
         Get
@@ -44,10 +45,14 @@ Public Class ClassCouncil
 
     Private Sub LoadCouncil()
         Dim t As Integer = Term
-        colDecision.DataSource = getdatatable("SELECT id, remark_" & lng & " AS remark FROM remark WHERE third = " & IIf(t = 3, "true", "false") & " ORDER BY lb DESC", "", True, 0)
-        colDecision.ValueMember = "id"
+        ' The cells hold the decision texts (shown as such by every runtime); decisions maps them to remark ids.
+        decisions.Clear()
+        colDecision.Items.Clear()
+        For Each r As DataRow In getdatatable("SELECT id, remark_" & lng & " AS remark FROM remark WHERE third = " & IIf(t = 3, "true", "false") & " ORDER BY lb DESC", "", True, 0).Rows
+            decisions(r("remark").ToString) = CInt(r("id"))
+            colDecision.Items.Add(r("remark").ToString)
+        Next
         button3.Enabled = (t = CurrentTerm)
-        colDecision.DisplayMember = "remark"
         Dim flt As String = " AND class_series_classes_id = " & cls
         If ser > 0 Then flt &= " AND class_series_series_id = " & ser
         If strm > 0 Then flt &= " AND class_series_streams_id = " & strm
@@ -59,7 +64,7 @@ Public Class ClassCouncil
         dataGridView1.Rows.Clear()
         For Each r As DataRow In st.Rows
             Dim a As Object = If(av.ContainsKey(r(0).ToString), av(r(0).ToString), "")
-            dataGridView1.Rows.Add(r(0), r(1), a, r(2), r(3), Conv2bool(r(4).ToString), Conv2bool(r(5).ToString), Conv2bool(r(6).ToString), Conv2bool(r(7).ToString), If(IsDBNull(r(8)), Nothing, r(8)))
+            dataGridView1.Rows.Add(r(0), r(1), a, r(2), r(3), Conv2bool(r(4).ToString), Conv2bool(r(5).ToString), Conv2bool(r(6).ToString), Conv2bool(r(7).ToString), decisions.FirstOrDefault(Function(d) Not IsDBNull(r(8)) AndAlso d.Value = CInt(r(8))).Key)
         Next
     End Sub
 
@@ -78,7 +83,7 @@ Public Class ClassCouncil
                     For c = 5 To 8
                         q.AddParameter("@" & {"adc", "warn", "suspd", "mbexp"}(c - 5), MySqlDbType.Bit, 1, CBool(r.Cells(c).Value))
                     Next
-                    q.AddParameter("@ccd", MySqlDbType.Int32, 11, If(r.Cells(9).Value Is Nothing OrElse IsDBNull(r.Cells(9).Value), DBNull.Value, r.Cells(9).Value))
+                    q.AddParameter("@ccd", MySqlDbType.Int32, 11, If(r.Cells(9).Value IsNot Nothing AndAlso decisions.ContainsKey(r.Cells(9).Value.ToString), decisions(r.Cells(9).Value.ToString), DBNull.Value))
                     q.AddParameter("@ay", MySqlDbType.Int32, 11, Year)
                     q.AddParameter("@snum", MySqlDbType.VarChar, 255, r.Cells(0).Value.ToString)
                     q.Command.ExecuteNonQuery()

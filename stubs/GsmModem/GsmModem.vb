@@ -32,6 +32,8 @@ Public Class GsmModem
 
     Public Sub [Stop]()
         If socat IsNot Nothing AndAlso Not socat.HasExited Then socat.Kill()
+        ' The links would otherwise point at pseudo-terminal numbers the system hands out again.
+        File.Delete(port) : File.Delete(port & ".modem")
     End Sub
 
     Private Sub Serve()
