@@ -136,6 +136,7 @@ Public Class MarksTests
             Assert.True(wb.SaveMarks(ws.Cells(6, 1).Text, CInt(ws.Cells(1, 6).Text), 0, g.Rows(0)))
         End Using
         Assert.Equal("17.00,14.00,13.00", MarksDb.Values("SELECT {0} FROM results WHERE registration_students_snum='S1' AND subjects_id=1", "seq1", "seq2", "exam1"))
+        IO.File.Delete(fn)
     End Sub
 
     ' Job 5: the terminal master sheet's averages weigh subjects by coefficient and rank the students.
