@@ -99,7 +99,8 @@ Partial Class MainForm
         Me.mnuBackupPictures = New System.Windows.Forms.ToolStripMenuItem("Export student photos", Nothing, AddressOf Me.MnuBackupPicturesClick)
         Me.mnuRestorePictures = New System.Windows.Forms.ToolStripMenuItem("Import student photos", Nothing, AddressOf Me.MnuRestorePicturesClick)
         Me.mnuReceivePhotos = New System.Windows.Forms.ToolStripMenuItem("Receive photos from phones (port 51041)", Nothing, AddressOf Me.MnuReceivePhotosClick)
-        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
+        Me.mnuContacts = New System.Windows.Forms.ToolStripMenuItem("Staff contacts", Nothing, AddressOf Me.MnuContactsClick)
+        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuContacts, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
         AddHandler Me.mnuAdmin.DropDownOpening, AddressOf Me.MnuAdminDropDownOpening
         ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
@@ -129,6 +130,8 @@ Partial Class MainForm
         Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick)})
         Me.mnuOnline.Name = "mnuOnline"
         Me.mnuOnline.Text = "Online"
+        ' online: SIMS Online (nothing else opens it)
+        Me.mnuOnline.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("SIMS Online", Nothing, AddressOf Me.MnuSimsOnlineClick)})
         Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAbout})
         Me.mnuHelp.Name = "mnuHelp"
         Me.mnuHelp.Text = "Help"
@@ -291,7 +294,7 @@ Partial Class MainForm
     Friend mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
     ' admin
-    Friend mnuSecurity, mnuDbUsers, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend mnuSecurity, mnuDbUsers, mnuContacts, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
     ' marks
