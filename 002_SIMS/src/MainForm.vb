@@ -198,6 +198,8 @@ Public Class MainForm
         _progress.BringToFront()
         _progress.SetText("Updating the database structure . . .")
         Application.DoEvents()
+        ' UPdataDB alters the ID card table; the code's own creator of it runs first, as at the first run.
+        CheckIDcardTable()
         UPdataDB(1)
         contentPanel.Controls.Remove(_progress)
         _progress.Dispose()

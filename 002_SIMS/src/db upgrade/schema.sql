@@ -467,6 +467,9 @@ INSERT IGNORE INTO `profile` (`id`, `sch_name`, `currentyear`, `currentterm`, `c
 -- Server version: at 1.5.7 or later ReadProfile does not import the old exp.sim data.
 INSERT IGNORE INTO `settings` (`id`, `val`, `Description`) VALUES (26, '1.5.7', 'Server version');
 
+-- Pass mark (marks are out of 20), read into _pm by ReadProfile.
+INSERT IGNORE INTO `settings` (`id`, `val`, `Description`) VALUES (1, '10', 'Pass mark');
+
 -- The first administrator (plain-text password, as the login compares it).
 INSERT IGNORE INTO `staff` (`tnum`, `tname`, `uname`, `upassword`, `gender_id`, `salute_id`, `roles_id`, `sections_id`, `allowed`, `del`, `lang`, `pwr`)
  VALUES ('T0001', 'Administrator', 'admin', 'admin', 1, 1, 1, 1, 1, 0, 'en', 1);
