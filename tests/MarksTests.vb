@@ -25,7 +25,6 @@ Module MarksDb
             "(1, 'S1', 1, 1, 3, 12, 14, 10), (1, 'S2', 1, 1, 3, 8, 6, 9), (1, 'S3', 1, 1, 3, 15, 11, 16), (1, 'S1', 2, 1, 2, 16, NULL, 8), (1, 'S2', 2, 1, 2, NULL, NULL, NULL), (1, 'S3', 2, 1, 2, NULL, NULL, NULL);" &
             "INSERT INTO grading (cycle, lm, grade, remark_en, remark_fr, points) VALUES (1, 16, 'A', 'Very good', 'Tres bien', 4), (1, 14, 'B', 'Good', 'Bien', 3), (1, 10, 'C', 'Fair', 'Passable', 2);" &
             "UPDATE remark SET lb = 10, ub = 20 WHERE id = 1; UPDATE remark SET lb = 0, ub = 10 WHERE id = 2; UPDATE remark SET lb = 0, ub = 0 WHERE id = 3;" &
-            "INSERT INTO settings (id, val) VALUES (1, '10');" &
             "INSERT INTO staff (tnum, tname, upassword) VALUES ('T1', 'Mr Maths', 'pw'), ('T2', 'Ms English', 'pw');" &
             "INSERT INTO class_teachers (subjects_id, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, staff_tnum) VALUES (1, 1, 1, 1, 1, 'T1'), (2, 1, 1, 1, 1, 'T2');", Name)
     End Sub
