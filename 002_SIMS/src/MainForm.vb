@@ -38,7 +38,7 @@ Public Class MainForm
             SDS.Tables.Add(t)
         Next
         lng = SaveSettings.GetSetting("lang", "en")
-        Version = My.Application.Info.Version.ToString(3)
+        Version = GetType(MainForm).Assembly.GetName().Version.ToString(3)
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
