@@ -25,7 +25,6 @@ Module MarksDb
             "(1, 'S1', 1, 1, 3, 12, 14, 10), (1, 'S2', 1, 1, 3, 8, 6, 9), (1, 'S3', 1, 1, 3, 15, 11, 16), (1, 'S1', 2, 1, 2, 16, NULL, 8), (1, 'S2', 2, 1, 2, NULL, NULL, NULL), (1, 'S3', 2, 1, 2, NULL, NULL, NULL);" &
             "INSERT INTO grading (cycle, lm, grade, remark_en, remark_fr, points) VALUES (1, 16, 'A', 'Very good', 'Tres bien', 4), (1, 14, 'B', 'Good', 'Bien', 3), (1, 10, 'C', 'Fair', 'Passable', 2);" &
             "UPDATE remark SET lb = 10, ub = 20 WHERE id = 1; UPDATE remark SET lb = 0, ub = 10 WHERE id = 2; UPDATE remark SET lb = 0, ub = 0 WHERE id = 3;" &
-            "INSERT INTO settings (id, val) VALUES (1, '10');" &
             "INSERT INTO staff (tnum, tname, upassword) VALUES ('T1', 'Mr Maths', 'pw'), ('T2', 'Ms English', 'pw');" &
             "INSERT INTO class_teachers (subjects_id, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id, staff_tnum) VALUES (1, 1, 1, 1, 1, 'T1'), (2, 1, 1, 1, 1, 'T2');", Name)
     End Sub
@@ -136,6 +135,7 @@ Public Class MarksTests
             Assert.True(wb.SaveMarks(ws.Cells(6, 1).Text, CInt(ws.Cells(1, 6).Text), 0, g.Rows(0)))
         End Using
         Assert.Equal("17.00,14.00,13.00", MarksDb.Values("SELECT {0} FROM results WHERE registration_students_snum='S1' AND subjects_id=1", "seq1", "seq2", "exam1"))
+        IO.File.Delete(fn)
     End Sub
 
     ' Job 5: the terminal master sheet's averages weigh subjects by coefficient and rank the students.
@@ -173,7 +173,7 @@ Public Class MarksTests
         Dim g As DataGridView = CType(cc.Controls.Find("dataGridView1", True)(0), DataGridView)
         Dim r As DataGridViewRow = g.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells(0).Value.ToString = "S1")
         Assert.Equal(11.17D, CDec(r.Cells(2).Value))
-        r.Cells(4).Value = "4" : r.Cells(6).Value = True : r.Cells(9).Value = 1
+        r.Cells(4).Value = "4" : r.Cells(6).Value = True : r.Cells(9).Value = "Good work"
         TestDb.WithDialogs(Sub() cc.Button1Click(Nothing, Nothing))
         Assert.Equal("4,1,1", MarksDb.Values("SELECT {0} FROM registration WHERE students_snum='S1'", "abs1", "warn1", "ccd1"))
     End Sub
@@ -193,7 +193,7 @@ Public Class MarksTests
     ' Job 9: the queue keeps numbers longer than 8 characters, sends through the modem, and retries a refused message.
     <Fact>
     Public Sub SmsQueueSendsThroughModem()
-        Dim port As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_modem")
+        Dim port As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_modem" & Process.GetCurrentProcess().Id)
         Dim log As String = port & ".log"
         IO.File.Delete(log)
         Dim m As New GsmModem.GsmModem(port, log, "+237000000000")
@@ -211,6 +211,7 @@ Public Class MarksTests
             Assert.Equal({"+237670000001" & vbTab & "Results are out", "+237670000002" & vbTab & "Results are out"}, IO.File.ReadAllLines(log))
         Finally
             m.Stop()
+            IO.File.Delete(log)
         End Try
     End Sub
 

@@ -38,7 +38,7 @@ Public Class MainForm
             SDS.Tables.Add(t)
         Next
         lng = SaveSettings.GetSetting("lang", "en")
-        Version = My.Application.Info.Version.ToString(3)
+        Version = GetType(MainForm).Assembly.GetName().Version.ToString(3)
         imPath = IO.Path.Combine(Application.StartupPath, "images")
         clor = SystemColors.Control
         xslt = New String(2) {}
@@ -198,6 +198,8 @@ Public Class MainForm
         _progress.BringToFront()
         _progress.SetText("Updating the database structure . . .")
         Application.DoEvents()
+        ' UPdataDB alters the ID card table; the code's own creator of it runs first, as at the first run.
+        CheckIDcardTable()
         UPdataDB(1)
         contentPanel.Controls.Remove(_progress)
         _progress.Dispose()
