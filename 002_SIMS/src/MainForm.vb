@@ -217,6 +217,13 @@ Public Class MainForm
         Me.Text = "SIMS - " & SchData(1)
         menuStrip1.Visible = True
         MainMenu(Nothing, Nothing)
+        ' The online sync of the school databases and the built-in server of the school's network.
+        StartOnlineSync()
+        Try
+            WebServer.Start()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "SIMS server")
+        End Try
     End Sub
 
     ''' <summary>The host of ProcessProgress: its Cancel button asks to stop the work in hand.</summary>
@@ -279,6 +286,7 @@ Public Class MainForm
 
     Sub MnuLogoutClick(sender As Object, e As EventArgs)
         If Not LeaveMarks() Then Exit Sub
+        CloseOnline()
         focusLogin()
     End Sub
 
