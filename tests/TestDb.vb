@@ -6,6 +6,26 @@ Public Module TestDb
     Public Const User As String = "sims"
     Public Const Password As String = "sims"
 
+    ''' <summary>A window left open by a test outside WithDialogs would stop the run: after 30 s it is named and closed.</summary>
+    Sub New()
+        Dim seen As New Dictionary(Of Form, Date)
+        Dim watch As New Threading.Thread(Sub()
+                                              Do
+                                                  Threading.Thread.Sleep(2000)
+                                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                                      If Not (f.Modal AndAlso f.Visible) Then Continue For
+                                                      If Not seen.ContainsKey(f) Then seen(f) = Now
+                                                      If Now > seen(f).AddSeconds(30) Then
+                                                          Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                          Console.Error.WriteLine("window left open, closed: " & f.Text & " " & If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
+                                                          f.BeginInvoke(New Action(AddressOf f.Close))
+                                                      End If
+                                                  Next
+                                              Loop
+                                          End Sub) With {.IsBackground = True}
+        watch.Start()
+    End Sub
+
     Public Function ConnStr(Optional ByVal database As String = "") As String
         Return "server=" & Server & ";uid=" & User & ";pwd=" & Password & If(database = "", "", ";database=" & database) & ";CharSet=utf8;convertzerodatetime=true;"
     End Function
