@@ -160,6 +160,11 @@ Public Class AcademicTests
         Dim free As New Connected_Data("sections") With {.key = "2"}
         Save(free, Sub() free.Text = "")
         Assert.True(free.ok)
+        ' A new test is linked to the subjects offered this year under its own id.
+        Exec("INSERT INTO test (id, t_name, t_coef, t_exam) VALUES (7, 'Written', 1, 1); INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
+        Dim t As New Test_Add With {.exid = 1}
+        Save(t, Sub() Ctl(Of TextBox)(t, "textBox1").Text = "Oral")
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM subject_test INNER JOIN test ON st_test = test.id WHERE t_name = 'Oral'"))
         ' subject_types deletes from its real table.
         Exec("DELETE FROM subject_offers")
         Dim st As New subject_types

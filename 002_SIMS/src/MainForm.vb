@@ -549,6 +549,9 @@ Public Class MainForm
     Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
         ShowAcademic(New Class_Timetable)
     End Sub
+    Sub MnuAcadTestAddClick(sender As Object, e As EventArgs)
+        ShowAcademic(New Test_Add With {.exid = CurrentSeq})
+    End Sub
     Sub MnuAcadTReferenceClick(sender As Object, e As EventArgs)
         ShowAcademic(New T_Reference)
     End Sub

@@ -73,7 +73,7 @@ Partial Public Class Test_Add
                 ' Cleared so the later statements on this command, and the next pass, start
                 ' without @1 and @2.
                 LN.Command.Parameters.Clear()
-                If ID = 0 Then ID = affectedRows
+                If ID = 0 Then ID = LN.Command.LastInsertedId
                 For i = 0 To _Tab.Rows.Count - 1
                     Dim dr As DataRow = _Tab.Rows(i)
                     ' INSERT IGNORE skips links that would break a unique key, so an existing link
@@ -133,7 +133,7 @@ Partial Public Class Test_Add
                     Dim affectedRows As Integer = 0, i As Integer
                     affectedRows = LN.Command.ExecuteNonQuery()
                     LN.Command.Parameters.Clear()
-                    If ID = 0 Then ID = affectedRows
+                    ID = LN.Command.LastInsertedId
                     For i = 0 To _Tab.Rows.Count - 1
                         Dim dr As DataRow = _Tab.Rows(i)
                         Dim insertstr As String = String.Format("INSERT IGNORE INTO subject_test(st_cls, st_ser, st_subj, st_test, st_coef) VALUES ({0}, {1}, {2}, {3}, {4})", dr(0), dr(1), dr(2), ID, 1)
