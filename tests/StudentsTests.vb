@@ -125,8 +125,10 @@ Public Class StudentsTests
 
     <Fact>
     Public Sub StudentRecord_NewStudentIsSavedWithDayMonthDatesAndRegistered()
+        RoleID = 2 : SecurityX = New Hashtable From {{19, 1}}  ' a user who may add students, not edit them
         Dim f As New Student With {.cls = 1, .ser = 1, .strm = 2}
         f.Show()
+        Assert.True(C(Of Button)(f, "button1").Visible)
         f.textBox5.Text = "NGONO ALICE"
         f.comboBox2.SelectedValue = 2
         C(Of TextBox)(f, "textBox6").Text = "25" : C(Of ComboBox)(f, "comboBox1").SelectedValue = 3 : C(Of TextBox)(f, "textBox1").Text = "2016"
@@ -135,10 +137,17 @@ Public Class StudentsTests
         f.Button1Click(Nothing, Nothing)
         Assert.Equal(New Date(2016, 3, 25), Q("SELECT dob FROM students WHERE snum='" & snum & "'"))
         Assert.Equal(2L, Q("SELECT class_series_streams_id FROM registration WHERE acadyears_id=2 AND students_snum='" & snum & "'"))
+        ' Registered again from the no-class form, ticked as a repeater.
+        Dim dr As New Direct_Register With {.sid = snum}
+        dr.Show()
+        dr.menuItemClick(New ToolStripMenuItem With {.Tag = "Form 1|1-1-1"}, Nothing)
+        C(Of CheckBox)(dr, "checkBox1").Checked = True
+        dr.Button1Click(Nothing, Nothing)
+        Assert.True(CBool(Q("SELECT repeater FROM registration WHERE acadyears_id=2 AND students_snum='" & snum & "'")))
     End Sub
 
     <Fact>
-    Public Sub Photo_CropKeepsTheCentredSquare_AndTheWebcamGivesAFrame()
+    Public Sub Photo_CropKeepsTheCentredSquare_TheWebcamGivesAFrame_AndAStoredPhotoFollowsANewMatricule()
         Dim crop As New ImageCrop2 With {.Oim = New Bitmap(300, 200)}
         crop.ImageCropLoad(Nothing, Nothing)
         crop.Docrop()
@@ -149,6 +158,18 @@ Public Class StudentsTests
         cam.Button1Click(Nothing, Nothing)
         Assert.True(cam.ok)
         Assert.Equal(640, cam.Im.Width)
+        SeedStudents()
+        Pics_in_schoolDB = False
+        PicSave("S1", {1, 2, 3})
+        Dim ed As New Student With {.Edit = True}
+        ed.loadMonths()
+        LoadCmb(ed.comboBox2, "gender", "gender_en", "id") : LoadCmb(ed.comboBox4, "sections", "identifier", "id")
+        ed.LoadStudent("S1")
+        ed.Show()
+        C(Of TextBox)(ed, "textBox4").Text = "S1X"
+        answers = {"OK"}
+        ed.Button1Click(Nothing, Nothing)
+        Assert.Equal(1L, Q("SELECT COUNT(*) FROM " & dbName & "_pictures.students WHERE snum='S1X' AND photo IS NOT NULL"))
     End Sub
 
     <Fact>

@@ -449,7 +449,8 @@ Partial Public Class Printting
                             X = New Rectangle(R.X, R12y, R.Width, ht)
                             g.DrawString(str, Lab, Brushes.Black, X, sf_left)
                             X = New Rectangle(R.X + g.MeasureString(str, Lab).Width, R12y, R.Width, ht)
-                            str = "CASH"
+                            str = Dlookup("bank_name", "banks INNER JOIN payment ON banks.id = payment.bank", "payment.id=" & CInt(.DataReader("id")), False)
+                            If str = "" Then str = "CASH"
                             g.DrawString(str, fd, Brushes.Black, X, sf_left)
 
                             R12y = R12y + (0 + ht)

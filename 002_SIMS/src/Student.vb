@@ -100,7 +100,7 @@ Partial Public Class Student
 		curPanel = panel2
 
 		Try
-			button1.Visible = SecurityVal(20)
+			button1.Visible = SecurityVal(If(Edit, 20, 19))
 			If Not SecurityVal(20) Then
 				linkLabel1.Visible = False
 				linkLabel2.Visible = False
@@ -343,6 +343,7 @@ Partial Public Class Student
 					dts.Add("class_council_record_exam", "ccr_snum")
 					dts.Add("class_council_record", "ccr_snum")
 					dts.Add("attendance", "students_snum")
+					If Not Pics_in_schoolDB Then dts.Add("`" & db & "_pictures`.students", "snum")
 					
 					For j as Integer = 0 To dts.Count() - 1
 						Dim tabname As String = dts.GetKey(j)
