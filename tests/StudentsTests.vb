@@ -103,6 +103,12 @@ Public Class StudentsTests
     <Fact>
     Public Sub Panel_BulkRegistration_ChargesTheClassFeesByGenderAndStatus()
         SeedStudents()
+        ' A fee added in the class fees form applies to all students by default.
+        Dim fs As New Fee_Setup With {.cls = 1, .ser = 1, .strm = 2}
+        fs.Show()
+        answers = {"Add"}
+        fs.Button1Click(Nothing, Nothing)
+        Assert.Equal(1L, Q("SELECT COUNT(*) FROM fee_setup WHERE class_series_streams_id=2 AND fee_items_i_id=4 AND gender=0 AND status=0"))
         BulkRegister(0, "S1", "S2", "S3")
         ' Tuition for all; the uniform for girls; the exam fee for new students only.
         Assert.Equal(58000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
@@ -148,10 +154,15 @@ Public Class StudentsTests
 
     <Fact>
     Public Sub Photo_CropKeepsTheCentredSquare_TheWebcamGivesAFrame_AndAStoredPhotoFollowsANewMatricule()
-        Dim crop As New ImageCrop2 With {.Oim = New Bitmap(300, 200)}
-        crop.ImageCropLoad(Nothing, Nothing)
+        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), dbName & ".jpg")
+        Call New Bitmap(300, 200).Save(jpg, Imaging.ImageFormat.Jpeg)
+        Dim crop As New ImageCrop2 With {.Oim = Image.FromFile(jpg)}  ' as "From file" opens it
+        crop.Show()
+        Threading.Thread.Sleep(300)  ' the first crop, in the background
         crop.Docrop()
         Assert.Equal(New Size(200, 200), crop.Original.Size)
+        crop.Button3Click(New Button With {.Tag = "3"}, Nothing)  ' rotate clockwise
+        Assert.Equal(300, crop.Oim.Height)
         Dim cam As New WCam
         cam.Show()
         cam.Timer1Tick(Nothing, Nothing)

@@ -12,6 +12,7 @@ Public Class Fee_Setup
         ' As at registration (Register_student), the gender column is added on first use.
         If Not DB_Structure.TableExists("fee_setup", "gender", "") Then DB_Structure.DBSQL("ALTER TABLE fee_setup ADD gender int(2) NOT NULL DEFAULT '0'", "", True)
         LoadCombo(comboBox1, "gender", "gender_" & lng, "id", 0, "", "id", "All students")
+        comboBox1.SelectedIndex = 0  ' "All students" (the list's ids are text, so the value 0 selects nothing)
         Dim st As New DataTable
         st.Columns.Add("id", GetType(Integer))
         st.Columns.Add("d")

@@ -20,6 +20,8 @@ Public Class ImageCrop2
     ''' <summary>Shows Oim in the box at box size (aspect kept), selects the largest centred square.</summary>
     Public Sub ImageCropLoad(ByVal sender As Object, ByVal e As EventArgs)
         If Oim Is Nothing Then Exit Sub
+        ' On opening, a working copy: libgdiplus crashes rotating an image read from a file once it has been drawn.
+        If sender IsNot Nothing Then Oim = New Bitmap(Oim)
         z = Math.Max(Oim.Width / panel1.Width, Oim.Height / panel1.Height)
         Dim w As Integer = Int(Oim.Width / z), h As Integer = Int(Oim.Height / z)
         crobPictureBox.SetBounds((panel1.Width - w) \ 2, (panel1.Height - h) \ 2, w, h)
