@@ -92,6 +92,7 @@ Public Partial Class payment_search
 	Sub Payment_searchLoad(sender As Object, e As EventArgs)
 		Me.BackColor = clor
 		FormStyle(Me, "")
+		dataGridView1.ContextMenuStrip = contextMenuStrip1  ' as well as each row's: Mono shows no row menus
 		textBox1.Focus
 	End Sub
 	
