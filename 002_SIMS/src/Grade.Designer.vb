@@ -206,6 +206,7 @@ Partial Class Grade
 		Me.dataGridView1.Name = "dataGridView1"
 		Me.dataGridView1.ReadOnly = true
 		Me.dataGridView1.RowHeadersVisible = false
+		Me.dataGridView1.RowTemplate.Height = 30
 		Me.dataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
 		Me.dataGridView1.Size = New System.Drawing.Size(545, 255)
 		Me.dataGridView1.TabIndex = 0
