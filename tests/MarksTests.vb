@@ -113,6 +113,10 @@ Public Class MarksTests
         TestDb.Exec("UPDATE results SET seq1 = 11 WHERE subjects_id = 2 AND registration_students_snum = 'S2'", MarksDb.Name)
         u.Updatex()
         Assert.Equal(0, u.DS.Rows.Count)
+        ' The teacher detail's Advanced "Fill nulls with zeros" does the summary's: a started column's blanks become 0.
+        Dim d As New UnsubmitDetail With {.FromClass = u.FromClass, .Owner = u}
+        TestDb.WithDialogs(Sub() d.FillNullsWithZerosToolStripMenuItemClick(Nothing, Nothing), DialogResult.Yes)
+        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=2", "S1", "S2", "S3"))
     End Sub
 
     ' Job 4: the teacher's workbook is written in the layout the import checks, and its marks come back.

@@ -63,8 +63,8 @@ Public Module TestDb
                           SIMS.LicCrypt.Encrypt(Password, "abcdefgh") & "</pwd><db>" & name & "</db><lang>en</lang></Settings></config>")
     End Sub
 
-    ''' <summary>Runs body while every modal window the program opens on this thread is noted (its text) and closed.</summary>
-    Public Function WithDialogs(ByVal body As Action) As List(Of String)
+    ''' <summary>Runs body while every modal window the program opens on this thread is noted (its text) and closed (answered with answer, if given).</summary>
+    Public Function WithDialogs(ByVal body As Action, Optional ByVal answer As DialogResult = DialogResult.None) As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
@@ -72,6 +72,7 @@ Public Module TestDb
                                    If f.Modal AndAlso f.Visible Then
                                        Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                        seen.Add(If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
+                                       If answer <> DialogResult.None Then f.DialogResult = answer
                                        f.Close()
                                    End If
                                Next

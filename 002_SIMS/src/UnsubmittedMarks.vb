@@ -161,7 +161,7 @@ Public Partial Class UnsubmittedMarks
             Dim r As Int32 = dataGridView1.CurrentCell.RowIndex
             x.sid = dataGridView1.Rows(r).Cells(0).Value
             ' A form shown with ShowDialog is not disposed on close, hence the explicit Dispose.
-            x.ShowDialog()
+            x.ShowDialog(Me)
             x.Dispose()
         End If
     End Sub

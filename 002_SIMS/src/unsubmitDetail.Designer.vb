@@ -214,6 +214,7 @@ Partial Class UnsubmitDetail
 		Me.fillNullsWithZerosToolStripMenuItem.Name = "fillNullsWithZerosToolStripMenuItem"
 		Me.fillNullsWithZerosToolStripMenuItem.Size = New System.Drawing.Size(275, 30)
 		Me.fillNullsWithZerosToolStripMenuItem.Text = "Fill nulls with zeros"
+		AddHandler Me.fillNullsWithZerosToolStripMenuItem.Click, AddressOf Me.FillNullsWithZerosToolStripMenuItemClick
 		'
 		'UnsubmitDetail
 		'

@@ -107,8 +107,13 @@ Public Partial Class UnsubmitDetail
 		contextMenuStrip2.Show(Button2,New Point(0, Button2.Height))
 	End Sub
 	
+	' The Advanced items do what the same items of the summary that opened this form do.
 	Sub CopyFromPreviousTermToolStripMenuItemClick(sender As Object, e As EventArgs)
-		
+		CType(Owner, UnsubmittedMarks).CopyFromPreviousTermToolStripMenuItemClick(sender, e)
+	End Sub
+	
+	Sub FillNullsWithZerosToolStripMenuItemClick(sender As Object, e As EventArgs)
+		CType(Owner, UnsubmittedMarks).FillNullsWithZerosToolStripMenuItemClick(sender, e)
 	End Sub
 	
 End Class
