@@ -89,6 +89,11 @@ Public Class MarksTests
         bad.textBox1.Text = "E" : bad.textBox2.Text = "6"
         TestDb.WithDialogs(Sub() bad.Button1Click(Nothing, Nothing))
         Assert.False(bad.OK)
+        ' The grading grid's rows hold a line of text below the cell padding (Mono draws no partial line).
+        Dim gf As New Grade
+        gf.GradeLoad(Nothing, Nothing)
+        Dim gg As DataGridView = CType(gf.Controls.Find("dataGridView1", True)(0), DataGridView)
+        Assert.InRange(gg.Rows(0).Height - gg.DefaultCellStyle.Padding.Vertical - 2, gg.DefaultCellStyle.Font.Height, 100)
 
         Dim dr As New Decision_Ranges
         dr.sData.Columns.Add("snum") : dr.sData.Columns.Add("av", GetType(Decimal))
