@@ -158,6 +158,11 @@ Public Class MarksTests
             ' Alice: Maths (12x25+14x25+10x50)/100 = 11.5, coef 3; English (16x25+8x50)/75 = 10.67, coef 2.
             Assert.Equal(11.17D, Math.Round(CDec(st("S1")(n - 2)), 2))
             Assert.Equal("1,2,3", String.Join(",", {"S3", "S1", "S2"}.Select(Function(s) st(s)(n - 1).ToString)))
+            ' Its preview (a 0 x 0 printable area under Mono) holds the three students on one page.
+            Dim doc As New Printing.PrintDocument With {.PrintController = New Printing.PreviewPrintController}
+            AddHandler doc.PrintPage, AddressOf ms.pd_PrintPage
+            doc.Print()
+            Assert.Single(CType(doc.PrintController, Printing.PreviewPrintController).GetPreviewPageInfo())
         End Using
     End Sub
 

@@ -205,6 +205,8 @@ Public Class MasterSheet
     End Sub
     Public Sub pd_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim g As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives the width across (PR.Height) and down (PR.Width).
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, g.VisibleClipBounds.Height, g.VisibleClipBounds.Width)
         Dim i, lim As Integer
         Dim font1 As New System.Drawing.Font("arial", FntSize + 1)
         Dim font As New System.Drawing.Font("arial", FntSize)
