@@ -91,6 +91,8 @@ Public Class PrintHonourRoll
     Public Sub HonoursReport(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         page = page + 1
         Dim g As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives it.
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = g.VisibleClipBounds
         Dim y As Integer = 60
         Dim left As Integer = 60, top As Integer = 60, lh As Integer = 20
         ' The report header and title are drawn on the first page only.

@@ -96,6 +96,8 @@ Public Class PrintMarkSheet : Implements IDisposable
         A_rc.LineAlignment = StringAlignment.Center
         A_rc.Alignment = StringAlignment.Far
         Dim gfx As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives the width across (PR.Height) and down (PR.Width).
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, gfx.VisibleClipBounds.Height, gfx.VisibleClipBounds.Width)
         Dim mg As Integer = 50, top As Integer = mg, LF As Integer = mg, ht As Integer
         ' Width comes from PR.Height and height from PR.Width, inset by mg on each side. For
         ' example, with PR at 827 x 1169, ar is 1069 wide and 727 tall.

@@ -88,6 +88,8 @@ Public Class SpreadSheet
 
     Public Sub SpreadSheets(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
         Dim gra As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives the width across (PR.Height) and down (PR.Width).
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, gra.VisibleClipBounds.Height, gra.VisibleClipBounds.Width)
         Dim myFnt As New Font("arial", 5)
         Dim myh, rw As Long
         Dim pcols, ch, i, j, k As Integer

@@ -180,6 +180,8 @@ Public Class class_Council_sheet : Implements IDisposable
 
 
         PR = e.PageSettings.PrintableArea
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives the width across (PR.Height) and down (PR.Width).
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, e.Graphics.VisibleClipBounds.Height, e.Graphics.VisibleClipBounds.Width)
 
         Dim ser As Integer = CT.Rows(ci)(5)
         Dim seq As Integer = CT.Rows(ci)(6)

@@ -56,6 +56,8 @@ Public Class class_honour_roll : Implements IDisposable
     Public Sub HonoursReport(sender As Object, e As Printing.PrintPageEventArgs)
         page += 1
         Dim g As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives it.
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = g.VisibleClipBounds
         Dim Y, X As Integer
         Dim lines As Integer = 60
         Y = 20
