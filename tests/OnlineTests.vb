@@ -98,7 +98,7 @@ Public Class OnlineTests
         Using closer As New Timer With {.Interval = 300}
             AddHandler closer.Tick, Sub()
                                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                            If TypeOf f Is UploadLists OrElse (TypeOf f Is ClassListProgress AndAlso f.Controls.Find("button1", True)(0).Text <> "Close") Then Continue For
+                                            If TypeOf f Is UploadLists OrElse TypeOf f Is ReportTemplates_Online OrElse (TypeOf f Is ClassListProgress AndAlso f.Controls.Find("button1", True)(0).Text <> "Close") Then Continue For
                                             If f.Visible Then f.Close()
                                         Next
                                     End Sub
