@@ -154,7 +154,7 @@ Public Class StudentsTests
 
     <Fact>
     Public Sub Photo_CropKeepsTheCentredSquare_TheWebcamGivesAFrame_AndAStoredPhotoFollowsANewMatricule()
-        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), dbName & ".jpg")
+        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "students_crop.jpg")
         Call New Bitmap(300, 200).Save(jpg, Imaging.ImageFormat.Jpeg)
         Dim crop As New ImageCrop2 With {.Oim = Image.FromFile(jpg)}  ' as "From file" opens it
         crop.Show()
