@@ -193,6 +193,10 @@ Public Class ReportsTests
         Using f As New ReportCardDesigns With {.Template = 2}
             f.GetType().GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
         End Using
+        Using t As New ReportTemplate With {.ID = 2}
+            t.textBox1.Text = "Renamed"
+            t.Button2Click(Nothing, Nothing)
+        End Using
         Assert.Equal(13L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM reportcarddesign WHERE id BETWEEN 13 AND 24 OR id = 1002", DbName)))
         Assert.True(SaveReportCardDesign(16, New RCStructure().ReportToString()))
         Assert.StartsWith("MelreTra", LoadReportCardDesign(16))
@@ -202,7 +206,7 @@ Public Class ReportsTests
     Public Sub ClassListOfSeveralClasses()
         TestDb.Exec("INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2); UPDATE registration SET class_series_streams_id = 2 WHERE students_snum = 'S3'", DbName)
         Using cl As New ClassLists
-            cl.classes = New List(Of String) From {"1-1-1", "1-1-2"}
+            cl.classes = New List(Of String) From {"1-1-1", "1-1-2", "1-1-3"}
             cl.colRat = New Hashtable From {{"serial", 2}, {"uniqueID", 5}, {"regnum", 4}, {"gender", 2}, {"status", 2}, {"dob", 5}}
             cl.AcadYear = 1
             For j As Integer = 0 To 5
@@ -210,8 +214,8 @@ Public Class ReportsTests
             Next
             cl.GetType().GetField("PR", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cl, New RectangleF(0, 0, 827, 1169))
             cl.calculateColums(False)
+            ' The empty last class (1-1-3) adds no blank page.
             Assert.Equal(2, Pages(AddressOf cl.ClassList).Count)
-            Assert.Equal("CARL", MKS.Rows(0)(1))
         End Using
     End Sub
 
@@ -252,6 +256,7 @@ Public Class ReportsTests
         Using bc As New ReportBookletCover With {.ClassesList = New List(Of String) From {"1-1-1"}}
             bc.GetType().GetMethod("ReadClasses", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bc, Nothing)
             Assert.Equal(3, Pages(AddressOf bc.Cover).Count)
+            Assert.Equal(3, Pages(AddressOf bc.Cover).Count) ' printed again after the preview
         End Using
     End Sub
 End Class

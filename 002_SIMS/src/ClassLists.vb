@@ -117,22 +117,7 @@ Public Class ClassLists
         ' With a list of classes, the entry format is "cls-ser-strm". When the current fields
         ' differ from the entry at cc, load that class. If it has no students, step cc forward
         ' until a class with rows is found.
-        If classes IsNot Nothing AndAlso classes(cc) <> String.Format("{0}-{1}-{2}", cls, ser, strm) Then
-            While cc < classes.Count
-                Dim st As String = classes(cc)
-                Dim items() As String = st.Split(New Char() {"-"c})
-
-                cls = items(0)
-                ser = items(1)
-                strm = items(2)
-                ReadClassData()
-                If MKS.Rows.Count > 0 Then
-                    Exit While
-                Else
-                    cc = cc + 1
-                End If
-            End While
-        End If
+        If classes IsNot Nothing AndAlso classes(cc) <> String.Format("{0}-{1}-{2}", cls, ser, strm) Then NextClass()
         ' Nothing to print (an empty single class, or no non-empty class left in the list). End
         ' the job and rewind the class index.
         If MKS.Rows.Count = 0 Then
@@ -313,16 +298,32 @@ Public Class ClassLists
         pg = 1
         curSt = 0
         If classes IsNot Nothing Then
-            ' Setting HasMorePages makes the handler run again. The check at the top of the
-            ' handler then loads the class at the new cc.
+            ' The next class with students is loaded here; only if there is one does HasMorePages
+            ' run the handler again (no blank last page after empty classes).
             If cc + 1 < classes.Count Then
                 cc = cc + 1
-                e.HasMorePages = True
-                Exit Sub
+                NextClass()
+                If cc < classes.Count Then e.HasMorePages = True : Exit Sub
             End If
         End If
         e.HasMorePages = False
         cc = 0
+    End Sub
+    Private Sub NextClass()
+        While cc < classes.Count
+            Dim st As String = classes(cc)
+            Dim items() As String = st.Split(New Char() {"-"c})
+
+            cls = items(0)
+            ser = items(1)
+            strm = items(2)
+            ReadClassData()
+            If MKS.Rows.Count > 0 Then
+                Exit While
+            Else
+                cc = cc + 1
+            End If
+        End While
     End Sub
 #End Region
     Public Sub calculateColums(landscape As Boolean)

@@ -218,7 +218,7 @@ Public Class ReportBookletCover
         RC = New Rectangle(RC.X + lblWidth + 5, y, itemwidth - 5 - lblWidth, 50)
 
         pos += 1
-        If pos < DT.Rows.Count Then e.HasMorePages = True
+        If pos < DT.Rows.Count Then e.HasMorePages = True Else pos = 0
     End Sub
 
     Private Sub ReadClasses()

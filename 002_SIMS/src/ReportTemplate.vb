@@ -34,6 +34,7 @@ Public Partial Class ReportTemplate
 			return
 		end if
         Dim SUCCESS As Boolean = False
+        Dim renaming As Boolean = ID > 0
         Using Base As New TalneVel
 
             Try
@@ -46,9 +47,9 @@ Public Partial Class ReportTemplate
                     ID = Val(DMax("reportcardtemplates", "id", "", False).ToString) + 1
                     Base.ExecuteTransaction("INSERT INTO reportcardtemplates (tname) VALUES ('" + escslashes(textbox1.Text) + "')")
                 End If
-                If DynamicExams Then
+                If DynamicExams OrElse renaming Then
                 Else
-                    ' Each template owns 12 consecutive design ids, one per term and exam. For
+                    ' Each new template owns 12 consecutive design ids, one per term and exam. For
                     ' example, ID 3 gives ids 25 to 36.
                     Dim Id1 As Integer = (ID - 1) * 12 + 1
                     Dim Tx As String
@@ -57,8 +58,8 @@ Public Partial Class ReportTemplate
                             ' The exam code is term and exam number joined as text, so term 2,
                             ' exam 3 gives 23.
                             Tx = Term & ExamNo
-                            ' ON DUPLICATE KEY UPDATE lets saving an existing template rewrite its
-                            ' slots instead of failing on the keys.
+                            ' reportcarddesign has no key (ON DUPLICATE KEY never fires), so a rename
+                            ' writes no slots.
                             Base.ExecuteTransaction("INSERT INTO reportcarddesign(id, exm) VALUES (" & Id1 & ", " & Tx & ") ON DUPLICATE KEY UPDATE exm=" & Tx & ";")
                             Base.ExecuteTransaction("INSERT INTO reportcardtemplatereports(tid, rid) VALUES(" & ID & ", " & Id1 & ") ON DUPLICATE KEY UPDATE rid=" & Id1 & ";")
                             Id1 += 1
