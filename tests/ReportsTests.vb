@@ -97,6 +97,7 @@ Public Class ReportsTests
             rc.Initialize()
             Dim pg = Pages(AddressOf rc.ReportCard)
             Assert.Equal(3, pg.Count)
+            Assert.Equal(CStr(TestDb.Scalar("SELECT academic_year FROM acadyears WHERE id = 1", DbName)), rc._ayName) ' title year
             ' Last card (CARL): term 1 averages 17, 10, 11 with coefficients 4, 2, 1.
             Assert.Equal(7.0, CDbl(Field(rc, "cf")))
             Assert.Equal(17 * 4 + 10 * 2 + 11 * 1, CDbl(Field(rc, "sm")), 2)
@@ -257,6 +258,11 @@ Public Class ReportsTests
             bc.GetType().GetMethod("ReadClasses", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bc, Nothing)
             Assert.Equal(3, Pages(AddressOf bc.Cover).Count)
             Assert.Equal(3, Pages(AddressOf bc.Cover).Count) ' printed again after the preview
+        End Using
+        Using pc As New PrintStudentContacts
+            pc.GetType().GetField("DT", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(pc, pc.GetContacts())
+            Dim png = Function() CType(New ImageConverter().ConvertTo(Pages(AddressOf pc.ContactsReport)(0), GetType(Byte())), Byte())
+            Assert.Equal(png(), png()) ' the contacts list keeps its header when printed again
         End Using
     End Sub
 End Class

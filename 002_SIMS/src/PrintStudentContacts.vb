@@ -155,8 +155,8 @@ Public Class PrintStudentContacts
         e.HasMorePages = False
 
 
-        ' Resetting here lets another render start from the top. page is not reset.
-        sID = 0 : snum = "" : cnt = 1
+        ' Resetting here lets another render (printing from the preview) start from the top with the header.
+        sID = 0 : snum = "" : cnt = 1 : page = 0
     End Sub
     ''' <summary>
     ''' The LEFT JOIN keeps students with no contacts as a single row with blank contact fields. On

@@ -14,6 +14,7 @@ Partial Public Class Printting
             Dim en As Boolean = (lng = "en")
             _seqName = If(exm, If(en, "EXAMINATION ", "COMPOSITION ") & CurrentTerm, If(en, "SEQUENCE ", "SEQUENCE ") & CurrentSeq)
             _termname = CStr(CurrentTerm)
+            _ayName = Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
             subjfont = New Font("Arial", 8)
             Try
                 If subjectfontstr <> "" Then subjfont = stringToFont(subjectfontstr)

@@ -18,6 +18,7 @@ Partial Public Class ReportCards
         Dim en As Boolean = (lng = "en")
         Dim terms() As String = If(en, {"FIRST", "SECOND", "THIRD"}, {"PREMIER", "DEUXIEME", "TROISIEME"})
         _termname = terms(Math.Max(0, Math.Min(2, CurrentTerm - 1)))
+        _ayName = Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
         subjfont = New Font("Arial", 8)
         Try
             If subjectfontstr <> "" Then subjfont = stringToFont(subjectfontstr)

@@ -83,6 +83,8 @@ Public Class StudentRC
                     r(c) = rnd.Next(1, 40)
                 Case TypeCode.String
                     If c.ColumnName.ToLower().Contains("remark_") Then r(c) = Remark(mark, c.ColumnName.Substring(c.ColumnName.Length - 2)) Else r(c) = ""
+                    ' The general rank columns come as text (Null in the query) but land in whole-number ColData columns.
+                    If c.ColumnName.EndsWith("GenRank") OrElse c.ColumnName.EndsWith("GenSat") Then r(c) = CStr(rnd.Next(1, 40))
                 Case TypeCode.DateTime
                     r(c) = DOB
             End Select
