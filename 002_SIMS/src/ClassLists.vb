@@ -72,7 +72,7 @@ Public Class ClassLists
         End If
         ' The competence-based setting is read for the current cls only, and is used for the
         ' column headings of every class printed.
-        dt = getdatatable("SELECT comp_basedx FROM classesx WHERE id=" & cls & " AND ayx=" & CurrentAcadYear, "", True, 0)
+        dt = getdatatable("SELECT comp_basedx FROM classesx WHERE clsx=" & cls & " AND ayx=" & CurrentAcadYear, "", True, 0)
         If dt.Rows.Count > 0 Then
             CBA = dt.Rows(0).Item("comp_basedx")
         End If
@@ -88,6 +88,8 @@ Public Class ClassLists
                 'as it is Read only property.
                 printDocument1.PrinterSettings = printDialog1.PrinterSettings
                 PR = printDocument1.DefaultPageSettings.PrintableArea
+                ' Mono reports a printable area of 0 x 0; the paper size stands in for it.
+                If PR.Width <= 0 Then PR = New RectangleF(0, 0, printDocument1.DefaultPageSettings.PaperSize.Width, printDocument1.DefaultPageSettings.PaperSize.Height)
                 ' Must run after PR is read and after CBA is set, because calculateColums uses
                 ' both.
                 calculateColums(printDocument1.DefaultPageSettings.Landscape)
