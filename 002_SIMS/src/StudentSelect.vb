@@ -313,7 +313,7 @@ Public Class StudentSelect
                 Else
 
                     dataGridView1.Rows.Item(i).Cells(5).Value = DT.DefaultView.Item(i)("seq" + CurrentSeq.ToString() + "Avg")
-                    dataGridView1.Rows.Item(i).Cells(5).Tag = DT.DefaultView.Item(i)("seq" + CurrentTerm.ToString() + "SubjectsPassed")
+                    dataGridView1.Rows.Item(i).Cells(5).Tag = DT.DefaultView.Item(i)("seq" + CurrentSeq.ToString() + "SubjectsPassed")
                     dataGridView1.Rows.Item(i).Cells(6).Value = DT.DefaultView.Item(i)("seq" + CurrentSeq.ToString() + "Rank")
                     dataGridView1.Rows.Item(i).Cells(7).Value = DT.DefaultView.Item(i)("seq" + CurrentSeq.ToString() + "Sat")
                     dataGridView1.Rows.Item(i).Cells(12).Value = DT.DefaultView.Item(i)("seq" + CurrentSeq.ToString() + "ClassAvg")
@@ -585,7 +585,7 @@ Public Class StudentSelect
 
     ''' <summary>
     ''' StudTable columns are named "0" to "14" and filled by position. Column 8 takes the class
-    ''' average from grid column 12, column 11 the form's Anncavg, and column 12 the unique id from
+    ''' average from grid column 12, column 11 the annual class average (grid column 14), and column 12 the unique id from
     ''' the reg-no Tag.
     ''' </summary>
     Private Sub printReport(preview As Boolean)
@@ -639,7 +639,7 @@ Public Class StudentSelect
                         xReport.StudTable.Rows(j).Item(8) = dataGridView1.Rows(i).Cells(12).Value
                         xReport.StudTable.Rows(j).Item(9) = dataGridView1.Rows(i).Cells(9).Value
                         xReport.StudTable.Rows(j).Item(10) = dataGridView1.Rows(i).Cells(10).Value
-                        xReport.StudTable.Rows(j).Item(11) = Format(Anncavg, "#0.00")
+                        xReport.StudTable.Rows(j).Item(11) = Format(Val(dataGridView1.Rows(i).Cells(14).Value & ""), "#0.00")
                         xReport.StudTable.Rows(j).Item(12) = dataGridView1.Rows(i).Cells(1).Tag.ToString
                         xReport.StudTable.Rows(j).Item(13) = dataGridView1.Rows(i).Cells(13).Value.ToString
                         xReport.StudTable.Rows(j).Item(14) = dataGridView1.Rows(i).Cells(14).Value.ToString
@@ -700,7 +700,7 @@ Public Class StudentSelect
                 End If
                 Dim i As Integer
                 Dim j As Integer
-                ' The sequence card takes nine columns, and column 8 holds the form's cavg as
+                ' The sequence card takes nine columns, and column 8 holds the class average (grid column 12) as
                 ' text.
                 For i = 0 To 8
                     xReport.StudTable.Columns.Add(CStr(i))
@@ -719,7 +719,7 @@ Public Class StudentSelect
                         xReport.StudTable.Rows(j).Item(6) = dataGridView1.Rows(i).Cells(6).Value
                         xReport.StudTable.Rows(j).Item(7) = dataGridView1.Rows(i).Cells(7).Value
                         Try
-                            xReport.StudTable.Rows(j).Item(8) = Format(cavg, "#0.00")
+                            xReport.StudTable.Rows(j).Item(8) = Format(Val(dataGridView1.Rows(i).Cells(12).Value & ""), "#0.00")
                         Catch ex As Exception
 
                         End Try
