@@ -23,7 +23,7 @@ Partial Public Class Printting
             If datafont IsNot Nothing Then fd = datafont
             Dim labels() As String = If(en, {"N°", "Subjects", "", "", "Mark", "Coef", "Points", "Grade", "Rank", "Teacher", "Remark"},
                                             {"N°", "Matières", "", "", "Note", "Coef", "Points", "Cote", "Rang", "Enseignant", "Appréciation"})
-            Dim weights() As Double = {2, 12, 0, 0, 4, 3, 5, 3, 4, 9, If(Auto_Remarks, 9, 0)}
+            Dim weights() As Double = {2, 12, 0, 0, 4, 3, 5, 3, 4, 9, If(Auto_Remarks, 9, 4)} ' column 10 also holds the total row's average
             For i As Integer = 0 To 10
                 lb(i) = labels(i)
                 c(i) = weights(i)
