@@ -36,7 +36,7 @@ Partial Public Class ReportCards
                                         {"N°", "Matières", "Seq " & s1, "Seq " & (s1 + 1), "Compo", "Moy", "Coef", "Points", "Cote", "Rang", "Enseignant", "Appréciation"})
         Dim weights() As Double = {2, 12, 4, 4, 4, 4, 3, 5, 3, 4, 10, 9}
         If Teacher_under_subject Then weights(10) = 0
-        If Not Auto_Remarks Then weights(11) = 0
+        If Not Auto_Remarks Then weights(11) = 7 ' narrower, as the total row draws the average in it
         For i As Integer = 0 To 11
             lb(i) = labels(i)
             c(i) = weights(i)
