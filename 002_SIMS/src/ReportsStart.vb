@@ -19,6 +19,8 @@ Public Module ReportsStart
         Catch ex As ArgumentException
         End Try
         IDTemplate = 1
+        ' Print to PDF of the report cards writes under it; batch printing lets the user choose another.
+        PrintDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
     End Sub
 
     ''' <summary>

@@ -1968,6 +1968,7 @@ Public Class StudentSelect
         Else
             printReport(False)
         End If
+        BatchPdf = False ' later Print and Preview go to the printer again
         ' Opens the output folder once printing returns.
         Process.Start(PrintDirectory)
     End Sub
