@@ -89,6 +89,11 @@ Public Class MarksTests
         bad.textBox1.Text = "E" : bad.textBox2.Text = "6"
         TestDb.WithDialogs(Sub() bad.Button1Click(Nothing, Nothing))
         Assert.False(bad.OK)
+        ' The grading grid's rows hold a line of text below the cell padding (Mono draws no partial line).
+        Dim gf As New Grade
+        gf.GradeLoad(Nothing, Nothing)
+        Dim gg As DataGridView = CType(gf.Controls.Find("dataGridView1", True)(0), DataGridView)
+        Assert.InRange(gg.Rows(0).Height - gg.DefaultCellStyle.Padding.Vertical - 2, gg.DefaultCellStyle.Font.Height, 100)
 
         Dim dr As New Decision_Ranges
         dr.sData.Columns.Add("snum") : dr.sData.Columns.Add("av", GetType(Decimal))
@@ -113,6 +118,10 @@ Public Class MarksTests
         TestDb.Exec("UPDATE results SET seq1 = 11 WHERE subjects_id = 2 AND registration_students_snum = 'S2'", MarksDb.Name)
         u.Updatex()
         Assert.Equal(0, u.DS.Rows.Count)
+        ' The teacher detail's Advanced "Fill nulls with zeros" does the summary's: a started column's blanks become 0.
+        Dim d As New UnsubmitDetail With {.FromClass = u.FromClass, .Owner = u}
+        TestDb.WithDialogs(Sub() d.FillNullsWithZerosToolStripMenuItemClick(Nothing, Nothing), DialogResult.Yes)
+        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=2", "S1", "S2", "S3"))
     End Sub
 
     ' Job 4: the teacher's workbook is written in the layout the import checks, and its marks come back.
@@ -149,6 +158,11 @@ Public Class MarksTests
             ' Alice: Maths (12x25+14x25+10x50)/100 = 11.5, coef 3; English (16x25+8x50)/75 = 10.67, coef 2.
             Assert.Equal(11.17D, Math.Round(CDec(st("S1")(n - 2)), 2))
             Assert.Equal("1,2,3", String.Join(",", {"S3", "S1", "S2"}.Select(Function(s) st(s)(n - 1).ToString)))
+            ' Its preview (a 0 x 0 printable area under Mono) holds the three students on one page.
+            Dim doc As New Printing.PrintDocument With {.PrintController = New Printing.PreviewPrintController}
+            AddHandler doc.PrintPage, AddressOf ms.pd_PrintPage
+            doc.Print()
+            Assert.Single(CType(doc.PrintController, Printing.PreviewPrintController).GetPreviewPageInfo())
         End Using
     End Sub
 
