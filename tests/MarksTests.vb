@@ -158,11 +158,14 @@ Public Class MarksTests
             ' Alice: Maths (12x25+14x25+10x50)/100 = 11.5, coef 3; English (16x25+8x50)/75 = 10.67, coef 2.
             Assert.Equal(11.17D, Math.Round(CDec(st("S1")(n - 2)), 2))
             Assert.Equal("1,2,3", String.Join(",", {"S3", "S1", "S2"}.Select(Function(s) st(s)(n - 1).ToString)))
-            ' Its preview (a 0 x 0 printable area under Mono) holds the three students on one page.
-            Dim doc As New Printing.PrintDocument With {.PrintController = New Printing.PreviewPrintController}
-            AddHandler doc.PrintPage, AddressOf ms.pd_PrintPage
-            doc.Print()
-            Assert.Single(CType(doc.PrintController, Printing.PreviewPrintController).GetPreviewPageInfo())
+            ' Its pages (a 0 x 0 printable area under Mono) hold the three students on one page.
+            Dim pages As Integer = 0, more As Boolean = True
+            While more AndAlso pages < 20
+                Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(1169, 827)), New Rectangle(40, 40, 1089, 747), New Rectangle(0, 0, 1169, 827), New Printing.PageSettings)
+                ms.pd_PrintPage(Nothing, e)
+                pages += 1 : more = e.HasMorePages
+            End While
+            Assert.Equal(1, pages)
         End Using
     End Sub
 
