@@ -536,11 +536,11 @@ Partial Module DBmodule
                 O.OpenConnection()
                 O.DataReader = O.Command.ExecuteReader()
 
-                ' If no section matches, tech, ident and special keep their previous values.
+                ' If no section matches, tech, ident (section_name) and special keep their previous values.
                 If O.DataReader.HasRows Then
                     O.DataReader.Read()
                     tech = O.DataReader("technical")
-                    ident = O.DataReader("identifier").ToString
+                    ident = O.DataReader("identifier").ToString : section_name = ident
                     special = O.DataReader("specialities").ToString
                 End If
                 O.DataReader.Close()

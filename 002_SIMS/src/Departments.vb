@@ -30,7 +30,8 @@ Public Partial Class Departments
     End Sub
 
     Sub DataGridView1SelectionChanged(sender As Object, e As EventArgs)
-        If dataGridView1.SelectedRows.Count = 0 Then Exit Sub
+        ' Mono selects a row added by Rows.Add(values) before its cells are filled.
+        If dataGridView1.SelectedRows.Count = 0 OrElse dataGridView1.SelectedRows(0).Cells(3).Value Is Nothing Then Exit Sub
         Dim r As DataGridViewRow = dataGridView1.SelectedRows(0)
         id = CInt(r.Cells(3).Value)
         textBox1.Text = r.Cells(0).Value.ToString
