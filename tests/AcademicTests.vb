@@ -174,6 +174,13 @@ Public Class AcademicTests
                     st.DeleteToolStripMenuItemClick(Nothing, Nothing)
                 End Sub)
         Assert.Equal(0, Q("SELECT COUNT(*) FROM subject_type WHERE id=1"))
+        ' The transcript reference's term is shown again when the form reopens.
+        Dim cyc = Function(f As T_Reference) CType(Ctl(Of Panel)(f, "panel1").Controls(0), ExamClasses)
+        Dim tr As New T_Reference
+        Save(tr, Sub() cyc(tr).comboBox2.SelectedIndex = 2, "button2")
+        Dim tr2 As New T_Reference
+        Quietly(Sub() tr2.Show())
+        Assert.Equal(3, CInt(cyc(tr2).comboBox2.SelectedValue))
     End Sub
 
     <Fact>

@@ -49,7 +49,7 @@ Public Partial Class T_Reference
 			k.comboBox1.DisplayMember = "classname"
 			k.comboBox1.ValueMember = "level"
 			Dim et As New DataTable
-			et.Columns.Add("id")
+			et.Columns.Add("id", GetType(Integer))
 			et.Columns.Add("tm")
 			For j As Integer = 1 To 3
 				et.Rows.Add()
