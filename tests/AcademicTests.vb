@@ -290,6 +290,11 @@ Public Class AcademicTests
         Assert.Equal(4, Val(row.labsx(7)))
         Assert.Equal({"0", "1", "1"}, {row.labsx(15), row.labsx(16), row.labsx(17)})
         Assert.Equal({"1", "0", "1"}, {row.labsx(21), row.labsx(22), row.labsx(23)})
+        ' A department is listed (Mono selects the new row before its cells are filled).
+        Exec("INSERT INTO dept (nm, section_id, hod) VALUES ('Sciences', 1, 'T0001')")
+        Dim d As New Departments
+        Quietly(Sub() d.Show())
+        Assert.Equal("Sciences", Ctl(Of DataGridView)(d, "dataGridView1").Rows(0).Cells(0).Value)
     End Sub
 
     <Fact>
