@@ -377,6 +377,7 @@ Partial Public Class Student
 			Me.Enabled = False
 			Me.ok = True
 			XMessagebox("Data saved successfully.", 1, Nothing)
+			Me.Enabled = True ' Mono leaves a disabled form open on Close
 			If Edit Then
 				Me.Close()
 			Else
