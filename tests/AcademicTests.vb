@@ -289,7 +289,7 @@ Public Class AcademicTests
     Public Sub Job7_CarteScolaireMapIsSavedAsTheClassName()
         Dim f As New Carte_scolaire_classMaps With {.lev = 1}
         f.map("6e A") = ""
-        Save(f, Sub() Ctl(Of DataGridView)(f, "dataGridView1").Rows(0).Cells(1).Value = "1-1")
+        Save(f, Sub() Ctl(Of DataGridView)(f, "dataGridView1").Rows(0).Cells(1).Value = Classname(1, 1))
         Assert.Equal("1-1", getCarteScolaireMaps()("6e A"))
     End Sub
 End Class

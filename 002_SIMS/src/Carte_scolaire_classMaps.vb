@@ -7,6 +7,7 @@ Public Partial Class Carte_scolaire_classMaps
     Public lev As Integer
     Public map As New Dictionary(Of String, String)
     Public OK As Boolean = False
+    Dim dt As DataTable
 
     Public Sub New()
         InitializeComponent()
@@ -15,21 +16,21 @@ Public Partial Class Carte_scolaire_classMaps
     Sub Carte_scolaire_classMapsLoad(sender As Object, e As EventArgs)
         Me.BackColor = clor
         FormStyle(Me, "")
-        Dim dt As DataTable = AcadTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classes_id, series_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE level=@1 AND sections_id=@2 ORDER BY classname, series_id", lev, sch)
+        dt = AcadTable("SELECT DISTINCT CONCAT(classes_id, '-', series_id) AS k, classes_id, series_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE level=@1 AND sections_id=@2 ORDER BY classname, series_id", lev, sch)
         dt.Columns.Add("nm")
         For Each r As DataRow In dt.Rows
-            r("nm") = Classname(CInt(r("classes_id")), CInt(r("series_id")), 0)
+            r("nm") = Classname(CInt(r("classes_id")), CInt(r("series_id")))
         Next
         Dim blank As DataRow = dt.NewRow
         blank("k") = ""
         blank("nm") = ""
         dt.Rows.InsertAt(blank, 0)
-        Column2.DataSource = dt
-        Column2.DisplayMember = "nm"
-        Column2.ValueMember = "k"
+        ' Names, not a bound DataSource: Mono's grid combo ignores DisplayMember/ValueMember.
+        For Each r As DataRow In dt.Rows : Column2.Items.Add(r("nm").ToString) : Next
         For Each k As String In map.Keys
             Dim n As Integer = dataGridView1.Rows.Add(k)
-            If dt.Select("k='" & map(k).Replace("'", "''") & "'").Length > 0 Then dataGridView1.Rows(n).Cells(1).Value = map(k)
+            Dim f() As DataRow = dt.Select("k='" & map(k).Replace("'", "''") & "'")
+            If f.Length > 0 Then dataGridView1.Rows(n).Cells(1).Value = f(0)("nm").ToString
         Next
     End Sub
 
@@ -39,7 +40,8 @@ Public Partial Class Carte_scolaire_classMaps
         Dim vals As New List(Of Object)
         For Each r As DataGridViewRow In dataGridView1.Rows
             Dim k As String = r.Cells(0).Value.ToString
-            Dim v As String = If(r.Cells(1).Value, "").ToString
+            Dim f() As DataRow = dt.Select("nm='" & If(r.Cells(1).Value, "").ToString.Replace("'", "''") & "'")
+            Dim v As String = If(f.Length > 0, f(0)("k").ToString, "")
             map(k) = v
             vals.Add(k)
             q.AppendFormat("UPDATE class_series SET cs_name=NULL WHERE cs_name=@{0};", vals.Count)
