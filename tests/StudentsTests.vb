@@ -255,6 +255,14 @@ Public Class StudentsTests
         row.Cells(2).Value = "120000"
         C(Of Button)(f, "button2").PerformClick()
         Assert.Equal(120000D, Q("SELECT amount FROM budget_limit WHERE ay=2 AND bh_id=2"))
+        ReadProfile()   ' the school header the page draws
+        Using p As New Printting.Annual_Budget With {.P_of = "Annual Budget", .p_from = ""}   ' its page on an A4 bitmap (printable area 0 x 0, as under Mono)
+            p.fDS.Columns.AddRange({New DataColumn("0"), New DataColumn("1"), New DataColumn("2")})
+            p.fDS.Rows.Add("2", "Salaries", "120000")
+            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(827, 1169)), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
+            p.Receipt(Nothing, e)
+            Assert.False(e.HasMorePages)
+        End Using
     End Sub
 
     ' ---- rules the jobs rest on ----

@@ -66,6 +66,7 @@ Partial Public Class Printting
         End Sub
         Public Sub Receipt(sender As Object, e As Printing.PrintPageEventArgs)
             Dim graphics As System.Drawing.Graphics = e.Graphics
+            If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = e.PageBounds ' Mono's printable area is 0 x 0: rows ran onto endless pages
             Dim hh, w As Integer
             Dim Rf, Rfs As Font
             Dim margin As Integer = 20
