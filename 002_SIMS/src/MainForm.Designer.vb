@@ -127,7 +127,8 @@ Partial Class MainForm
         Me.mnuStudents.Name = "mnuStudents"
         Me.mnuStudents.Text = "Students && Finance"
         ' students: the forms nothing else opens
-        Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick)})
+        Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick), New System.Windows.Forms.ToolStripMenuItem("Guardians Tab on the Student Record", Nothing, AddressOf Me.MnuEnableParentsClick)})
+        AddHandler Me.mnuStudents.DropDownOpening, AddressOf Me.MnuStudentsOpening
         Me.mnuOnline.Name = "mnuOnline"
         Me.mnuOnline.Text = "Online"
         ' online: SIMS Online (nothing else opens it)

@@ -500,6 +500,14 @@ Public Class MainForm
         f.ShowDialog(Me)
         f.Dispose()
     End Sub
+    ''' <summary>The guardians tab of the student record shows while setting 104 (EnableParents) is on; the item turns it on or off.</summary>
+    Sub MnuEnableParentsClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        EnableParents(If(EnableParents(""), "False", "True"))
+    End Sub
+    Sub MnuStudentsOpening(sender As Object, e As EventArgs)
+        If LoggedIn Then CType(mnuStudents.DropDownItems(5), ToolStripMenuItem).Checked = EnableParents("")
+    End Sub
 #End Region
 
     ''' <summary>"clsId-serId-strmId" → class display name.</summary>
