@@ -269,6 +269,8 @@ Public Class newSyllabusCoverage
 
         Dim text As String = ""
         PR = e.PageSettings.PrintableArea
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives it, down (PR.Width) and across (PR.Height) as for landscape.
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, e.Graphics.VisibleClipBounds.Height, e.Graphics.VisibleClipBounds.Width)
         Dim MB As Rectangle = e.MarginBounds
         Dim g As Graphics = e.Graphics
 
