@@ -142,6 +142,11 @@ Public Class OnlineTests
         EditOnPortal("student_mark", "{""ay"":""5"",""snum"":""S1"",""subj"":""3"",""exam"":""21"",""mk"":""15.5""}")
         oc.DownloadMarks()
         Assert.True(CDec(Local("SELECT seq3 FROM results")) = 15.5D)
+        ' An acknowledged mark is not downloaded again over a local change.
+        TestDb.Exec("UPDATE results SET seq3 = 9", School)
+        oc.DownloadMarks()
+        Assert.True(CDec(Local("SELECT seq3 FROM results")) = 9D)
+        Assert.Equal(0L, OnPortal("SELECT SUM(_dl) FROM student_mark"))
         TestDb.Exec("UPDATE results SET seq4 = 12, upd22 = 1", School)
         oc.myUploadMarks()
         Assert.Equal(12, Val(OnPortal("SELECT mk FROM student_mark WHERE exam = '22'")))
@@ -157,18 +162,6 @@ Public Class OnlineTests
         TestDb.Exec("UPDATE student_mark SET mk = '0'", "online_portal_test")
         oc.myUploadMarks()
         Assert.Equal("0", OnPortal("SELECT mk FROM student_mark WHERE exam = '23'"))
-    End Sub
-
-    <Fact>
-    Public Sub AcknowledgedMarksAreNotDownloadedAgain()
-        Register()
-        Dim oc = Engine()
-        EditOnPortal("student_mark", "{""ay"":""5"",""snum"":""S1"",""subj"":""3"",""exam"":""21"",""mk"":""15.5""}")
-        oc.DownloadMarks()
-        TestDb.Exec("UPDATE results SET seq3 = 9", School)
-        oc.DownloadMarks()
-        Assert.True(CDec(Local("SELECT seq3 FROM results")) = 9D)
-        Assert.Equal(0L, OnPortal("SELECT SUM(_dl) FROM student_mark"))
     End Sub
 
     <Fact>

@@ -141,13 +141,7 @@ Public Partial Class Direct_Register
 		
 		Try
 			If Register_student(sid, cls, ser, strm) Then
-				If checkBox1.Checked Then
-					Using q As New TalneVel
-						q.SQL = "UPDATE registration SET repeater = true WHERE students_snum = @s AND acadyears_id = " & CurrentAcadYear
-						q.InitializeCommand() : q.AddParameter("@s", MySql.Data.MySqlClient.MySqlDbType.VarChar, 50, sid)
-						q.OpenConnection() : q.Command.ExecuteNonQuery()
-					End Using
-				End If
+				If checkBox1.Checked Then AcadRun("UPDATE registration SET repeater = true WHERE students_snum = @1 AND acadyears_id = " & CurrentAcadYear, sid)
 				XMessagebox("Registration successfully.", 1, Nothing)
 				OK = True
 				Me.Close
