@@ -9,7 +9,10 @@ Public Module ReportsStart
         GTable = New DataTable
         GenAvg = New DataTable
         clx = New DataTable
-        For i As Integer = 0 To 4
+        ' LoadRegClx binds the class lists by these two names; columns 2-4 hold the class, series and stream ids.
+        clx.Columns.Add("class")
+        clx.Columns.Add("Sqlwhere")
+        For i As Integer = 2 To 4
             clx.Columns.Add()
         Next
         WMFont = New Font("Arial", 120, FontStyle.Bold)
