@@ -13,6 +13,8 @@ Public Class SubjectsOffered
 	''' True only after Save commits, so the caller can check it once the form has closed.
 	''' </summary>
 	Public OK As Boolean = False
+	''' <summary>Type and status names (what the combo cells hold: Mono's grid combo ignores DisplayMember/ValueMember) to their ids.</summary>
+	Private ReadOnly types As New Dictionary(Of String, Object), stats As New Dictionary(Of String, Object)
 	
 	Public Sub New()
 		InitializeComponent()
@@ -25,10 +27,9 @@ Public Class SubjectsOffered
 		FormStyle(Me, "")
 		dataGridView1.EditMode = DataGridViewEditMode.EditOnEnter
 		dataGridView1.Rows.Clear
-		' The combos are filled before any row is added, so the ids set in cells 3 and 7 can match
-		' an item. An id with no matching item raises DataError.
-		LoadCombo(dataGridView1.Columns(3), "subject_type", "type_" & lng, "id", "", "", "")
-		LoadCombo(dataGridView1.Columns(7), "subject_status", "status_" & lng, "id", "", "", "")
+		' The combos are filled with names before any row is added, so the names set in cells 3 and 7 match an item.
+		Names(Column5, types, "SELECT id, type_" & lng & " FROM subject_type")
+		Names(Column4, stats, "SELECT id, status_" & lng & " FROM subject_status")
 		Using LN as New TalneVel
 			Try
 				LN.SQL = "SELECT subject_title, coef, subject_status_id as stat, status_" & lng & ", subjects_id as subj_id, subject_offers.subject_type_id as typ, ppd, dpw" _
@@ -56,12 +57,12 @@ Public Class SubjectsOffered
 						dataGridView1.Item(0, count).Value = LN.DataReader("subj_id")
 						dataGridView1.Item(1, count).Value = LN.DataReader("subject_title").ToString
 						dataGridView1.Item(2, count).Value = LN.DataReader("coef")
-						dataGridView1.Item(3, count).Value = LN.DataReader("typ")
+						dataGridView1.Item(3, count).Value = types.FirstOrDefault(Function(d) d.Value.ToString = LN.DataReader("typ").ToString).Key
 						dataGridView1.Item(4, count).Value = LN.DataReader("ppd")
 						dataGridView1.Item(5, count).Value = LN.DataReader("dpw")
 						' Weekly hours are ppd times dpw, e.g. 2 periods a day on 4 days gives 8.
 						dataGridView1.Item(6, count).Value = LN.DataReader("ppd") * LN.DataReader("dpw")
-						dataGridView1.Item(7, count).Value = LN.DataReader("stat")
+						dataGridView1.Item(7, count).Value = stats.FirstOrDefault(Function(d) d.Value.ToString = LN.DataReader("stat").ToString).Key
 						subjectTeacher(count)
 						dataGridView1.Rows(count).Height = 30
 						c += LN.DataReader("coef")
@@ -81,6 +82,17 @@ Public Class SubjectsOffered
 			End Try
 		End Using
 	End Sub
+	
+	Private Shared Sub Names(col As DataGridViewComboBoxColumn, ids As Dictionary(Of String, Object), sql As String)
+		For Each r As DataRow In getdatatable(sql, "", True, 0).Rows
+			ids(r(1).ToString) = r(0)
+			col.Items.Add(r(1).ToString)
+		Next
+	End Sub
+	
+	Private Shared Function Id(ids As Dictionary(Of String, Object), name As Object) As Object
+		Return If(name IsNot Nothing AndAlso ids.ContainsKey(name.ToString), ids(name.ToString), DBNull.Value)
+	End Function
 	
 	Sub LoadLine(i As Integer)
 		Dim si As Integer = dataGridView1.Rows(i).Cells(0).Value
@@ -140,8 +152,8 @@ Public Class SubjectsOffered
 					Q1 = "UPDATE subject_offers SET subject_type_id=@4, subject_status_id=@5, coef=@6, sorder=@7, ppd=@8, dpw=@9 WHERE ay_id= " & CurrentAcadYear & " AND classes_id=@1 AND series_id=@2 AND subjects_id=@3"
 					LN.Command.CommandText = Q1
 					With dataGridView1.Rows(n)
-						LN.AddParameter("@4", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, .Cells(3).Value)
-						LN.AddParameter("@5", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, .Cells(7).Value)
+						LN.AddParameter("@4", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, Id(types, .Cells(3).Value))
+						LN.AddParameter("@5", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, Id(stats, .Cells(7).Value))
 						LN.AddParameter("@6", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, .Cells(2).Value)
 						LN.AddParameter("@7", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, n+1)
 						LN.AddParameter("@8", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, .Cells(4).Value)
@@ -167,8 +179,8 @@ Public Class SubjectsOffered
 					LN.AddParameter("@3", MySql.Data.MySqlClient.MySqlDbType.Decimal, 11, dataGridView1.Rows(n).Cells(0).Value)
 					LN.Command.ExecuteNonQuery
 					' Missing results rows are created only for a compulsory subject (status
-					' cell 7 holds 1), for students registered in this class and series.
-					If dataGridView1.Rows(n).Cells(7).Value = "1" Then
+					' id 1), for students registered in this class and series.
+					If Id(stats, dataGridView1.Rows(n).Cells(7).Value).ToString = "1" Then
 						'Add non existing results to the subject
 						Dim core As New DataTable
 						' Students with a results row for this subject in the current year, in any
