@@ -8,6 +8,7 @@ Imports OfficeOpenXml.DataValidation
 Public Partial Class Carte_Scolaire_Classes
     Public classes As List(Of String) ' Selected classes for the carte scolaire Decision export
     Dim classesDT As DataTable ' All the classes
+    Dim nextKeys As New Dictionary(Of String, String) ' Next class names (what the combo cells hold) to their "classes_id-series_id" keys
 
     Public Sub New()
         '
@@ -61,17 +62,15 @@ Public Partial Class Carte_Scolaire_Classes
                                        " INNER JOIN series ON (series.id=series_id)" & _
                                        " WHERE `level`=" & (crnt_class + 1) & _
                                        " ORDER BY `level`, classes_id, series_id", "", True, 0)
+                For Each r As DataRow In driver.Rows : nextKeys(r("cname").ToString) = r("cid").ToString : Next
             End If
             dataGridView1.Rows(i).Cells(4).Value = classes_details.Rows(i)("cs_name").ToString
 
-            With CType(dataGridView1.Rows(i).Cells(5), DataGridViewComboBoxCell)
-                .DataSource = driver
-                .ValueMember = "cid"
-                .DisplayMember = "cname"
-            End With
-            ' The stored value is a "classes_id-series_id" key matching a "cid" in driver, not a
-            ' name. A value not in driver raises DataError, which clears the cell.
-            dataGridView1.Rows(i).Cells(5).Value = classes_details.Rows(i)("next_cs_name").ToString
+            ' Names, not a bound DataSource: Mono's grid combo ignores DisplayMember/ValueMember.
+            For Each r As DataRow In driver.Rows : CType(dataGridView1.Rows(i).Cells(5), DataGridViewComboBoxCell).Items.Add(r("cname").ToString) : Next
+            ' The stored value is a "classes_id-series_id" key; the cell shows its name.
+            Dim nx() As DataRow = driver.Select("cid='" & classes_details.Rows(i)("next_cs_name").ToString.Replace("'", "''") & "'")
+            If nx.Length > 0 Then dataGridView1.Rows(i).Cells(5).Value = nx(0)("cname").ToString
 
             dataGridView1.Rows(i).Cells(6).Value = crnt_class
         Next
@@ -363,6 +362,7 @@ Public Partial Class Carte_Scolaire_Classes
                     Case 4
                         fieldtuple = String.Format(fieldtuple, "cs_name", fieldvalue.Replace("'", "''"))
                     Case 5
+                        fieldvalue = If(nextKeys.ContainsKey(fieldvalue), nextKeys(fieldvalue), "")
                         fieldtuple = String.Format(fieldtuple, "next_cs_name", fieldvalue.Replace("'", "''"))
                 End Select
 
