@@ -268,6 +268,18 @@ Public Class AcademicTests
         Assert.Equal(4, tt.Select("Staff='T9'").Length)
         Assert.Equal(5, tt.Select("Staff='T0001'").Length)
         Assert.Equal(5, tt.Select("Mark='*'").Length)
+        ' Its print, drawn on an A4 bitmap (printable area 0 x 0, as under Mono), spreads the grid over the page.
+        GTT = tt
+        Dim pt As New PrintTimeTable With {.ClassList = New List(Of String) From {"1-1-1"}}
+        Quietly(Sub() pt.PrintTable(True))
+        Using bmp As New Bitmap(827, 1169), gr As Graphics = Graphics.FromImage(bmp)
+            gr.Clear(Color.White)
+            pt.Table(Nothing, New Printing.PrintPageEventArgs(gr, New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings))
+            Dim right As Integer = Enumerable.Range(0, 827).Last(Function(x) bmp.GetPixel(x, 584).R < 128)
+            Dim bottom As Integer = Enumerable.Range(0, 1169).Last(Function(y) bmp.GetPixel(100, y).R < 128)
+            Assert.InRange(right, 700, 826)
+            Assert.InRange(bottom, 1000, 1168)
+        End Using
     End Sub
 
     <Fact>
@@ -290,6 +302,12 @@ Public Class AcademicTests
         Assert.Equal(4, Val(row.labsx(7)))
         Assert.Equal({"0", "1", "1"}, {row.labsx(15), row.labsx(16), row.labsx(17)})
         Assert.Equal({"1", "0", "1"}, {row.labsx(21), row.labsx(22), row.labsx(23)})
+        ' Print > By Subjects lists the classes the user teaches.
+        Exec("INSERT INTO class_teachers VALUES (1, 1, 1, 1, 1, 'T0001')")
+        Using p As New PrintSyllabusCoverage With {.IsSeq = True, .rat = sc.rats, .labs = sc.labs, .subjList = " AND subjects_id IN (1) "}
+            Quietly(Sub() p.PrintStat())
+            Assert.Equal(1, CType(p.GetType.GetField("TB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), DataTable).Rows.Count)
+        End Using
         ' A department is listed (Mono selects the new row before its cells are filled).
         Exec("INSERT INTO dept (nm, section_id, hod) VALUES ('Sciences', 1, 'T0001')")
         Dim d As New Departments
@@ -303,5 +321,44 @@ Public Class AcademicTests
         f.map("6e A") = ""
         Save(f, Sub() Ctl(Of DataGridView)(f, "dataGridView1").Rows(0).Cells(1).Value = Classname(1, 1))
         Assert.Equal("1-1", getCarteScolaireMaps()("6e A"))
+        ' The export's Next Class: picked by name, stored as the class key, read back for promoted students.
+        Exec("UPDATE series SET fullname='General'; UPDATE class_series SET cs_name='5e A' WHERE classes_id=2")
+        Dim cc As New Carte_Scolaire_Classes With {.classes = New List(Of String)}
+        Quietly(Sub() cc.Show())
+        Ctl(Of DataGridView)(cc, "dataGridView1").Rows(0).Cells(5).Value = "Form 2 General"
+        cc.DataGridView1CellEndEdit(Nothing, New DataGridViewCellEventArgs(5, 0))
+        Dim again As New Carte_Scolaire_Classes With {.classes = New List(Of String)}
+        Quietly(Sub() again.Show())
+        Assert.Equal("Form 2 General", Ctl(Of DataGridView)(again, "dataGridView1").Rows(0).Cells(5).Value)
+        Assert.Equal("5e A", again.Next_csClassname(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub Job8_TeacherLoadPicksAClassAndSaves()
+        Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
+        Dim a As New AddTeacherSubject With {.teacher = "T0001", .acadyear = 1}
+        Save(a, Sub()
+                    Ctl(Of ComboBox)(a, "ComboBox1").SelectedIndex = 0
+                    Assert.Equal("Form 1", Ctl(Of ComboBox)(a, "ComboBox1").Text)
+                    a.ComboBox1SelectionChangeCommitted(Nothing, Nothing)
+                    Ctl(Of ComboBox)(a, "ComboBox2").SelectedValue = 1
+                End Sub, "Button1")
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM class_teachers WHERE staff_tnum='T0001' AND class_series_classes_id=1 AND subjects_id=1"))
+    End Sub
+
+    <Fact>
+    Public Sub Job9_SubjectListStoresAChangedTypeAndStatus()
+        Register("S1", 1)
+        Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id, subject_type_id, subject_status_id) VALUES (1, 1, 1, 1, 1, 2)")
+        Dim f As New SubjectsOffered With {.cls = "1", .ser = "1", .strm = "1"}
+        Save(f, Sub()
+                    Dim g As DataGridView = Ctl(Of DataGridView)(f, "dataGridView1")
+                    Assert.Equal({"Literary Subjects", "Optional"}, {g.Rows(0).Cells(3).Value, g.Rows(0).Cells(7).Value})
+                    g.Rows(0).Cells(3).Value = "Scientific Subjects"
+                    g.Rows(0).Cells(7).Value = "Compulsory"
+                End Sub)
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM subject_offers WHERE subjects_id=1 AND subject_type_id=2 AND subject_status_id=1"))
+        ' A compulsory subject gets its results rows.
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM results WHERE subjects_id=1 AND registration_students_snum='S1'"))
     End Sub
 End Class

@@ -62,6 +62,8 @@ Public Class PrintTimeTable
     ''' </summary>
     Public Sub Table(sender As System.Object, e As System.Drawing.Printing.PrintPageEventArgs)
         Dim pe As Graphics = e.Graphics
+        ' Mono gives a 0 x 0 printable area: the page drawn on gives it, down (PR.Width) and across (PR.Height) as for landscape.
+        If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = New RectangleF(0, 0, pe.VisibleClipBounds.Height, pe.VisibleClipBounds.Width)
         Dim sL As StringFormat = New StringFormat
         sL.Alignment = StringAlignment.Near
         sL.LineAlignment = StringAlignment.Center
