@@ -158,8 +158,8 @@ Partial Public Class PrintSyllabusCoverage
 
                 ' Limits rows to the subject/class/series/stream combinations the current user
                 ' teaches. Single quotes in the user number are doubled.
-                Dim classes As String = "SELECT subjects_id as subj, class_series_classes_id as cls, class_series_series_id as ser, class_series_streams_id as strm FROM `class_teachers` WHERE acadyears_id=" & CurrentAcadYear & " And staff_tnum='" & Replace(CurrUserNum, "'", "''") & "'"
-                Dim subjclasses As String = " INNER JOIN " & classes & " X ON (subjects_id=subj AND class_series_classes_id=cls AND class_series_series_id=ser AND class_series_streams_id=strm)"
+                Dim classes As String = "SELECT subjects_id as tsubj, class_series_classes_id as tcls, class_series_series_id as tser, class_series_streams_id as tstrm FROM `class_teachers` WHERE acadyears_id=" & CurrentAcadYear & " And staff_tnum='" & Replace(CurrUserNum, "'", "''") & "'"
+                Dim subjclasses As String = " INNER JOIN (" & classes & ") TC ON (subj=tsubj AND cls=tcls AND ser=tser AND strm=tstrm)"
                 ' VP sees every class.
                 If VP Then subjclasses = ""
 
