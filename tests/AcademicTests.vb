@@ -275,8 +275,8 @@ Public Class AcademicTests
         Using bmp As New Bitmap(827, 1169), gr As Graphics = Graphics.FromImage(bmp)
             gr.Clear(Color.White)
             pt.Table(Nothing, New Printing.PrintPageEventArgs(gr, New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings))
-            Dim right As Integer = Enumerable.Range(0, 827).Last(Function(x) bmp.GetPixel(x, 584).R < 128)
-            Dim bottom As Integer = Enumerable.Range(0, 1169).Last(Function(y) bmp.GetPixel(100, y).R < 128)
+            Dim right As Integer = Enumerable.Range(0, 827).LastOrDefault(Function(x) bmp.GetPixel(x, 584).R < 128)
+            Dim bottom As Integer = Enumerable.Range(0, 1169).LastOrDefault(Function(y) bmp.GetPixel(100, y).R < 128)
             Assert.InRange(right, 700, 826)
             Assert.InRange(bottom, 1000, 1168)
         End Using
