@@ -130,6 +130,8 @@ Public Class AdminTests
         Dim l As New Database_Users
         l.LoadList()
         Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(0).Value) = "admin_clerk")
+        l.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(0, 0))  ' a hovered row puts its menu on the grid (Mono opens no row menus)
+        Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").ContextMenuStrip.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Delete User")
         TestDb.Exec("DROP USER 'admin_clerk'@'%'")
     End Sub
 
@@ -146,6 +148,7 @@ Public Class AdminTests
             Dim l As New Databases_List With {.DT = dt, .Lab = New Label}
             l.Show()
             l.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(0, 1))
+            Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").ContextMenuStrip.Items.Cast(Of ToolStripItem), Function(i) i.Text.StartsWith("Online Access"))
             WithDialogs(Sub(d)
                             If TypeOf d Is Database_authenticate Then
                                 Ctl(Of TextBox)(d, "textBox1").Text = login(0)

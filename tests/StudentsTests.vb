@@ -193,7 +193,13 @@ Public Class StudentsTests
         Assert.Equal(7, badge.PID)
         Dim kids As New Parent_childrent With {.ParentID = 7}
         kids.Show()
-        Assert.Equal("S1", C(Of DataGridView)(kids, "dataGridView1").Rows(0).Cells(1).Value)
+        Dim grid As DataGridView = C(Of DataGridView)(kids, "dataGridView1")
+        Assert.Equal("S1", grid.Rows(0).Cells(1).Value)
+        ' The hovered row's menu goes on the grid (Mono opens no row menus); the header keeps the grid's own.
+        kids.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, 0))
+        Assert.Contains(grid.ContextMenuStrip.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Remove Student")
+        kids.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, -1))
+        Assert.Equal({"Add Student"}, grid.ContextMenuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
     End Sub
 
     <Fact>

@@ -72,6 +72,7 @@ Public Partial Class DC_items
 	''' </summary>
 	Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
 		cc = e
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	Sub DeleteExamToolStripMenuItemClick(sender As Object, e As EventArgs)
 		Dim id As Integer = dataGridView1.Rows(cc.RowIndex).Cells(0).Value

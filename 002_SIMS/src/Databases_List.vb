@@ -53,6 +53,7 @@ Partial Public Class Databases_List
 	End Sub
 	
 	Public Sub DataGridView1CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) 
+		If Control.MouseButtons = Windows.Forms.MouseButtons.Right Then Exit Sub  ' Mono raises CellClick for the right button too: it opens the row's menu, selects nothing
 		Dim cdb as string
 		With dataGridView1.Rows(pp.RowIndex)
 			cdb	= .Cells(0).Value
@@ -189,6 +190,7 @@ Partial Public Class Databases_List
 	Public Sub DataGridView1CellMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
 		pp	= e
 		dataGridView1.Rows(pp.RowIndex).Selected = True 
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	
 End Class

@@ -106,6 +106,7 @@ Public Partial Class Parent_childrent
 	Public pp As DataGridViewCellEventArgs = Nothing
 	Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
 		pp = e
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, contextMenuStrip1, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	Sub EditStudentToolStripMenuItemClick(sender As Object, e As EventArgs)
 		Dim f As new Parent_add_student

@@ -93,6 +93,7 @@ Public Partial Class ReportTemplates
 	Dim pp As DataGridViewCellEventArgs
 	Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
 		pp = e
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	Sub EditTemplateToolStripMenuItemClick(sender As Object, e As EventArgs)
 	    Dim rt As New ReportTemplate

@@ -86,6 +86,7 @@ Dim pp As DataGridViewCellEventArgs
 	
 	Sub DataGridView1CellMouseEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
 		pp = e
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	
 	Sub Button1Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -98,6 +98,7 @@ Public Partial Class SubjectCompetencies
                     End If
                 Next
                 CompDT = cDT
+                Me.dataGridView1.ContextMenuStrip = If(j > 0, Me.contextMenuStrip2, Me.contextMenuStrip1)  ' the rows' menu on the grid: Mono opens no row menus
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error Filtering by Term")

@@ -69,6 +69,7 @@ Public Partial Class Database_Users
 	End Sub
 	Public Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
 		cc = e
+		dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
 	End Sub
 	
 	Public Sub DeleteUserToolStripMenuItemClick(sender As Object, e As EventArgs)

@@ -115,6 +115,7 @@ Public Partial Class student_parents
 	
 	Sub DataGridView1CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
         pp = e
+        dataGridView1.ContextMenuStrip = If(e.RowIndex < 0, Nothing, dataGridView1.Rows(e.RowIndex).ContextMenuStrip)  ' the hovered row's menu on the grid: Mono opens no row menus
     End Sub
     Sub DataGridView1CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
         ' A header double-click has a RowIndex of -1.
