@@ -1970,7 +1970,11 @@ Public Class StudentSelect
         End If
         BatchPdf = False ' later Print and Preview go to the printer again
         ' Opens the output folder once printing returns.
-        Process.Start(PrintDirectory)
+        Try
+            Process.Start(PrintDirectory)
+        Catch ex As Exception  ' Mono opens no folder without a desktop's opener: the PDF's folder is named instead
+            MessageBox.Show(ex.Message & vbCrLf & PrintDirectory, "Error opening directory")
+        End Try
     End Sub
 
 
