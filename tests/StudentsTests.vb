@@ -216,6 +216,19 @@ Public Class StudentsTests
         Assert.Equal(25000D, Q("SELECT paid FROM registration WHERE students_snum='S2' AND acadyears_id=2"))
         Assert.Equal(20000D, Q("SELECT amt_paid FROM fees WHERE registration_students_snum='S2' AND fee_items_i_id=1"))
         Assert.Equal(38000D, Q("SELECT bal FROM students WHERE snum='S2'"))
+        ' The receipt's title font loads from fonts/data3.font in SIMS's working folder and draws its letters
+        ' after a collection (libgdiplus draws private-collection fonts as boxes, and crashed once one was collected).
+        Dim cwd As String = IO.Directory.GetCurrentDirectory()
+        IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        Dim title As Font = MyFonts.myfont("fonts/data3.font", 15)
+        IO.Directory.SetCurrentDirectory(cwd)
+        GC.Collect() : GC.WaitForPendingFinalizers()
+        Dim png = Function(ft As Font)
+                      Dim b As New Bitmap(300, 40)
+                      Graphics.FromImage(b).DrawString("FEE PAYMENT RECEIPT", ft, Brushes.Black, 0, 0)
+                      Return CType(New ImageConverter().ConvertTo(b, GetType(Byte())), Byte())
+                  End Function
+        Assert.Equal(png(New Font("DejaVu Serif", 15)), png(title))
     End Sub
 
     <Fact>

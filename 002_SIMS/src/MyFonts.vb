@@ -4,15 +4,24 @@ Imports System.IO
 
 Public Module MyFonts
     Private _encoding As Hashtable = New Hashtable
+    ''' <summary>One collection per font file, kept while its fonts are used: libgdiplus crashes drawing with a font whose collection was collected.</summary>
+    Private ReadOnly collections As New Dictionary(Of String, PrivateFontCollection)
     Public Function myfont(path As String, _size As Integer, Optional ByVal fs As FontStyle = FontStyle.Regular) As Font
-        Dim pfc As New PrivateFontCollection
+        Dim pfc As PrivateFontCollection = Nothing
         Dim f As Font = New Drawing.Font("arial", _size, fs)
 
         Try
-            pfc.AddFontFile(path)
+            If Not collections.TryGetValue(path, pfc) Then
+                pfc = New PrivateFontCollection
+                pfc.AddFontFile(path)
+                collections(path) = pfc
+            End If
             ' If loading fails, the Arial font made above is returned instead. Families(0) is the
             ' first family found in the file.
             f = New Font(pfc.Families(0), _size, fs)
+            ' Mono's libgdiplus draws a private collection's fonts as empty boxes: the same family installed stands in.
+            Dim installed As New Font(f.Name, _size, fs)
+            If installed.Name = f.Name Then f = installed
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Font Load Exception")
         End Try
