@@ -258,8 +258,13 @@ Public Class StudentsTests
         Assert.Equal(Money(160000), C(Of TextBox)(fs, "textBox1").Text)  ' 100000 brought forward + 40000 fees + 20000 canteen
         Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox2").Text)   ' 10000 scholarship + 70000 salaries
         Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox3").Text)
+        ReadProfile() : CurrentAcadYear = 2   ' the school header the page draws
         Using rpt As New Printting.IncomeState
             rpt.PrintStatement()
+            ' Its page on an A4 bitmap (printable area 0 x 0, as under Mono) holds both sides and the balance.
+            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(827, 1169)), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
+            rpt.Statement(Nothing, e)
+            Assert.False(e.HasMorePages)
         End Using
     End Sub
 

@@ -44,6 +44,7 @@ Partial Public Class Printting
         End Sub
         Public Sub Statement(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
             Dim g As Graphics = e.Graphics
+            If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = e.PageBounds ' Mono's printable area is 0 x 0: each page held only the header
             Dim lust As Integer
             Dim ln As New Pen(Brushes.Black, 1)
             Dim x, w, y, yw, mgn As Integer
