@@ -155,12 +155,19 @@ Public Class StudentsTests
     <Fact>
     Public Sub Photo_CropKeepsTheCentredSquare_TheWebcamGivesAFrame_AndAStoredPhotoFollowsANewMatricule()
         Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "students_crop.jpg")
-        Call New Bitmap(300, 200).Save(jpg, Imaging.ImageFormat.Jpeg)
+        Using b As New Bitmap(300, 200), g As Graphics = Graphics.FromImage(b)
+            g.FillRectangle(Brushes.Red, 0, 0, 100, 200) : g.FillRectangle(Brushes.Blue, 0, 0, 300, 40)  ' red left third, blue top
+            b.Save(jpg, Imaging.ImageFormat.Jpeg)
+        End Using
         Dim crop As New ImageCrop2 With {.Oim = Image.FromFile(jpg)}  ' as "From file" opens it
         crop.Show()
         Threading.Thread.Sleep(300)  ' the first crop, in the background
         crop.Docrop()
         Assert.Equal(New Size(200, 200), crop.Original.Size)
+        crop.Button3Click(New Button With {.Tag = "2"}, Nothing)  ' horizontal flip: red on the right
+        Assert.True(CType(crop.Oim, Bitmap).GetPixel(280, 100).R > 200)
+        crop.Button3Click(New Button With {.Tag = "1"}, Nothing)  ' vertical flip: blue at the bottom
+        Assert.True(CType(crop.Oim, Bitmap).GetPixel(150, 190).B > 200)
         crop.Button3Click(New Button With {.Tag = "3"}, Nothing)  ' rotate clockwise
         Assert.Equal(300, crop.Oim.Height)
         Dim cam As New WCam

@@ -159,6 +159,7 @@ Public Class ImageCrop2
     Public Sub Button3Click(ByVal sender As Object, ByVal e As EventArgs) Handles button3.Click, button4.Click, button5.Click, button6.Click
         ' The Tag values 1 to 4 set on the four buttons choose the flip or rotation, applied to
         ' Oim in place.
+        Me.Oim = Me.Oim.Clone  ' libgdiplus leaves a drawn bitmap unflipped by RotateFlip; a clone flips
         Select Case CInt(sender.tag)
             Case 1
                 Me.Oim.RotateFlip(RotateFlipType.RotateNoneFlipY)
