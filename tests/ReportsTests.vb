@@ -250,6 +250,13 @@ Public Class ReportsTests
         Dim ds As New DataSet
         ds.ReadXml(Path.Combine(dir, "IDs_F1.simsids"))
         Assert.Equal(2, ds.Tables(0).Rows.Count)
+        ' The designer's dropped "Photo / code" item draws the sample photo shipped in SIMS's working folder.
+        Dim cwd As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        Using d As New ID_Designer
+            d.DrawShape(Graphics.FromImage(New Bitmap(320, 200)), New DataImage(10, 10, 60, 80))
+        End Using
+        Directory.SetCurrentDirectory(cwd)
     End Sub
 
     <Fact>

@@ -343,7 +343,7 @@ Public Partial Class ID_Designer
                 Select Case t.ImageData
                     Case Iitem.ImField.Photo
                         ' Relative path, resolved against the current working directory.
-                        m_img = New Bitmap("Theme\4\um.png")
+                        m_img = New Bitmap(Path.Combine("theme", "4", "um.png"))  ' the shipped placeholder; libgdiplus reads no "\" paths
                     Case Iitem.ImField.Logo
                         m_img = New Bitmap(logo)
                     Case Iitem.ImField.SignaturePrincipal
