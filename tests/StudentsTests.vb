@@ -155,12 +155,19 @@ Public Class StudentsTests
     <Fact>
     Public Sub Photo_CropKeepsTheCentredSquare_TheWebcamGivesAFrame_AndAStoredPhotoFollowsANewMatricule()
         Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "students_crop.jpg")
-        Call New Bitmap(300, 200).Save(jpg, Imaging.ImageFormat.Jpeg)
+        Using b As New Bitmap(300, 200), g As Graphics = Graphics.FromImage(b)
+            g.FillRectangle(Brushes.Red, 0, 0, 100, 200) : g.FillRectangle(Brushes.Blue, 0, 0, 300, 40)  ' red left third, blue top
+            b.Save(jpg, Imaging.ImageFormat.Jpeg)
+        End Using
         Dim crop As New ImageCrop2 With {.Oim = Image.FromFile(jpg)}  ' as "From file" opens it
         crop.Show()
         Threading.Thread.Sleep(300)  ' the first crop, in the background
         crop.Docrop()
         Assert.Equal(New Size(200, 200), crop.Original.Size)
+        crop.Button3Click(New Button With {.Tag = "2"}, Nothing)  ' horizontal flip: red on the right
+        Assert.True(CType(crop.Oim, Bitmap).GetPixel(280, 100).R > 200)
+        crop.Button3Click(New Button With {.Tag = "1"}, Nothing)  ' vertical flip: blue at the bottom
+        Assert.True(CType(crop.Oim, Bitmap).GetPixel(150, 190).B > 200)
         crop.Button3Click(New Button With {.Tag = "3"}, Nothing)  ' rotate clockwise
         Assert.Equal(300, crop.Oim.Height)
         Dim cam As New WCam
@@ -193,7 +200,13 @@ Public Class StudentsTests
         Assert.Equal(7, badge.PID)
         Dim kids As New Parent_childrent With {.ParentID = 7}
         kids.Show()
-        Assert.Equal("S1", C(Of DataGridView)(kids, "dataGridView1").Rows(0).Cells(1).Value)
+        Dim grid As DataGridView = C(Of DataGridView)(kids, "dataGridView1")
+        Assert.Equal("S1", grid.Rows(0).Cells(1).Value)
+        ' The hovered row's menu goes on the grid (Mono opens no row menus); the header keeps the grid's own.
+        kids.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, 0))
+        Assert.Contains(grid.ContextMenuStrip.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Remove Student")
+        kids.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, -1))
+        Assert.Equal({"Add Student"}, grid.ContextMenuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
     End Sub
 
     <Fact>
@@ -210,6 +223,19 @@ Public Class StudentsTests
         Assert.Equal(25000D, Q("SELECT paid FROM registration WHERE students_snum='S2' AND acadyears_id=2"))
         Assert.Equal(20000D, Q("SELECT amt_paid FROM fees WHERE registration_students_snum='S2' AND fee_items_i_id=1"))
         Assert.Equal(38000D, Q("SELECT bal FROM students WHERE snum='S2'"))
+        ' The receipt's title font loads from fonts/data3.font in SIMS's working folder and draws its letters
+        ' after a collection (libgdiplus draws private-collection fonts as boxes, and crashed once one was collected).
+        Dim cwd As String = IO.Directory.GetCurrentDirectory()
+        IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        Dim title As Font = MyFonts.myfont("fonts/data3.font", 15)
+        IO.Directory.SetCurrentDirectory(cwd)
+        GC.Collect() : GC.WaitForPendingFinalizers()
+        Dim png = Function(ft As Font)
+                      Dim b As New Bitmap(300, 40)
+                      Graphics.FromImage(b).DrawString("FEE PAYMENT RECEIPT", ft, Brushes.Black, 0, 0)
+                      Return CType(New ImageConverter().ConvertTo(b, GetType(Byte())), Byte())
+                  End Function
+        Assert.Equal(png(New Font("DejaVu Serif", 15)), png(title))
     End Sub
 
     <Fact>
@@ -239,8 +265,13 @@ Public Class StudentsTests
         Assert.Equal(Money(160000), C(Of TextBox)(fs, "textBox1").Text)  ' 100000 brought forward + 40000 fees + 20000 canteen
         Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox2").Text)   ' 10000 scholarship + 70000 salaries
         Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox3").Text)
+        ReadProfile() : CurrentAcadYear = 2   ' the school header the page draws
         Using rpt As New Printting.IncomeState
             rpt.PrintStatement()
+            ' Its page on an A4 bitmap (printable area 0 x 0, as under Mono) holds both sides and the balance.
+            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(827, 1169)), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
+            rpt.Statement(Nothing, e)
+            Assert.False(e.HasMorePages)
         End Using
     End Sub
 
