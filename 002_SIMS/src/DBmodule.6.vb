@@ -307,9 +307,7 @@ Partial Module DBmodule
         End If
     End Sub
     Public Function LangJoin(ind As Integer, str As String) As String
-        ' Apostrophes are doubled for use inside an SQL string literal. The text taken from _sc is
-        ' appended as it is.
-        str = Apos(str)
+        ' The result is written as a parameter value, so apostrophes stay as typed.
         Dim opp As String = "en"
         Dim strRse As String = ""
         If lng = "en" Then

@@ -100,7 +100,9 @@ Partial Class MainForm
         Me.mnuRestorePictures = New System.Windows.Forms.ToolStripMenuItem("Import student photos", Nothing, AddressOf Me.MnuRestorePicturesClick)
         Me.mnuReceivePhotos = New System.Windows.Forms.ToolStripMenuItem("Receive photos from phones (port 51041)", Nothing, AddressOf Me.MnuReceivePhotosClick)
         Me.mnuContacts = New System.Windows.Forms.ToolStripMenuItem("Staff contacts", Nothing, AddressOf Me.MnuContactsClick)
-        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSecurity, Me.mnuDbUsers, Me.mnuContacts, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
+        Me.mnuProfile = New System.Windows.Forms.ToolStripMenuItem("School Profile", Nothing, AddressOf Me.MnuProfileClick)
+        Me.mnuSession = New System.Windows.Forms.ToolStripMenuItem("Examination Session", Nothing, AddressOf Me.MnuSessionClick)
+        Me.mnuAdmin.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuProfile, Me.mnuSession, Me.mnuSecurity, Me.mnuDbUsers, Me.mnuContacts, Me.mnuBackupPictures, Me.mnuRestorePictures, Me.mnuReceivePhotos})
         AddHandler Me.mnuAdmin.DropDownOpening, AddressOf Me.MnuAdminDropDownOpening
         ' end admin
         Me.mnuAcademic.Name = "mnuAcademic"
@@ -295,7 +297,7 @@ Partial Class MainForm
     Friend mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAdmin As System.Windows.Forms.ToolStripMenuItem
     ' admin
-    Friend mnuSecurity, mnuDbUsers, mnuContacts, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
+    Friend mnuProfile, mnuSession, mnuSecurity, mnuDbUsers, mnuContacts, mnuBackupPictures, mnuRestorePictures, mnuReceivePhotos As System.Windows.Forms.ToolStripMenuItem
     Friend mnuAcademic As System.Windows.Forms.ToolStripMenuItem
     Friend mnuMarks As System.Windows.Forms.ToolStripMenuItem
     ' marks

@@ -232,14 +232,28 @@ Public Class MainForm
     End Sub
 
 #Region "admin: the administration menu"
-    ''' <summary>The items follow the user's rights: 63 security settings, 64 backup, 65 database settings, 45 edit teacher.</summary>
+    ''' <summary>The items follow the user's rights: 49 school profile, 58 examination session, 63 security settings, 64 backup, 65 database settings, 45 edit teacher.</summary>
     Sub MnuAdminDropDownOpening(sender As Object, e As EventArgs)
+        mnuProfile.Visible = SecurityVal(49)
+        mnuSession.Visible = SecurityVal(58)
         mnuSecurity.Visible = SecurityVal(63)
         mnuDbUsers.Visible = SecurityVal(65)
         mnuContacts.Visible = SecurityVal(45)
         mnuBackupPictures.Visible = SecurityVal(64)
         mnuRestorePictures.Visible = SecurityVal(64)
         mnuReceivePhotos.Visible = SecurityVal(64)
+    End Sub
+
+    Sub MnuProfileClick(sender As Object, e As EventArgs)
+        Dim f As New School_Profile
+        f.ShowDialog(Me)
+        f.Dispose()
+    End Sub
+
+    Sub MnuSessionClick(sender As Object, e As EventArgs)
+        Dim f As New Exam_Session
+        f.ShowDialog(Me)
+        f.Dispose()
     End Sub
 
     Sub MnuSecurityClick(sender As Object, e As EventArgs)

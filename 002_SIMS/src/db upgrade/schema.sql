@@ -461,8 +461,9 @@ INSERT IGNORE INTO `acadyears` (`id`, `academic_year`, `year_start`)
  SELECT 1, CONCAT(y, '/', y + 1), MAKEDATE(y, 1) + INTERVAL 8 MONTH
  FROM (SELECT YEAR(CURDATE()) - IF(MONTH(CURDATE()) < 9, 1, 0) AS y) t;
 
+-- The school name in the four parts the code reads: long English, long French, short English, short French.
 INSERT IGNORE INTO `profile` (`id`, `sch_name`, `currentyear`, `currentterm`, `currentseq`, `acadyear_lock`, `db_lock`, `maxidle_time`)
- VALUES (1, 'en*New School|fr*Nouvelle Ecole', 1, 1, 1, 0, 0, 0);
+ VALUES (1, 'en*New School|fr*Nouvelle Ecole|en*New School|fr*Nouvelle Ecole', 1, 1, 1, 0, 0, 0);
 
 -- Server version: at 1.5.7 or later ReadProfile does not import the old exp.sim data.
 INSERT IGNORE INTO `settings` (`id`, `val`, `Description`) VALUES (26, '1.5.7', 'Server version');
