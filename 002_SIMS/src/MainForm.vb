@@ -351,6 +351,7 @@ Public Class MainForm
         Dim b As ToolStripButton() = {sm1, sm2, sm3, sm4, sm5, sm6}
         For i As Integer = 0 To b.Length - 1
             b(i).Text = If(i < texts.Length, texts(i), "")
+            b(i).Visible = b(i).Text <> ""
         Next
     End Sub
 

@@ -120,62 +120,62 @@ Partial Class School_Profile
         Me.checkBox2.Location = New System.Drawing.Point(20, 398)
         Me.checkBox2.Text = "Lock the database (only administrators log in)"
         Me.pictureBox1.Name = "pictureBox1"
-        Me.pictureBox1.Location = New System.Drawing.Point(560, 22)
-        Me.pictureBox1.Size = New System.Drawing.Size(150, 130)
+        Me.pictureBox1.Location = New System.Drawing.Point(550, 22)
+        Me.pictureBox1.Size = New System.Drawing.Size(140, 130)
         Me.pictureBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.button3.Name = "button3"
-        Me.button3.Location = New System.Drawing.Point(560, 157)
-        Me.button3.Size = New System.Drawing.Size(150, 32)
+        Me.button3.Location = New System.Drawing.Point(550, 157)
+        Me.button3.Size = New System.Drawing.Size(140, 32)
         Me.button3.Text = "Logo..."
         Me.button3.Tag = 0
         Me.button3.UseVisualStyleBackColor = True
         AddHandler Me.button3.Click, AddressOf Me.ChooseImageClick
         Me.pictureBox2.Name = "pictureBox2"
-        Me.pictureBox2.Location = New System.Drawing.Point(730, 22)
-        Me.pictureBox2.Size = New System.Drawing.Size(150, 130)
+        Me.pictureBox2.Location = New System.Drawing.Point(710, 22)
+        Me.pictureBox2.Size = New System.Drawing.Size(140, 130)
         Me.pictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pictureBox2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.button4.Name = "button4"
-        Me.button4.Location = New System.Drawing.Point(730, 157)
-        Me.button4.Size = New System.Drawing.Size(150, 32)
+        Me.button4.Location = New System.Drawing.Point(710, 157)
+        Me.button4.Size = New System.Drawing.Size(140, 32)
         Me.button4.Text = "Signature..."
         Me.button4.Tag = 1
         Me.button4.UseVisualStyleBackColor = True
         AddHandler Me.button4.Click, AddressOf Me.ChooseImageClick
         Me.pictureBox3.Name = "pictureBox3"
-        Me.pictureBox3.Location = New System.Drawing.Point(560, 212)
-        Me.pictureBox3.Size = New System.Drawing.Size(150, 130)
+        Me.pictureBox3.Location = New System.Drawing.Point(550, 212)
+        Me.pictureBox3.Size = New System.Drawing.Size(140, 130)
         Me.pictureBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pictureBox3.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.button5.Name = "button5"
-        Me.button5.Location = New System.Drawing.Point(560, 347)
-        Me.button5.Size = New System.Drawing.Size(150, 32)
+        Me.button5.Location = New System.Drawing.Point(550, 347)
+        Me.button5.Size = New System.Drawing.Size(140, 32)
         Me.button5.Text = "Stamp..."
         Me.button5.Tag = 2
         Me.button5.UseVisualStyleBackColor = True
         AddHandler Me.button5.Click, AddressOf Me.ChooseImageClick
         Me.pictureBox4.Name = "pictureBox4"
-        Me.pictureBox4.Location = New System.Drawing.Point(730, 212)
-        Me.pictureBox4.Size = New System.Drawing.Size(150, 130)
+        Me.pictureBox4.Location = New System.Drawing.Point(710, 212)
+        Me.pictureBox4.Size = New System.Drawing.Size(140, 130)
         Me.pictureBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pictureBox4.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.button6.Name = "button6"
-        Me.button6.Location = New System.Drawing.Point(730, 347)
-        Me.button6.Size = New System.Drawing.Size(150, 32)
+        Me.button6.Location = New System.Drawing.Point(710, 347)
+        Me.button6.Size = New System.Drawing.Size(140, 32)
         Me.button6.Text = "Flag..."
         Me.button6.Tag = 3
         Me.button6.UseVisualStyleBackColor = True
         AddHandler Me.button6.Click, AddressOf Me.ChooseImageClick
         Me.button1.Name = "button1"
-        Me.button1.Location = New System.Drawing.Point(620, 432)
+        Me.button1.Location = New System.Drawing.Point(640, 432)
         Me.button1.Size = New System.Drawing.Size(100, 34)
         Me.button1.Text = "Save"
         Me.button1.UseVisualStyleBackColor = True
         Me.button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         AddHandler Me.button1.Click, AddressOf Me.Button1Click
         Me.button2.Name = "button2"
-        Me.button2.Location = New System.Drawing.Point(730, 432)
+        Me.button2.Location = New System.Drawing.Point(750, 432)
         Me.button2.Size = New System.Drawing.Size(100, 34)
         Me.button2.Text = "Close"
         Me.button2.UseVisualStyleBackColor = True
@@ -186,7 +186,7 @@ Partial Class School_Profile
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9!, 18!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(860, 480)
+        Me.ClientSize = New System.Drawing.Size(870, 480)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.textBox1)
         Me.Controls.Add(Me.label2)
