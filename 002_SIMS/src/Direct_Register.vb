@@ -144,6 +144,7 @@ Public Partial Class Direct_Register
 				If checkBox1.Checked Then AcadRun("UPDATE registration SET repeater = true WHERE students_snum = @1 AND acadyears_id = " & CurrentAcadYear, sid)
 				XMessagebox("Registration successfully.", 1, Nothing)
 				OK = True
+				Me.Enabled = True ' Mono leaves a disabled form open on Close
 				Me.Close
 			Else
 				MsgBox ("Registration procedures could not be completed.", MsgBoxStyle.Critical, "Unsuccessfull registration.")
