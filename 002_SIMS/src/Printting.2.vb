@@ -101,10 +101,10 @@ Partial Public Class Printting
                 If Batch = True Then
                     Dim supdir As String = DBmodule.PrintDirectory
                     ' Batch output goes to a "Term N" folder under the print directory, created if
-                    ' missing. The file is named after DocumentName plus ".pdf".
+                    ' missing. The file is named after DocumentName (a "/" of the year becomes "_") plus ".pdf".
                     Dim updir As String = Path.Combine(DBmodule.PrintDirectory, "Term " & DBmodule.CurrentTerm)
                     If Not Directory.Exists(updir) Then Directory.CreateDirectory(updir)
-                    Dim fname As String = printDocument1.DocumentName
+                    Dim fname As String = printDocument1.DocumentName.Replace("/", "_")
                     ' Without the Windows PDF printer the pages go to a PDF through pdfPrintDocument.
                     If Not DBmodule.PrinterInstalled(printDocument1.PrinterSettings, "Microsoft Print to PDF") Then
                         Dim pdf As New pdfPrintDocument
