@@ -195,7 +195,7 @@ Public Class Register
         Else
             spec_ = " AND registration.class_series_series_id = " & spec_
         End If
-        If strm__ = "0" Then
+        If strm__ = "" Or strm__ = "0" Then
             strm__ = ""
 
         Else
