@@ -80,6 +80,8 @@ Public Class SchemaTests
             Assert.Equal("2 10 5 1 11 2 15 74", q("SELECT CONCAT_WS(' ', (SELECT COUNT(*) FROM sections), (SELECT COUNT(*) FROM classes), (SELECT COUNT(*) FROM series), (SELECT COUNT(*) FROM streams), (SELECT COUNT(*) FROM subjects), (SELECT SUM(shared) FROM subjects), (SELECT COUNT(*) FROM class_series), (SELECT COUNT(*) FROM subject_offers))"))
             ' The administrator is staff of both sections; roles 1-5 are there.
             Assert.Equal("admin 1 2 5", q("SELECT CONCAT_WS(' ', upassword, roles_id, (SELECT COUNT(*) FROM section_staff WHERE tnum = 'T0001'), (SELECT COUNT(*) FROM roles)) FROM staff WHERE uname = 'admin'"))
+            ' The school name in four parts: the phone marks service takes the third, less its "en*", as the school code.
+            Assert.Equal("New School", q("SELECT sch_name FROM profile").Split("|"c)(2).Substring(3))
             ' UPdataDB went through to its end: its tables, rows and the version stamp.
             Assert.Equal("3.0.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
         Finally

@@ -86,4 +86,70 @@ Public Class ShellTests
             TestDb.Exec("DROP DATABASE " & Name)
         End Try
     End Sub
+    <Fact>
+    Public Sub SchoolProfileDialogWritesWhatReadProfileReads()
+        TestDb.SchoolDb(Name)
+        Try
+            Dim mf As New MainForm
+            ' The stamp and flag that ReadProfile falls back on are beside the tests, not the runner.
+            DBmodule.imPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "images")
+            TestDb.Exec("UPDATE profile SET motto = 'en*Old|fr*Espoir' WHERE id = 1", Name)
+            DBmodule.lng = "en"
+            Assert.True(DBmodule.ReadProfile())
+            Assert.Contains("School_Profile", TestDb.WithDialogs(Sub() mf.MnuProfileClick(Nothing, Nothing)))
+            Dim f As New School_Profile
+            f.Show()
+            Dim box = Function(n As String) f.Controls(n)
+            box("textBox2").Text = "Hope's light" : box("textBox3").Text = "Ministry of Education"
+            box("textBox4").Text = "Bamenda" : box("textBox8").Text = "John Ndi"
+            ' An empty required field (the country) is refused with a message; nothing is written.
+            Assert.Single(TestDb.WithDialogs(Sub() f.Button1Click(Nothing, Nothing)))
+            Assert.Equal("en*Old|fr*Espoir", TestDb.Scalar("SELECT CONCAT_WS('/', motto, country) FROM profile", Name)) ' country still NULL
+            box("textBox1").Text = "Cameroon"
+            CType(box("checkBox1"), CheckBox).Checked = True
+            CType(box("numericUpDown1"), NumericUpDown).Value = 600
+            ' A logo as the file chooser hands it on: the bytes of the chosen file.
+            Dim png As New MemoryStream
+            Call New Bitmap(7, 5).Save(png, Imaging.ImageFormat.Png)
+            CType(GetType(School_Profile).GetField("pics", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Byte()())(0) = png.ToArray
+            Assert.Empty(TestDb.WithDialogs(Sub() f.Button1Click(Nothing, Nothing)))
+            ' The other language's text is kept; an apostrophe is stored as typed.
+            Assert.Equal("en*Hope's light|fr*Espoir", TestDb.Scalar("SELECT motto FROM profile", Name))
+            ' ReadProfile ran again, so the session prints the new values; the name stays the licence's.
+            Assert.Equal("Cameroon|Hope's light|Espoir|Bamenda|John Ndi|True|600000|7", String.Join("|", DBmodule.SchData(2), DBmodule.SchData(3), DBmodule._sc.Rows(2)("fr"), DBmodule.SchData(5), DBmodule.principal, DBmodule.AyLock, DBmodule.MaxidleTime, DBmodule.logo.Width))
+            Assert.Equal("New School", DBmodule.SchData(1))
+        Finally
+            TestDb.Exec("DROP DATABASE " & Name)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExaminationSessionDialogMovesTheYearTermAndSequence()
+        TestDb.SchoolDb(Name)
+        Try
+            Dim mf As New MainForm
+            DBmodule.imPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "images")
+            ' The term table is UPdataDB's.
+            CheckSecurityTemplates() : CheckIDcardTable() : UPdataDB(1)
+            TestDb.Exec("INSERT INTO acadyears (id, academic_year, year_start) VALUES (2, '2099/2100', '2099-09-01')", Name)
+            Assert.True(DBmodule.ReadProfile())
+            Assert.Contains("Exam_Session", TestDb.WithDialogs(Sub() mf.MnuSessionClick(Nothing, Nothing)))
+            Dim f As New Exam_Session
+            f.Show()
+            CType(f.Controls("comboBox1"), ComboBox).SelectedValue = 2
+            CType(f.Controls("comboBox2"), ComboBox).SelectedValue = 3
+            ' Term 3 offers its own two sequences.
+            Dim seq = CType(f.Controls("comboBox3"), ComboBox)
+            Assert.Equal("Fifth Sequence|Sixth Sequence", String.Join("|", seq.Items.Cast(Of Object)))
+            seq.SelectedIndex = 1
+            f.Button1Click(Nothing, Nothing)
+            Assert.Equal("2 3 6", TestDb.Scalar("SELECT CONCAT_WS(' ', currentyear, currentterm, currentseq) FROM profile", Name))
+            Assert.Equal("2 3 6 1", String.Join(" ", DBmodule.CurrentAcadYear, DBmodule.CurrentTerm, DBmodule.CurrentSeq, DBmodule.PreviousAcadYear))
+            ' The licence check ran with them: past the first term the trial is over.
+            Assert.Equal("Trial Expired", DBmodule.lstate)
+        Finally
+            TestDb.Exec("DROP DATABASE IF EXISTS " & Name & "_pictures")
+            TestDb.Exec("DROP DATABASE " & Name)
+        End Try
+    End Sub
 End Class
