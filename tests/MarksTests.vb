@@ -77,6 +77,55 @@ Public Class MarksTests
         Assert.IsType(Of DBNull)(MarksDb.Value("SELECT seq2 FROM results WHERE registration_students_snum='S3' AND subjects_id=1"))
     End Sub
 
+    ' The panel's reloads (after Advanced Mark Entry, Clear Marks, a competency deleted) change no mark, though a cell was left in edit.
+    <Fact>
+    Public Sub MarksPanelReloadKeepsMarks()
+        Dim mf As New MainForm
+        Dim p As New AcadMarksPanel
+        mf._marksControl = p
+        mf.Controls.Add(p)
+        mf.Show()
+        p.AcadMarksPanelLoad(Nothing, Nothing)
+        mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", False)
+        DBmodule.AutoSave = True
+        Dim g As DataGridView = CType(p.Controls.Find("MS2", True)(0), DataGridView)
+        Dim edit = Sub(col As Integer)
+                       p.MS2CellMouseEnter(g, New DataGridViewCellEventArgs(col, 1)) ' Bob's cell under the mouse, in edit
+                       g.CurrentCell = g.Rows(1).Cells(col)
+                       g.BeginEdit(True)
+                   End Sub
+        Dim answer As New Timer With {.Interval = 200}, asked As New List(Of String)
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToArray()
+                                        If TypeOf f Is AdvancedMarkEntry Then
+                                            CType(f, AdvancedMarkEntry).DataGridView1.Rows(2).Cells(3).Value = "14"
+                                            CType(f, AdvancedMarkEntry).Button1Click(Nothing, Nothing)
+                                        ElseIf TypeOf f Is ConfirmDelete Then
+                                            CType(f, ConfirmDelete).textBox1.Text = "pw" ' Clear Marks asks the user's password
+                                            CType(f, ConfirmDelete).Button1Click(Nothing, Nothing)
+                                        Else
+                                            asked.Add(f.Text) : f.DialogResult = DialogResult.Yes : f.Close()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        edit(2)
+        p.AdvancedMarksEntryToolStripMenuItemClick(Nothing, Nothing) ' Carl gets 14 in sequence 1
+        Assert.Equal("12.00,8.00,14.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3"))
+        edit(3)
+        p.ForThisExamToolStripMenuItemClick(Nothing, Nothing) ' sequence 2 cleared
+        Assert.Equal("12.00,8.00,14.00|0", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3") & "|" & MarksDb.Value("SELECT COUNT(seq2) FROM results"))
+        TestDb.Exec("INSERT INTO competency (ay, cls, ser, subj, term, corder, description, weight) VALUES (1, 1, 1, 1, 1, 1, 'Oral', 1), (1, 1, 1, 1, 1, 2, 'Written', 1);" &
+                    "INSERT INTO result_competency (c_ay, c_snum, c_subj, c_term, c_order, c_weight, c_mk) VALUES (1, 'S1', 1, 1, 1, 1, 11), (1, 'S2', 1, 1, 1, 1, 9), (1, 'S2', 1, 1, 2, 1, 13)", MarksDb.Name)
+        mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", True)
+        edit(2)
+        p.DeleteCompetencyToolStripMenuItemClick(Nothing, Nothing) ' the competency under the mouse (Oral) and its marks go
+        answer.Dispose()
+        Assert.Equal("2:13.00", MarksDb.Values("SELECT GROUP_CONCAT(c_order, ':', c_mk) FROM result_competency WHERE c_snum='{0}'", "S2"))
+        Assert.Equal(2, asked.Count) ' the two questions, no error box
+        mf.Close()
+    End Sub
+
     ' Job 2: a new grade below the lowest one; grades and decisions are looked up by range.
     <Fact>
     Public Sub GradesAndDecisionsByRange()
@@ -121,7 +170,7 @@ Public Class MarksTests
         ' The teacher detail's Advanced "Fill nulls with zeros" does the summary's: a started column's blanks become 0.
         Dim d As New UnsubmitDetail With {.FromClass = u.FromClass, .Owner = u}
         TestDb.WithDialogs(Sub() d.FillNullsWithZerosToolStripMenuItemClick(Nothing, Nothing), DialogResult.Yes)
-        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=2", "S1", "S2", "S3"))
+        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3"))
     End Sub
 
     ' Job 4: the teacher's workbook is written in the layout the import checks, and its marks come back.

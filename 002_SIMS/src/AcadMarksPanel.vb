@@ -204,6 +204,10 @@ Public Partial Class AcadMarksPanel
         End If
     End Sub
     Public Sub AdminLoadMarks()
+        ' A cell left in edit is ended here with no save: ended by the refill, its handler would save a shifted cell.
+        RemoveHandler MS2.CellEndEdit, AddressOf MS2CellEndEdit
+        MS2.CurrentCell = Nothing
+        AddHandler MS2.CellEndEdit, AddressOf MS2CellEndEdit
 
         If lng = "en" Then
             MS2.Columns(0).HeaderText = "Reg. No."
