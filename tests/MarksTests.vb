@@ -207,6 +207,8 @@ Public Class MarksTests
             ' Alice: Maths (12x25+14x25+10x50)/100 = 11.5, coef 3; English (16x25+8x50)/75 = 10.67, coef 2.
             Assert.Equal(11.17D, Math.Round(CDec(st("S1")(n - 2)), 2))
             Assert.Equal("1,2,3", String.Join(",", {"S3", "S1", "S2"}.Select(Function(s) st(s)(n - 1).ToString)))
+            ' Under the averages, the class figures: average of 11.17, 8 and 14.5; two of three above 10 (the fraction is drawn).
+            Assert.Equal({11.22D, 66.67D}, {Math.Round(CDec(dt.Rows(dt.Rows.Count - 3)(n - 2)), 2), Math.Round(CDec(dt.Rows(dt.Rows.Count - 1)(n - 2)), 2)})
             ' Its pages (a 0 x 0 printable area under Mono) hold the three students on one page.
             Dim pages As Integer = 0, more As Boolean = True
             While more AndAlso pages < 20

@@ -578,6 +578,7 @@ Public Class MasterSheet
                                 ' the six-character "000.00".
                                 Pstr = Format(xVal(DT.Rows(L)(i)), "0#.00")
                                 If Pstr = "100.00" Then Pstr = "100.0"
+                                If L = DT.Rows.Count - 2 Then Pstr = TotalPassedByAvg & "/" & TotalSat
                             Else
                                 Pstr = DT.Rows(L)(i).ToString
 
@@ -1589,6 +1590,12 @@ Public Class MasterSheet
                 DT.Rows(i - 1).Item(j) = rw(1)
                 DT.Rows(i).Item(j) = rw(2)
             Next
+            ' Under the students' averages: the class average and the percentage passed by average
+            ' (the summary table's figures); pd_PrintPage writes the pass fraction between them.
+            If TotalSat > 0 Then
+                DT.Rows(i - 2).Item(DT.Columns.Count - 2) = TotalAvg / TotalSat
+                DT.Rows(i).Item(DT.Columns.Count - 2) = TotalPassedByAvg * 100 / TotalSat
+            End If
         Catch ex000 As Exception
             MsgBox(ex000.Message & vbCrLf & ex000.StackTrace, MsgBoxStyle.Information, "Data processing error")
         End Try
