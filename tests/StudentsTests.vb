@@ -265,6 +265,17 @@ Public Class StudentsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Expenditure_WithExpensesAndNoBudget_ListsThem()
+        Seed("INSERT INTO budgethead (id, description, income) VALUES (2, 'Salaries', 0); INSERT INTO in_exp (acadyears_id, budgethead_id, description, amount) VALUES (2, 2, 'March', 70000)")
+        Dim mf As New MainForm
+        mf.BtnExpenditureClick(Nothing, Nothing)
+        Dim f As income_Expenditure = Find(Of income_Expenditure)(mf, Function(x) True)
+        Dim h As IntPtr = f.Handle ' as on screen: the heads list selects "<All Budget Heads>" when filled
+        mf.BtnExpenditureClick(Nothing, Nothing)
+        Assert.Equal(1, C(Of DataGridView)(f, "dataGridView1").Rows.Count)
+    End Sub
+
     ' ---- rules the jobs rest on ----
 
     <Fact>
@@ -280,6 +291,24 @@ Public Class StudentsTests
         rc.MoveToStreamMenu(New ToolStripMenuItem With {.Tag = 2}, Nothing)
         Assert.Equal(60000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
         Assert.Equal(60000D, Q("SELECT bal FROM students WHERE snum='S1'"))
+    End Sub
+
+    <Fact>
+    Public Sub RegisteredStudentMenu_OffersFeeChargesAndPayment_UnlessFinanceIsShielded()
+        SeedStudents()
+        Register_student("S1", 1, 1, 1)
+        Dim mf As New MainForm
+        Dim rc As New RegistrationControl
+        mf.Controls.Add(rc)
+        rc.LoadClasses()
+        rc.menuItemClick(New ToolStripMenuItem With {.Tag = "Form 1 A| AND registration.class_series_classes_id = 1 AND registration.class_series_series_id = 1 AND registration.class_series_streams_id = 1|0"}, Nothing)
+        Dim menu As ContextMenuStrip = C(Of DataGridView)(rc, "dataGridView2").ContextMenuStrip
+        Dim fees = Function() {"feeChargesToolStripMenuItem", "feePaymentToolStripMenuItem"}.Select(Function(n) menu.Items(n).Available).ToArray
+        rc.ContextMenuStrip10Opening(menu, New ComponentModel.CancelEventArgs)
+        Assert.Equal({True, True}, fees())
+        ShieldFinance("True") : RoleID = 2
+        rc.ContextMenuStrip10Opening(menu, New ComponentModel.CancelEventArgs)
+        Assert.Equal({False, False}, fees())
     End Sub
 
     <Fact>

@@ -660,8 +660,8 @@ Partial Public Class RegistrationControl
         End If
         ' Fees: hidden from non-super-admin users when finance is shielded, as at registration.
         classFeesToolStripMenuItem.Visible = RoleID = 1 OrElse Not ShieldFinance("")
-        feeChargesToolStripMenuItem.Visible = classFeesToolStripMenuItem.Visible
-        feePaymentToolStripMenuItem.Visible = classFeesToolStripMenuItem.Visible
+        feeChargesToolStripMenuItem.Visible = classFeesToolStripMenuItem.Available
+        feePaymentToolStripMenuItem.Visible = classFeesToolStripMenuItem.Available
         unregisterStudentToolStripMenuItem.Enabled = True
         If Not SecurityVal(25) Then unregisterStudentToolStripMenuItem.Enabled = False
         exportListToolStripMenuItem1.Enabled = True

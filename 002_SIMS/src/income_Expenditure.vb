@@ -84,7 +84,7 @@ Public Partial Class income_Expenditure
                 progressLevel1.Level = 0
                 ' An empty result means no limit is set for the year. The bar is then hidden, and
                 ' it is always hidden for income.
-                Dim sb As String = DSum("budget_limit", "amount", "ay=" & CurrentAcadYear, False).ToString
+                Dim sb As String = DSum("budget_limit", "amount", "ay=" & CurrentAcadYear, True).ToString
                 If sb = "" Or Income Then
                     label4.Visible = False
                     progressLevel1.Level = 0
