@@ -230,14 +230,32 @@ Public Class OnlineTests
         Assert.Equal(CByte(AscW("P")), File.ReadAllBytes(Path.Combine(Path.GetTempPath(), "online_portal_files", "backups", Code, "backup.zip"))(0))
     End Sub
 
+    ' Marks Entry by Phone > Enable: the tables of a school made from the base schema reach the phone service, the class
+    ' names built as Cache_All_Classes builds them, under the school code (third part of the school name).
     <Fact>
     Public Sub MarksByPhoneAreEnabledOnThePhoneService()
-        Using m As New Marks_Messaging
-            Dim t As New Threading.Thread(Sub() m.Upload("#staff`tnum|tname`T1|Ann", Code, 5, 2))
-            t.Start()
-            WaitFor(Function() Not t.IsAlive)
-        End Using
-        Assert.Equal("#staff`tnum|tname`T1|Ann", OnPortal("SELECT data FROM phone_upload WHERE school = '2001' AND tm = '2'"))
+        Dim settings As String = SaveSettings.SettingsFile, full As String = School & "_full"
+        MainForm.SetGlobals()
+        TestDb.SchoolDb(full)
+        SaveSettings.SettingsFile = settings
+        Try
+            CurrentAcadYear = 1 : CurrentTerm = 1 : SchlnameStr = "en*Government High School|fr*Lycee|en*GHS|fr*LGH"
+            TestDb.WithDialogs(Sub()
+                                   CheckSecurityTemplates() : CheckIDcardTable() : DB_Structure.UPdataDB(1)
+                               End Sub)
+            TestDb.Exec("INSERT INTO sections (id, identifier, technical) VALUES (1, 'GEN', 0), (2, 'TECH', 1); INSERT INTO series (id, series_name, sections_id) VALUES (1, '-', 1), (2, 'ELEC', 2);" &
+                        "INSERT INTO streams (id, name) VALUES (1, 'A'); INSERT INTO classes (id, classname, level, sections_id) VALUES (1, 'Form 1', 1, 1), (2, 'Form 2', 2, 2);" &
+                        "INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 1), (2, 2, 1); INSERT INTO classesx (ayx, clsx) VALUES (1, 1), (1, 2);" &
+                        "INSERT INTO subjects (id, subject_title, sections_id) VALUES (1, 'Mathematics', 1); INSERT INTO subject_offers (ay_id, classes_id, series_id, subjects_id, coef) VALUES (1, 1, 1, 1, 3), (1, 2, 2, 1, 2)", full)
+            Using m As New Marks_Messaging
+                Assert.Equal({"Marks messaging enabled"}, TestDb.WithDialogs(Sub() m.Generate()))
+            End Using
+            Dim data As String = OnPortal("SELECT data FROM phone_upload WHERE school = 'GHS' AND ay = '1' AND tm = '1'").ToString
+            Assert.Contains("|Form 1 A|", data)
+            Assert.Contains("|ELEC - 2 A|", data)
+        Finally
+            TestDb.Exec("DROP DATABASE IF EXISTS " & full & "; DROP DATABASE IF EXISTS " & full & "_pictures")
+        End Try
     End Sub
 
     <Fact>

@@ -121,8 +121,10 @@ Partial Module DBmodule
     Public Schoolnames As String()
     Public ShowShortNameOnLetterHead As Boolean
     Public CummulativeSubjectsCount As Boolean
-    Public gen_classname As String
-    Public tech_classname As String
+    ' A class's name in SQL (classes, series, streams joined), as Cache_All_Classes builds it: "classname series stream",
+    ' or "series - level stream" in a technical section; a "-" series or stream is left out.
+    Public gen_classname As String = "CONCAT(classes.classname, IF(series.series_name = '-', '', CONCAT(' ', series.series_name)), IF(streams.name = '-', '', CONCAT(' ', streams.name)))"
+    Public tech_classname As String = "CONCAT(IF(series.series_name = '-', '', CONCAT(series.series_name, ' - ')), classes.level, IF(streams.name = '-', '', CONCAT(' ', streams.name)))"
 
     Public imPath As String
     Public theme As Integer
