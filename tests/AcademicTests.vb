@@ -149,6 +149,11 @@ Public Class AcademicTests
         Dim y As New Academic_Year_Add
         Save(y, Sub() Ctl(Of TextBox)(y, "textBox1").Text = "2031-2032")
         Assert.Equal(1, Q("SELECT COUNT(*) FROM acadyears WHERE academic_year='2031-2032'"))
+        ' A new year and a new class get their report card settings rows, as "All Years Report Settings" fills a year.
+        Assert.Equal(2, Q("SELECT COUNT(*) FROM classesx INNER JOIN acadyears ON (ayx = id) WHERE academic_year='2031-2032'"))
+        Dim c As New Classes_Add
+        Save(c, Sub() Ctl(Of TextBox)(c, "textBox1").Text = "Form 3")
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM classesx INNER JOIN classes ON (clsx = id) WHERE ayx = 1 AND classname = 'Form 3'"))
         Dim s As New Series_Add
         Save(s, Sub() Ctl(Of TextBox)(s, "textBox1").Text = "A")
         Assert.Equal(1, Q("SELECT COUNT(*) FROM series WHERE series_name='A' AND sections_id=1"))

@@ -81,6 +81,8 @@ Public Class SchemaTests
             ' The administrator is staff of both sections; roles 1-5 are there.
             Assert.Equal("admin 1 2 5", q("SELECT CONCAT_WS(' ', upassword, roles_id, (SELECT COUNT(*) FROM section_staff WHERE tnum = 'T0001'), (SELECT COUNT(*) FROM roles)) FROM staff WHERE uname = 'admin'"))
             ' UPdataDB went through to its end: its tables, rows and the version stamp.
+            ' The report card settings hold the year's classes, as "All Years Report Settings" fills them.
+            Assert.Equal("10", q("SELECT COUNT(*) FROM classesx INNER JOIN profile ON (ayx = currentyear)"))
             Assert.Equal("3.0.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
         Finally
             t.Dispose()

@@ -47,6 +47,12 @@ Public Partial Class Academic_Year_Add
         If edit Then q = "UPDATE acadyears SET academic_year=@1, year_start=@2 WHERE id=@3"
         If AcadRun(q, yr, dateTimePicker1.Value.Date, id) Then
             OK = True
+            ' A new year gets its class rows of the report card settings (and subject offers), as "All Years Report Settings" fills a year.
+            If Not edit Then
+                Using y As New YearsReport
+                    y.populateClasses(CInt(AcadTable("SELECT id FROM acadyears WHERE academic_year=@1", yr).Rows(0)(0)))
+                End Using
+            End If
             Me.Close()
         End If
     End Sub

@@ -60,6 +60,10 @@ Public Module InstallSchool
         Dim wasLoggedIn As Boolean = LoggedIn
         UPdataDB(1)
         LoggedIn = wasLoggedIn
+        ' The year's class rows of the report card settings, as "All Years Report Settings" fills a year.
+        Using y As New YearsReport
+            y.populateClasses(CurrentAcadYear)
+        End Using
         Return True
     End Function
 

@@ -133,7 +133,8 @@ Public Partial Class YearsReport
 	Sub DataGridView2CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
 	End Sub
 	
-	Sub populateClasses()
+	Sub populateClasses(Optional ByVal year As Integer = 0)
+		If year > 0 Then yr = year
 		Try
 			Dim cls As DataTable = getdatatable("SELECT id, comp_based, rct FROM classes", "", True, 0)
 			' GROUP BY keeps one offer per class, series and subject across all years, which
