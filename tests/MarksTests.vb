@@ -126,6 +126,63 @@ Public Class MarksTests
         mf.Close()
     End Sub
 
+    ' Settings the jobs read, written from the screens they belong to: the marks menu (71 blank marks confirmed, 24 saved as
+    ' typed; on by default), the students menu (87 two receipts a page, on by default; 23 number infix), the academic menu (93 tests), the master sheet dialog, the
+    ' SMS settings (72) and the sections tab (57, 73).
+    <Fact>
+    Public Sub SettingsAreWrittenFromTheirScreens()
+        DBmodule.LoggedIn = True
+        Dim mf As New MainForm
+        Dim typed As New Timer With {.Interval = 200}
+        AddHandler typed.Tick, Sub()
+                                   For Each f In Application.OpenForms.OfType(Of ConfirmDelete).ToArray()
+                                       f.textBox1.Text = "GHS" : f.Button1Click(Nothing, Nothing)
+                                   Next
+                               End Sub
+        typed.Start()
+        mf.MnuNumberInfixClick(Nothing, Nothing)
+        typed.Dispose()
+        mf.MnuConfirmBlankClick(Nothing, Nothing) : mf.MnuAutoSaveClick(Nothing, Nothing) : mf.MnuReceiptDoubleClick(Nothing, Nothing)
+        Assert.Equal("GHS|0|1|False", MarksDb.Value("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (23, 71, 24, 87)"))
+        Assert.False(DBmodule.AutoSave)
+        Dim p As New AcadMarksPanel
+        mf._marksControl = p
+        mf.Controls.Add(p)
+        p.AcadMarksPanelLoad(Nothing, Nothing)
+        mf.switch2Marks(1, 1, 1, "Form 1", 2, "English", 2, "Core", False)
+        Assert.Contains("ConfirmBlankMarks", TestDb.WithDialogs(Sub() p.SaveMarks())) ' blank English marks are asked about
+        mf.MnuDynamicSequenceClick(Nothing, Nothing)
+        Assert.True(DBmodule.DynamicExams)
+        DBmodule.DynamicExams = False
+
+        Dim r As New Ranking_Level With {.cls = 1, .ser = 1, .strm = 1}
+        TestDb.WithDialogs(Sub()
+                               r.Show()
+                               Dim fields As CheckedListBox = CType(r.Controls.Find("checkedListBox1", True)(0), CheckedListBox)
+                               fields.SetItemChecked(4, True) ' grades, this class
+                               fields.SetItemChecked(8, True) ' summary table
+                               CType(r.Controls.Find("numericUpDown1", True)(0), NumericUpDown).Value = 8
+                               r.Button1Click(Nothing, Nothing)
+                           End Sub)
+        Assert.Equal("1|True|8", MarksDb.Value("SELECT CONCAT_WS('|', (SELECT marksheetgrades FROM classes WHERE id = 1), (SELECT val FROM settings WHERE id = 78), (SELECT val FROM settings WHERE id = 75))"))
+
+        Dim sms As New SMS_Port_Settings
+        TestDb.WithDialogs(Sub()
+                               sms.Show()
+                               CType(sms.Controls.Find("checkBox2", True)(0), CheckBox).Checked = True
+                               sms.Button1Click(Nothing, Nothing)
+                           End Sub)
+        Dim sc As New Sections_control
+        sc.Loadx()
+        Assert.False(sc.Controls.Find("button3", True)(0).Enabled)
+        CType(sc.Controls.Find("checkBox1", True)(0), CheckBox).Checked = True
+        sc.CheckBox1Click(Nothing, Nothing)
+        CType(sc.Controls.Find("numericUpDown1", True)(0), NumericUpDown).Value = 3
+        Assert.True(sc.Controls.Find("button3", True)(0).Enabled) ' a section can be added
+        Assert.Equal("1|1|3", MarksDb.Value("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (72, 57, 73)"))
+        DBmodule.LoggedIn = False
+    End Sub
+
     ' Job 2: a new grade below the lowest one; grades and decisions are looked up by range.
     <Fact>
     Public Sub GradesAndDecisionsByRange()
@@ -170,7 +227,7 @@ Public Class MarksTests
         ' The teacher detail's Advanced "Fill nulls with zeros" does the summary's: a started column's blanks become 0.
         Dim d As New UnsubmitDetail With {.FromClass = u.FromClass, .Owner = u}
         TestDb.WithDialogs(Sub() d.FillNullsWithZerosToolStripMenuItemClick(Nothing, Nothing), DialogResult.Yes)
-        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3"))
+        Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=2", "S1", "S2", "S3"))
     End Sub
 
     ' Job 4: the teacher's workbook is written in the layout the import checks, and its marks come back.

@@ -107,6 +107,8 @@ Partial Class MainForm
         Me.mnuAcademic.Text = "Academic"
         ' academic: the forms nothing else opens
         Me.mnuAcademic.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Academic Years", Nothing, AddressOf Me.MnuAcadAcademicYearClick), New System.Windows.Forms.ToolStripMenuItem("Terms", Nothing, AddressOf Me.MnuAcadTermsClick), New System.Windows.Forms.ToolStripMenuItem("Sections, Classes, Series and Streams", Nothing, AddressOf Me.MnuAcadClassesSettingsClick), New System.Windows.Forms.ToolStripMenuItem("New Subject", Nothing, AddressOf Me.MnuAcadSubjectsAddClick), New System.Windows.Forms.ToolStripMenuItem("Subject Types", Nothing, AddressOf Me.MnuAcadsubjecttypesClick), New System.Windows.Forms.ToolStripMenuItem("Concurrent Subjects", Nothing, AddressOf Me.MnuAcadConcurrentClick), New System.Windows.Forms.ToolStripMenuItem("Staff", Nothing, AddressOf Me.MnuAcadStaffClick), New System.Windows.Forms.ToolStripMenuItem("Teachers' Subjects", Nothing, AddressOf Me.MnuAcadTeacherLoadClick), New System.Windows.Forms.ToolStripMenuItem("Import Staff", Nothing, AddressOf Me.MnuAcadStaffImportClick), New System.Windows.Forms.ToolStripMenuItem("Staff Days Off", Nothing, AddressOf Me.MnuAcadStaffoffdaysClick), New System.Windows.Forms.ToolStripMenuItem("Timetable", Nothing, AddressOf Me.MnuAcadTTFormClick), New System.Windows.Forms.ToolStripMenuItem("Class Timetable", Nothing, AddressOf Me.MnuAcadClassTimetableClick), New System.Windows.Forms.ToolStripMenuItem("New Test in the Current Sequence", Nothing, AddressOf Me.MnuAcadTestAddClick), New System.Windows.Forms.ToolStripMenuItem("Transcript Reference", Nothing, AddressOf Me.MnuAcadTReferenceClick), New System.Windows.Forms.ToolStripMenuItem("Check Registrations", Nothing, AddressOf Me.MnuAcadCheckregistrationinconsistenciesClick), New System.Windows.Forms.ToolStripMenuItem("Student's Marks", Nothing, AddressOf Me.MnuAcadStudentMarksClick)})
+        Me.mnuAcademic.DropDownItems.Add(New System.Windows.Forms.ToolStripMenuItem("Tests within Sequences", Nothing, AddressOf Me.MnuDynamicSequenceClick))
+        AddHandler Me.mnuAcademic.DropDownOpening, AddressOf Me.MnuAcademicOpening
         ' end academic
         Me.mnuMarks.Name = "mnuMarks"
         Me.mnuMarks.Text = "Marks && Results"
@@ -116,6 +118,8 @@ Partial Class MainForm
         Me.mnuMarksSMS = New System.Windows.Forms.ToolStripMenuItem("SMS Messaging", Nothing, AddressOf Me.MnuMarksSMSClick)
         Me.mnuMarksPhone = New System.Windows.Forms.ToolStripMenuItem("Marks Entry by Phone", Nothing, AddressOf Me.MnuMarksPhoneClick)
         Me.mnuMarks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMarksGrading, Me.mnuMarksWorkbooks, Me.mnuMarksSMS, Me.mnuMarksPhone})
+        Me.mnuMarks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Confirm Blank Marks on Save", Nothing, AddressOf Me.MnuConfirmBlankClick), New System.Windows.Forms.ToolStripMenuItem("Save Marks as Typed", Nothing, AddressOf Me.MnuAutoSaveClick)})
+        AddHandler Me.mnuMarks.DropDownOpening, AddressOf Me.MnuMarksOpening
         ' end marks
         Me.mnuReports.Name = "mnuReports"
         Me.mnuReports.Text = "Reports"
@@ -129,6 +133,7 @@ Partial Class MainForm
         ' students: the forms nothing else opens
         Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("New Student (register later)", Nothing, AddressOf Me.MnuNewStudentClick), New System.Windows.Forms.ToolStripMenuItem("Fee Receipts", Nothing, AddressOf Me.MnuReceiptsClick), New System.Windows.Forms.ToolStripMenuItem("Banks", Nothing, AddressOf Me.MnuBanksClick), New System.Windows.Forms.ToolStripMenuItem("Fee Inconsistency Removal", Nothing, AddressOf Me.MnuFeeRepairClick), New System.Windows.Forms.ToolStripMenuItem("Shield Finance", Nothing, AddressOf Me.MnuShieldFinanceClick), New System.Windows.Forms.ToolStripMenuItem("Guardians Tab on the Student Record", Nothing, AddressOf Me.MnuEnableParentsClick)})
         AddHandler Me.mnuStudents.DropDownOpening, AddressOf Me.MnuStudentsOpening
+        Me.mnuStudents.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem("Two Receipts per Page", Nothing, AddressOf Me.MnuReceiptDoubleClick), New System.Windows.Forms.ToolStripMenuItem("Registration Number Infix...", Nothing, AddressOf Me.MnuNumberInfixClick)})
         Me.mnuOnline.Name = "mnuOnline"
         Me.mnuOnline.Text = "Online"
         ' online: SIMS Online (nothing else opens it)

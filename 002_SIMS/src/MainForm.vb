@@ -507,6 +507,18 @@ Public Class MainForm
     End Sub
     Sub MnuStudentsOpening(sender As Object, e As EventArgs)
         If LoggedIn Then CType(mnuStudents.DropDownItems(5), ToolStripMenuItem).Checked = EnableParents("")
+        If LoggedIn Then CType(mnuStudents.DropDownItems(6), ToolStripMenuItem).Checked = FeeReceiptIsDouble("")
+    End Sub
+    ''' <summary>Fee receipts print two copies on a page while setting 87 (FeeReceiptIsDouble) is on.</summary>
+    Sub MnuReceiptDoubleClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        FeeReceiptIsDouble(If(FeeReceiptIsDouble(""), "False", "True"))
+    End Sub
+    ''' <summary>New registration numbers are the year, setting 23 (NumberFormat) and a running number.</summary>
+    Sub MnuNumberInfixClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        Dim v As String = Xinput("Text after the year in new registration numbers (now """ & NumberFormat("") & """)", "Registration Number Infix", "Save")
+        If v <> "" Then NumberFormat(v)
     End Sub
 #End Region
 
@@ -556,6 +568,15 @@ Public Class MainForm
     End Sub
     Sub MnuAcadClassTimetableClick(sender As Object, e As EventArgs)
         ShowAcademic(New Class_Timetable)
+    End Sub
+    ''' <summary>Sequences are made of tests (DynamicExams) while setting 93 (DynamicSequence) is on.</summary>
+    Sub MnuDynamicSequenceClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        DynamicSequence(If(DynamicExams, "False", "True"))
+        DynamicExams = DynamicSequence("")
+    End Sub
+    Sub MnuAcademicOpening(sender As Object, e As EventArgs)
+        If LoggedIn Then CType(mnuAcademic.DropDownItems(mnuAcademic.DropDownItems.Count - 1), ToolStripMenuItem).Checked = DynamicExams
     End Sub
     Sub MnuAcadTestAddClick(sender As Object, e As EventArgs)
         ShowAcademic(New Test_Add With {.exid = CurrentSeq})
@@ -608,6 +629,22 @@ Public Class MainForm
 #End Region
 
 #Region " marks: menu items "
+    ''' <summary>Saving asks about blank marks while setting 71 (ConfirmBlankEntries) is on; marks are saved as typed while setting 24 (AutoSaveMarks) is on.</summary>
+    Sub MnuConfirmBlankClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        ConfirmBlankEntries(If(ConfirmBlankEntries(""), "False", "True"))
+    End Sub
+    Sub MnuAutoSaveClick(sender As Object, e As EventArgs)
+        If Not LoggedIn OrElse RoleID <> 1 Then Exit Sub
+        AutoSaveMarks(If(AutoSaveMarks(""), "False", "True"))
+        AutoSave = AutoSaveMarks("")
+    End Sub
+    Sub MnuMarksOpening(sender As Object, e As EventArgs)
+        If Not LoggedIn Then Exit Sub
+        CType(mnuMarks.DropDownItems(4), ToolStripMenuItem).Checked = ConfirmBlankEntries("")
+        CType(mnuMarks.DropDownItems(5), ToolStripMenuItem).Checked = AutoSaveMarks("")
+    End Sub
+
     Sub MnuMarksGradingClick(sender As Object, e As EventArgs)
         Dim f As New Grade
         f.ShowDialog(Me)

@@ -21,7 +21,29 @@ Partial Class Ranking_Level
         Me.textBox1 = New System.Windows.Forms.TextBox
         Me.button1 = New System.Windows.Forms.Button
         Me.button2 = New System.Windows.Forms.Button
+        Me.label2 = New System.Windows.Forms.Label
+        Me.checkedListBox1 = New System.Windows.Forms.CheckedListBox
+        Me.label5 = New System.Windows.Forms.Label
+        Me.numericUpDown1 = New System.Windows.Forms.NumericUpDown
         Me.SuspendLayout()
+        '
+        'label2, checkedListBox1: what the sheet shows; label5, numericUpDown1: its font size
+        '
+        Me.label2.AutoSize = True
+        Me.label2.Location = New System.Drawing.Point(20, 115)
+        Me.label2.Text = "Show"
+        Me.checkedListBox1.CheckOnClick = True
+        Me.checkedListBox1.Location = New System.Drawing.Point(140, 115)
+        Me.checkedListBox1.Name = "checkedListBox1"
+        Me.checkedListBox1.Size = New System.Drawing.Size(380, 210)
+        Me.label5.AutoSize = True
+        Me.label5.Location = New System.Drawing.Point(20, 340)
+        Me.label5.Text = "Font size"
+        Me.numericUpDown1.Location = New System.Drawing.Point(140, 337)
+        Me.numericUpDown1.Minimum = 4
+        Me.numericUpDown1.Maximum = 14
+        Me.numericUpDown1.Name = "numericUpDown1"
+        Me.numericUpDown1.Size = New System.Drawing.Size(60, 22)
         '
         'label4
         '
@@ -58,7 +80,7 @@ Partial Class Ranking_Level
         '
         'button1
         '
-        Me.button1.Location = New System.Drawing.Point(320, 120)
+        Me.button1.Location = New System.Drawing.Point(320, 375)
         Me.button1.Name = "button1"
         Me.button1.Size = New System.Drawing.Size(92, 37)
         Me.button1.TabIndex = 4
@@ -68,7 +90,7 @@ Partial Class Ranking_Level
         '
         'button2
         '
-        Me.button2.Location = New System.Drawing.Point(428, 120)
+        Me.button2.Location = New System.Drawing.Point(428, 375)
         Me.button2.Name = "button2"
         Me.button2.Size = New System.Drawing.Size(92, 37)
         Me.button2.TabIndex = 5
@@ -80,7 +102,7 @@ Partial Class Ranking_Level
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(542, 171)
+        Me.ClientSize = New System.Drawing.Size(542, 426)
         Me.Controls.Add(Me.label4)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.comboBox1)
@@ -88,6 +110,10 @@ Partial Class Ranking_Level
         Me.Controls.Add(Me.textBox1)
         Me.Controls.Add(Me.button1)
         Me.Controls.Add(Me.button2)
+        Me.Controls.Add(Me.label2)
+        Me.Controls.Add(Me.checkedListBox1)
+        Me.Controls.Add(Me.label5)
+        Me.Controls.Add(Me.numericUpDown1)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -109,5 +135,8 @@ Partial Class Ranking_Level
     Private textBox1 As System.Windows.Forms.TextBox
     Private button1 As System.Windows.Forms.Button
     Private button2 As System.Windows.Forms.Button
+    Private label2, label5 As System.Windows.Forms.Label
+    Private checkedListBox1 As System.Windows.Forms.CheckedListBox
+    Private numericUpDown1 As System.Windows.Forms.NumericUpDown
 
 End Class

@@ -17,6 +17,7 @@ Partial Class SMS_Port_Settings
         Me.label1 = New System.Windows.Forms.Label
         Me.comboBox1 = New System.Windows.Forms.ComboBox
         Me.checkBox1 = New System.Windows.Forms.CheckBox
+        Me.checkBox2 = New System.Windows.Forms.CheckBox
         Me.button1 = New System.Windows.Forms.Button
         Me.button2 = New System.Windows.Forms.Button
         Me.SuspendLayout()
@@ -41,10 +42,15 @@ Partial Class SMS_Port_Settings
         Me.checkBox1.Name = "checkBox1"
         Me.checkBox1.TabIndex = 2
         Me.checkBox1.Text = "SMS messaging enabled"
+        Me.checkBox2.AutoSize = True
+        Me.checkBox2.Location = New System.Drawing.Point(130, 82)
+        Me.checkBox2.Name = "checkBox2"
+        Me.checkBox2.TabIndex = 3
+        Me.checkBox2.Text = "Route SMS through SIMS Online (credit shown)"
         '
         'button1
         '
-        Me.button1.Location = New System.Drawing.Point(180, 90)
+        Me.button1.Location = New System.Drawing.Point(180, 115)
         Me.button1.Name = "button1"
         Me.button1.Size = New System.Drawing.Size(92, 37)
         Me.button1.TabIndex = 3
@@ -54,7 +60,7 @@ Partial Class SMS_Port_Settings
         '
         'button2
         '
-        Me.button2.Location = New System.Drawing.Point(288, 90)
+        Me.button2.Location = New System.Drawing.Point(288, 115)
         Me.button2.Name = "button2"
         Me.button2.Size = New System.Drawing.Size(92, 37)
         Me.button2.TabIndex = 4
@@ -66,10 +72,11 @@ Partial Class SMS_Port_Settings
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(402, 140)
+        Me.ClientSize = New System.Drawing.Size(402, 165)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.comboBox1)
         Me.Controls.Add(Me.checkBox1)
+        Me.Controls.Add(Me.checkBox2)
         Me.Controls.Add(Me.button1)
         Me.Controls.Add(Me.button2)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -88,7 +95,7 @@ Partial Class SMS_Port_Settings
     End Sub
     Private label1 As System.Windows.Forms.Label
     Private comboBox1 As System.Windows.Forms.ComboBox
-    Private checkBox1 As System.Windows.Forms.CheckBox
+    Private checkBox1, checkBox2 As System.Windows.Forms.CheckBox
     Private button1 As System.Windows.Forms.Button
     Private button2 As System.Windows.Forms.Button
 

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The SMS settings: the serial port of the GSM modem (DBmodule.SMSPort, for this session; a port
-''' name or a device path can be typed) and whether SMS messaging is enabled (settings id 61).
+''' name or a device path can be typed), whether SMS messaging is enabled (settings id 61) and whether SMS go
+''' through SIMS Online (id 72, SMSonline: the SMS centre then shows the credit).
 ''' </summary>
 Public Class SMS_Port_Settings
 
@@ -10,11 +11,13 @@ Public Class SMS_Port_Settings
         comboBox1.Items.AddRange(IO.Ports.SerialPort.GetPortNames())
         comboBox1.Text = SMSPort
         checkBox1.Checked = SMS_Enabled("")
+        checkBox2.Checked = SMSonline("")
     End Sub
 
     Sub Button1Click(sender As Object, e As EventArgs)
         SMSPort = comboBox1.Text.Trim
         SMS_Enabled(checkBox1.Checked.ToString)
+        SMSonline(checkBox2.Checked.ToString)
         Me.Close()
     End Sub
 

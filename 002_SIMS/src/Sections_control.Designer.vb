@@ -26,6 +26,9 @@ Partial Class Sections_control
 	Private dataGridView1 As System.Windows.Forms.DataGridView
 	Private label1 As System.Windows.Forms.Label
 	Private button3 As System.Windows.Forms.Button
+	Private checkBox1 As System.Windows.Forms.CheckBox
+	Private label6 As System.Windows.Forms.Label
+	Private numericUpDown1 As System.Windows.Forms.NumericUpDown
 	
 	''' <summary>
 	''' This method is required for Windows Forms designer support.
@@ -44,6 +47,9 @@ Partial Class Sections_control
 		Me.editToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
 		Me.deleteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
 		Me.label5 = New System.Windows.Forms.Label()
+		Me.checkBox1 = New System.Windows.Forms.CheckBox()
+		Me.label6 = New System.Windows.Forms.Label()
+		Me.numericUpDown1 = New System.Windows.Forms.NumericUpDown()
 		Me.toolTip1 = New System.Windows.Forms.ToolTip(Me.components)
 		Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
 		Me.Column2 = New System.Windows.Forms.DataGridViewCheckBoxColumn()
@@ -156,6 +162,25 @@ Partial Class Sections_control
 		Me.label5.Text = "0 Records"
 		Me.label5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 		'
+		'checkBox1 (setting 57, Multi_Section), label6 and numericUpDown1 (setting 73, MaxGeneralLevel)
+		'
+		Me.checkBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
+		Me.checkBox1.AutoSize = true
+		Me.checkBox1.Location = New System.Drawing.Point(120, 335)
+		Me.checkBox1.Name = "checkBox1"
+		Me.checkBox1.Text = "Several sections"
+		AddHandler Me.checkBox1.Click, AddressOf Me.CheckBox1Click
+		Me.label6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
+		Me.label6.AutoSize = true
+		Me.label6.Location = New System.Drawing.Point(270, 337)
+		Me.label6.Text = "Levels of all sections up to"
+		Me.numericUpDown1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
+		Me.numericUpDown1.Location = New System.Drawing.Point(450, 334)
+		Me.numericUpDown1.Maximum = 20
+		Me.numericUpDown1.Name = "numericUpDown1"
+		Me.numericUpDown1.Size = New System.Drawing.Size(50, 22)
+		AddHandler Me.numericUpDown1.ValueChanged, AddressOf Me.NumericUpDown1ValueChanged
+		'
 		'Column1
 		'
 		Me.Column1.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
@@ -193,6 +218,9 @@ Partial Class Sections_control
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(8!, 16!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 		Me.Controls.Add(Me.label5)
+		Me.Controls.Add(Me.checkBox1)
+		Me.Controls.Add(Me.label6)
+		Me.Controls.Add(Me.numericUpDown1)
 		Me.Controls.Add(Me.button3)
 		Me.Controls.Add(Me.label1)
 		Me.Controls.Add(Me.dataGridView1)

@@ -18,6 +18,8 @@ Public Partial Class Sections_control
 		Me.BackColor = clor
 		FormStyle(Me, "")
 		LoadSections()
+		checkBox1.Checked = Multi_Section("")
+		numericUpDown1.Value = Math.Max(0, Math.Min(20, MaxGeneralLevel("")))
 		' Sections load before this check, so a failed SecurityVal(50) disables the whole control
 		' without emptying the grid.
 		Me.Enabled = SecurityVal(50)
@@ -70,6 +72,15 @@ Public Partial Class Sections_control
 				MessageBox.Show(ex.Message, "Error Loading Sections list")
 			End Try
 		End Using
+	End Sub
+	''' <summary>Sections can be added while setting 57 (Multi_Section) is on.</summary>
+	Sub CheckBox1Click(ByVal sender As Object, ByVal e As EventArgs)
+		Multi_Section(CStr(checkBox1.Checked))
+		LoadSections()
+	End Sub
+	''' <summary>Classes up to this level (setting 73, MaxGeneralLevel) are listed in every section.</summary>
+	Sub NumericUpDown1ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+		If numericUpDown1.Value <> MaxGeneralLevel("") Then MaxGeneralLevel(CStr(numericUpDown1.Value))
 	End Sub
 	Sub Sections_controlLoad(ByVal sender As Object, ByVal e As EventArgs)
 		
