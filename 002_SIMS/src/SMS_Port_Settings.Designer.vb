@@ -46,7 +46,7 @@ Partial Class SMS_Port_Settings
         Me.checkBox2.Location = New System.Drawing.Point(130, 82)
         Me.checkBox2.Name = "checkBox2"
         Me.checkBox2.TabIndex = 3
-        Me.checkBox2.Text = "Route SMS through SIMS Online (credit shown)"
+        Me.checkBox2.Text = "Route SMS through SIMS Online"
         '
         'button1
         '

@@ -166,19 +166,19 @@ Partial Class Sections_control
 		'
 		Me.checkBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
 		Me.checkBox1.AutoSize = true
-		Me.checkBox1.Location = New System.Drawing.Point(120, 335)
+		Me.checkBox1.Location = New System.Drawing.Point(110, 335)
 		Me.checkBox1.Name = "checkBox1"
 		Me.checkBox1.Text = "Several sections"
 		AddHandler Me.checkBox1.Click, AddressOf Me.CheckBox1Click
 		Me.label6.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
 		Me.label6.AutoSize = true
-		Me.label6.Location = New System.Drawing.Point(270, 337)
-		Me.label6.Text = "Levels of all sections up to"
+		Me.label6.Location = New System.Drawing.Point(245, 337)
+		Me.label6.Text = "All sections up to level"
 		Me.numericUpDown1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left),System.Windows.Forms.AnchorStyles)
-		Me.numericUpDown1.Location = New System.Drawing.Point(450, 334)
+		Me.numericUpDown1.Location = New System.Drawing.Point(400, 334)
 		Me.numericUpDown1.Maximum = 20
 		Me.numericUpDown1.Name = "numericUpDown1"
-		Me.numericUpDown1.Size = New System.Drawing.Size(50, 22)
+		Me.numericUpDown1.Size = New System.Drawing.Size(45, 22)
 		AddHandler Me.numericUpDown1.ValueChanged, AddressOf Me.NumericUpDown1ValueChanged
 		'
 		'Column1
