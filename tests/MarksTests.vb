@@ -77,6 +77,112 @@ Public Class MarksTests
         Assert.IsType(Of DBNull)(MarksDb.Value("SELECT seq2 FROM results WHERE registration_students_snum='S3' AND subjects_id=1"))
     End Sub
 
+    ' The panel's reloads (after Advanced Mark Entry, Clear Marks, a competency deleted) change no mark, though a cell was left in edit.
+    <Fact>
+    Public Sub MarksPanelReloadKeepsMarks()
+        Dim mf As New MainForm
+        Dim p As New AcadMarksPanel
+        mf._marksControl = p
+        mf.Controls.Add(p)
+        mf.Show()
+        p.AcadMarksPanelLoad(Nothing, Nothing)
+        mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", False)
+        DBmodule.AutoSave = True
+        Dim g As DataGridView = CType(p.Controls.Find("MS2", True)(0), DataGridView)
+        Dim edit = Sub(col As Integer)
+                       p.MS2CellMouseEnter(g, New DataGridViewCellEventArgs(col, 1)) ' Bob's cell under the mouse, in edit
+                       g.CurrentCell = g.Rows(1).Cells(col)
+                       g.BeginEdit(True)
+                   End Sub
+        Dim answer As New Timer With {.Interval = 200}, asked As New List(Of String)
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToArray()
+                                        If TypeOf f Is AdvancedMarkEntry Then
+                                            CType(f, AdvancedMarkEntry).DataGridView1.Rows(2).Cells(3).Value = "14"
+                                            CType(f, AdvancedMarkEntry).Button1Click(Nothing, Nothing)
+                                        ElseIf TypeOf f Is ConfirmDelete Then
+                                            CType(f, ConfirmDelete).textBox1.Text = "pw" ' Clear Marks asks the user's password
+                                            CType(f, ConfirmDelete).Button1Click(Nothing, Nothing)
+                                        Else
+                                            asked.Add(f.Text) : f.DialogResult = DialogResult.Yes : f.Close()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        edit(2)
+        p.AdvancedMarksEntryToolStripMenuItemClick(Nothing, Nothing) ' Carl gets 14 in sequence 1
+        Assert.Equal("12.00,8.00,14.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3"))
+        edit(3)
+        p.ForThisExamToolStripMenuItemClick(Nothing, Nothing) ' sequence 2 cleared
+        Assert.Equal("12.00,8.00,14.00|0", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3") & "|" & MarksDb.Value("SELECT COUNT(seq2) FROM results"))
+        TestDb.Exec("INSERT INTO competency (ay, cls, ser, subj, term, corder, description, weight) VALUES (1, 1, 1, 1, 1, 1, 'Oral', 1), (1, 1, 1, 1, 1, 2, 'Written', 1);" &
+                    "INSERT INTO result_competency (c_ay, c_snum, c_subj, c_term, c_order, c_weight, c_mk) VALUES (1, 'S1', 1, 1, 1, 1, 11), (1, 'S2', 1, 1, 1, 1, 9), (1, 'S2', 1, 1, 2, 1, 13)", MarksDb.Name)
+        mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", True)
+        edit(2)
+        p.DeleteCompetencyToolStripMenuItemClick(Nothing, Nothing) ' the competency under the mouse (Oral) and its marks go
+        answer.Dispose()
+        Assert.Equal("2:13.00", MarksDb.Values("SELECT GROUP_CONCAT(c_order, ':', c_mk) FROM result_competency WHERE c_snum='{0}'", "S2"))
+        Assert.Equal(2, asked.Count) ' the two questions, no error box
+        mf.Close()
+    End Sub
+
+    ' Settings the jobs read, written from the screens they belong to: the marks menu (71 blank marks confirmed, 24 saved as
+    ' typed; on by default), the students menu (87 two receipts a page, on by default; 23 number infix), the academic menu (93 tests), the master sheet dialog, the
+    ' SMS settings (72) and the sections tab (57, 73).
+    <Fact>
+    Public Sub SettingsAreWrittenFromTheirScreens()
+        DBmodule.LoggedIn = True
+        Dim mf As New MainForm
+        Dim typed As New Timer With {.Interval = 200}
+        AddHandler typed.Tick, Sub()
+                                   For Each f In Application.OpenForms.OfType(Of ConfirmDelete).ToArray()
+                                       f.textBox1.Text = "GHS" : f.Button1Click(Nothing, Nothing)
+                                   Next
+                               End Sub
+        typed.Start()
+        mf.MnuNumberInfixClick(Nothing, Nothing)
+        typed.Dispose()
+        mf.MnuConfirmBlankClick(Nothing, Nothing) : mf.MnuAutoSaveClick(Nothing, Nothing) : mf.MnuReceiptDoubleClick(Nothing, Nothing)
+        Assert.Equal("GHS|0|1|False", MarksDb.Value("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (23, 71, 24, 87)"))
+        Assert.False(DBmodule.AutoSave)
+        Dim p As New AcadMarksPanel
+        mf._marksControl = p
+        mf.Controls.Add(p)
+        p.AcadMarksPanelLoad(Nothing, Nothing)
+        mf.switch2Marks(1, 1, 1, "Form 1", 2, "English", 2, "Core", False)
+        Assert.Contains("ConfirmBlankMarks", TestDb.WithDialogs(Sub() p.SaveMarks())) ' blank English marks are asked about
+        mf.MnuDynamicSequenceClick(Nothing, Nothing)
+        Assert.True(DBmodule.DynamicExams)
+        DBmodule.DynamicExams = False
+
+        Dim r As New Ranking_Level With {.cls = 1, .ser = 1, .strm = 1}
+        TestDb.WithDialogs(Sub()
+                               r.Show()
+                               Dim fields As CheckedListBox = CType(r.Controls.Find("checkedListBox1", True)(0), CheckedListBox)
+                               fields.SetItemChecked(4, True) ' grades, this class
+                               fields.SetItemChecked(8, True) ' summary table
+                               CType(r.Controls.Find("numericUpDown1", True)(0), NumericUpDown).Value = 8
+                               r.Button1Click(Nothing, Nothing)
+                           End Sub)
+        Assert.Equal("1|True|8", MarksDb.Value("SELECT CONCAT_WS('|', (SELECT marksheetgrades FROM classes WHERE id = 1), (SELECT val FROM settings WHERE id = 78), (SELECT val FROM settings WHERE id = 75))"))
+
+        Dim sms As New SMS_Port_Settings
+        TestDb.WithDialogs(Sub()
+                               sms.Show()
+                               CType(sms.Controls.Find("checkBox2", True)(0), CheckBox).Checked = True
+                               sms.Button1Click(Nothing, Nothing)
+                           End Sub)
+        Dim sc As New Sections_control
+        sc.Loadx()
+        Assert.False(sc.Controls.Find("button3", True)(0).Enabled)
+        CType(sc.Controls.Find("checkBox1", True)(0), CheckBox).Checked = True
+        sc.CheckBox1Click(Nothing, Nothing)
+        CType(sc.Controls.Find("numericUpDown1", True)(0), NumericUpDown).Value = 3
+        Assert.True(sc.Controls.Find("button3", True)(0).Enabled) ' a section can be added
+        Assert.Equal("1|1|3", MarksDb.Value("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (72, 57, 73)"))
+        DBmodule.LoggedIn = False
+    End Sub
+
     ' Job 2: a new grade below the lowest one; grades and decisions are looked up by range.
     <Fact>
     Public Sub GradesAndDecisionsByRange()
@@ -158,6 +264,8 @@ Public Class MarksTests
             ' Alice: Maths (12x25+14x25+10x50)/100 = 11.5, coef 3; English (16x25+8x50)/75 = 10.67, coef 2.
             Assert.Equal(11.17D, Math.Round(CDec(st("S1")(n - 2)), 2))
             Assert.Equal("1,2,3", String.Join(",", {"S3", "S1", "S2"}.Select(Function(s) st(s)(n - 1).ToString)))
+            ' Under the averages, the class figures: average of 11.17, 8 and 14.5; two of three above 10 (the fraction is drawn).
+            Assert.Equal({11.22D, 66.67D}, {Math.Round(CDec(dt.Rows(dt.Rows.Count - 3)(n - 2)), 2), Math.Round(CDec(dt.Rows(dt.Rows.Count - 1)(n - 2)), 2)})
             ' Its pages (a 0 x 0 printable area under Mono) hold the three students on one page.
             Dim pages As Integer = 0, more As Boolean = True
             While more AndAlso pages < 20

@@ -83,6 +83,8 @@ Public Class SchemaTests
             ' The school name in four parts: the phone marks service takes the third, less its "en*", as the school code.
             Assert.Equal("New School", q("SELECT sch_name FROM profile").Split("|"c)(2).Substring(3))
             ' UPdataDB went through to its end: its tables, rows and the version stamp.
+            ' The report card settings hold the year's classes, as "All Years Report Settings" fills them.
+            Assert.Equal("10", q("SELECT COUNT(*) FROM classesx INNER JOIN profile ON (ayx = currentyear)"))
             Assert.Equal("3.0.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
         Finally
             t.Dispose()
