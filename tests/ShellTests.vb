@@ -93,7 +93,7 @@ Public Class ShellTests
             Dim mf As New MainForm
             ' The stamp and flag that ReadProfile falls back on are beside the tests, not the runner.
             DBmodule.imPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "images")
-            TestDb.Exec("UPDATE profile SET motto = 'en*Old|fr*Espoir' WHERE id = 1", Name)
+            TestDb.Exec("UPDATE profile SET motto = 'en*Old|fr*Espoir' WHERE id = 1; INSERT INTO settings (id, val) VALUES (64, 'Old‡Délégation NO')", Name)
             DBmodule.lng = "en"
             Assert.True(DBmodule.ReadProfile())
             Assert.Contains("School_Profile", TestDb.WithDialogs(Sub() mf.MnuProfileClick(Nothing, Nothing)))
@@ -102,6 +102,10 @@ Public Class ShellTests
             Dim box = Function(n As String) f.Controls(n)
             box("textBox2").Text = "Hope's light" : box("textBox3").Text = "Ministry of Education"
             box("textBox4").Text = "Bamenda" : box("textBox8").Text = "John Ndi"
+            ' The delegations (settings 64/65, "English‡French"), the P.O. box (45) and the school kind (32).
+            Assert.Equal("Old|True", box("textBox9").Text & "|" & CType(box("checkBox3"), CheckBox).Checked)
+            box("textBox9").Text = "NW Delegation" : box("textBox11").Text = "P.O. Box 12"
+            CType(box("checkBox3"), CheckBox).Checked = False
             ' An empty required field (the country) is refused with a message; nothing is written.
             Assert.Single(TestDb.WithDialogs(Sub() f.Button1Click(Nothing, Nothing)))
             Assert.Equal("en*Old|fr*Espoir", TestDb.Scalar("SELECT CONCAT_WS('/', motto, country) FROM profile", Name)) ' country still NULL
@@ -118,6 +122,9 @@ Public Class ShellTests
             ' ReadProfile ran again, so the session prints the new values; the name stays the licence's.
             Assert.Equal("Cameroon|Hope's light|Espoir|Bamenda|John Ndi|True|600000|7", String.Join("|", DBmodule.SchData(2), DBmodule.SchData(3), DBmodule._sc.Rows(2)("fr"), DBmodule.SchData(5), DBmodule.principal, DBmodule.AyLock, DBmodule.MaxidleTime, DBmodule.logo.Width))
             Assert.Equal("New School", DBmodule.SchData(1))
+            Assert.Equal("NW Delegation‡Délégation NO|‡|P.O. Box 12|0", TestDb.Scalar("SELECT GROUP_CONCAT(val ORDER BY FIELD(id, 64, 65, 45, 32) SEPARATOR '|') FROM settings WHERE id IN (64, 65, 45, 32)", Name))
+            ' What ReadProfile and the letterheads read of them.
+            Assert.Equal("NW Delegation|Délégation NO|P.O. Box 12|False", String.Join("|", Module1.ColData.Rows(0)("RegionalDelegation_en"), Module1.ColData.Rows(0)("RegionalDelegation_fr"), DBmodule.POBox(""), DBmodule.sec_school))
         Finally
             TestDb.Exec("DROP DATABASE " & Name)
         End Try
@@ -142,7 +149,15 @@ Public Class ShellTests
             Dim seq = CType(f.Controls("comboBox3"), ComboBox)
             Assert.Equal("Fifth Sequence|Sixth Sequence", String.Join("|", seq.Items.Cast(Of Object)))
             seq.SelectedIndex = 1
+            ' Per term: exam %, sequence 2 %, the class list's three column names (the readers' defaults while unset).
+            Dim grid = CType(f.Controls("dataGridView1"), DataGridView)
+            Assert.Equal("0|50|Seq5|Seq6|Exam3", String.Join("|", grid.Rows(2).Cells.Cast(Of DataGridViewCell).Skip(1).Select(Function(c) c.Value)))
+            grid.Rows(2).Cells(1).Value = "40" : grid.Rows(2).Cells(2).Value = "" : grid.Rows(2).Cells(3).Value = "Mock" : grid.Rows(2).Cells(5).Value = ""
+            CType(f.Controls("checkBox1"), CheckBox).Checked = True
             f.Button1Click(Nothing, Nothing)
+            Assert.Equal("40|1|Mock~Seq6~Exam3|50", TestDb.Scalar("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (31, 33, 83, 86)", Name))
+            ' ReadProfile: marks go to the term's exam, weighted 40 % in the term 3 average.
+            Assert.Equal("True 40 40", String.Join(" ", DBmodule.exm, DBmodule.exam_p, DBmodule.exam_percentages(2)))
             Assert.Equal("2 3 6", TestDb.Scalar("SELECT CONCAT_WS(' ', currentyear, currentterm, currentseq) FROM profile", Name))
             Assert.Equal("2 3 6 1", String.Join(" ", DBmodule.CurrentAcadYear, DBmodule.CurrentTerm, DBmodule.CurrentSeq, DBmodule.PreviousAcadYear))
             ' The licence check ran with them: past the first term the trial is over.

@@ -36,6 +36,13 @@ Partial Class School_Profile
         Me.numericUpDown1 = New System.Windows.Forms.NumericUpDown()
         Me.checkBox1 = New System.Windows.Forms.CheckBox()
         Me.checkBox2 = New System.Windows.Forms.CheckBox()
+        Me.label10 = New System.Windows.Forms.Label()
+        Me.textBox9 = New System.Windows.Forms.TextBox()
+        Me.label11 = New System.Windows.Forms.Label()
+        Me.textBox10 = New System.Windows.Forms.TextBox()
+        Me.label12 = New System.Windows.Forms.Label()
+        Me.textBox11 = New System.Windows.Forms.TextBox()
+        Me.checkBox3 = New System.Windows.Forms.CheckBox()
         Me.pictureBox1 = New System.Windows.Forms.PictureBox()
         Me.button3 = New System.Windows.Forms.Button()
         Me.pictureBox2 = New System.Windows.Forms.PictureBox()
@@ -119,6 +126,31 @@ Partial Class School_Profile
         Me.checkBox2.AutoSize = True
         Me.checkBox2.Location = New System.Drawing.Point(20, 398)
         Me.checkBox2.Text = "Lock the database (only administrators log in)"
+        Me.label10.Name = "label10"
+        Me.label10.AutoSize = True
+        Me.label10.Location = New System.Drawing.Point(20, 439)
+        Me.label10.Text = "Regional delegation"
+        Me.textBox9.Name = "textBox9"
+        Me.textBox9.Location = New System.Drawing.Point(200, 436)
+        Me.textBox9.Size = New System.Drawing.Size(320, 24)
+        Me.label11.Name = "label11"
+        Me.label11.AutoSize = True
+        Me.label11.Location = New System.Drawing.Point(20, 477)
+        Me.label11.Text = "Divisional delegation"
+        Me.textBox10.Name = "textBox10"
+        Me.textBox10.Location = New System.Drawing.Point(200, 474)
+        Me.textBox10.Size = New System.Drawing.Size(320, 24)
+        Me.label12.Name = "label12"
+        Me.label12.AutoSize = True
+        Me.label12.Location = New System.Drawing.Point(20, 515)
+        Me.label12.Text = "P.O. Box"
+        Me.textBox11.Name = "textBox11"
+        Me.textBox11.Location = New System.Drawing.Point(200, 512)
+        Me.textBox11.Size = New System.Drawing.Size(320, 24)
+        Me.checkBox3.Name = "checkBox3"
+        Me.checkBox3.AutoSize = True
+        Me.checkBox3.Location = New System.Drawing.Point(550, 398)
+        Me.checkBox3.Text = "Secondary school"
         Me.pictureBox1.Name = "pictureBox1"
         Me.pictureBox1.Location = New System.Drawing.Point(550, 22)
         Me.pictureBox1.Size = New System.Drawing.Size(140, 130)
@@ -168,14 +200,14 @@ Partial Class School_Profile
         Me.button6.UseVisualStyleBackColor = True
         AddHandler Me.button6.Click, AddressOf Me.ChooseImageClick
         Me.button1.Name = "button1"
-        Me.button1.Location = New System.Drawing.Point(640, 432)
+        Me.button1.Location = New System.Drawing.Point(640, 556)
         Me.button1.Size = New System.Drawing.Size(100, 34)
         Me.button1.Text = "Save"
         Me.button1.UseVisualStyleBackColor = True
         Me.button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         AddHandler Me.button1.Click, AddressOf Me.Button1Click
         Me.button2.Name = "button2"
-        Me.button2.Location = New System.Drawing.Point(750, 432)
+        Me.button2.Location = New System.Drawing.Point(750, 556)
         Me.button2.Size = New System.Drawing.Size(100, 34)
         Me.button2.Text = "Close"
         Me.button2.UseVisualStyleBackColor = True
@@ -186,7 +218,7 @@ Partial Class School_Profile
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9!, 18!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(870, 480)
+        Me.ClientSize = New System.Drawing.Size(870, 604)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.textBox1)
         Me.Controls.Add(Me.label2)
@@ -207,6 +239,13 @@ Partial Class School_Profile
         Me.Controls.Add(Me.numericUpDown1)
         Me.Controls.Add(Me.checkBox1)
         Me.Controls.Add(Me.checkBox2)
+        Me.Controls.Add(Me.label10)
+        Me.Controls.Add(Me.textBox9)
+        Me.Controls.Add(Me.label11)
+        Me.Controls.Add(Me.textBox10)
+        Me.Controls.Add(Me.label12)
+        Me.Controls.Add(Me.textBox11)
+        Me.Controls.Add(Me.checkBox3)
         Me.Controls.Add(Me.pictureBox1)
         Me.Controls.Add(Me.button3)
         Me.Controls.Add(Me.pictureBox2)
@@ -252,6 +291,13 @@ Partial Class School_Profile
     Private numericUpDown1 As System.Windows.Forms.NumericUpDown
     Private checkBox1 As System.Windows.Forms.CheckBox
     Private checkBox2 As System.Windows.Forms.CheckBox
+    Private label10 As System.Windows.Forms.Label
+    Private textBox9 As System.Windows.Forms.TextBox
+    Private label11 As System.Windows.Forms.Label
+    Private textBox10 As System.Windows.Forms.TextBox
+    Private label12 As System.Windows.Forms.Label
+    Private textBox11 As System.Windows.Forms.TextBox
+    Private checkBox3 As System.Windows.Forms.CheckBox
     Private pictureBox1 As System.Windows.Forms.PictureBox
     Private button3 As System.Windows.Forms.Button
     Private pictureBox2 As System.Windows.Forms.PictureBox
