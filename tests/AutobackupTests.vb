@@ -61,9 +61,42 @@ Public Class AutobackupTests
     <Fact>
     Public Sub FullBackupRefusesADatabaseOfSixtyTables()
         Dim db As String = School("ab_simsdb_small", 60)
-        XModule.CreateBackup(db)
-        Assert.Contains("corrupt", XModule.ErrorMsg)
+        ' The window's timers show the balloons while the backup runs on its own thread, as the routine runs it.
+        Dim f As New MainForm
+        Dim icon = CType(GetType(MainForm).GetField("notifyIcon1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), NotifyIcon)
+        Dim balloons As New List(Of String)
+        Dim worker As New Threading.Thread(Sub() XModule.CreateBackup(db))
+        worker.Start()
+        Dim done As Date = Date.MaxValue
+        While Now < done
+            Application.DoEvents()
+            If balloons.LastOrDefault() <> icon.BalloonTipText Then balloons.Add(icon.BalloonTipText)
+            If done = Date.MaxValue AndAlso Not worker.IsAlive Then done = Now.AddSeconds(1)
+            Threading.Thread.Sleep(20)
+        End While
+        f.Dispose()
+        Assert.Single(balloons, Function(b) b.Contains("corrupt"))
+        Assert.DoesNotContain(balloons, Function(b) b.Contains("Successfully"))
+        Assert.Equal("", XModule.ErrorMsg)
         Assert.False(File.Exists(Path.Combine(folder, db, "SIMS Auto backup.bkp")))
+    End Sub
+
+    <Fact>
+    Public Sub ExitDuringAPassStopsTheBackups()
+        Dim db As String = School("ab_simsdb_exit", 60)
+        SaveSettings.SettingsFile = Path.Combine(folder, "sims.simsettings")
+        File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><server>127.0.0.1</server><uid>sims</uid><pwd>" & LicCrypt.Encrypt("sims", "abcdefgh") &
+            "</pwd><db>" & db & "</db><bkt>2:30 PM</bkt><bkl>" & folder & "</bkl></Settings></config>")
+        XModule.AppOpen = True : XModule.backDB = ""
+        Dim f As New MainForm
+        f.Show()
+        Dim t0 As Date = Now
+        While XModule.backDB = "" AndAlso Now < t0.AddSeconds(30)
+            Application.DoEvents()
+        End While
+        Assert.Equal({"Are you sure you want to exit the autobackup utility?"}, TestDb.WithDialogs(Sub() f.ExitToolStripMenuItemClick(Nothing, Nothing), DialogResult.Yes))
+        ' The database in hand ends its step (at most its 10 s wait and the 5 s pause); then the worker stops.
+        Assert.True(XModule.Bth.Join(30000))
     End Sub
 
     <Fact>

@@ -192,7 +192,7 @@ Partial Class MainForm
 		'timer2
 		'
 		Me.timer2.Enabled = true
-		Me.timer2.Interval = 60000
+		Me.timer2.Interval = 5000
 		AddHandler Me.timer2.Tick, AddressOf Me.Timer2Tick
 		'
 		'timer3

@@ -110,8 +110,9 @@ Public Class MainForm
 			notifyIcon1.BalloonTipTitle = "SIMS Autobackup Multi"
 			notifyIcon1.ShowBalloonTip(30000)
 		Else
-			' The message is cleared after showing, so each error appears once. A missing folder
-			' warns every minute and holds errors back.
+			' The message is cleared after showing, so each error appears once. Every 5 s, within the
+			' 10 s the worker waits after an error, so the next database's message does not replace it.
+			' A missing folder warns at each tick and holds errors back.
 			If XModule.ErrorMsg <> "" Then
 				notifyIcon1.BalloonTipText = XModule.ErrorMsg
 				notifyIcon1.BalloonTipTitle = "SIMS Autobackup Multi"

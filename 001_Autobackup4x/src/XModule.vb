@@ -81,6 +81,8 @@ Module XModule
             LoadConnectionSettings()
             Dim DT As DataTable = getAllDBs()
             For i1 As Integer = 0 To DT.Rows.Count - 1
+                ' After Exit no connection is opened: under Mono one opened while the program shuts down never returns.
+                If Not AppOpen Then Exit Sub
                 Dim DBN As String = DT.Rows(i1).Item(0).ToString
                 backDB = DBN
 
@@ -111,7 +113,7 @@ Module XModule
                     RunBackup = False
                     Run = True
                 End If
-                If Run = True Then
+                If Run = True AndAlso AppOpen Then
                     CreateBackup(DBN)
                 End If
                 System.Threading.Thread.Sleep(5000)
@@ -229,10 +231,6 @@ Module XModule
             End Try
         End Using
 
-        ' Every path after this point reaches the reset at the end, because the Try catches all
-        ' exceptions.
-        running = True
-
         Try
             ' The culture stays set on this thread for later passes, so later header parsing in
             ' LastBackupTime also uses en-US.
@@ -265,6 +263,9 @@ Module XModule
             ' 60 tables or fewer is treated as a damaged database, and existing backups are
             ' neither rotated nor replaced.
             If numTables > 60 Then
+                ' Set only for a database backed up, so a refused one shows its error and no success balloon.
+                ' Every path after this reaches the reset at the end, because the Try catches all exceptions.
+                running = True
                 If Not Directory.Exists(Dir & "\" & cDB) Then
                     Directory.CreateDirectory(Dir & "\" & cDB)
                 End If
