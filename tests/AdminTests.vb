@@ -337,6 +337,33 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub AMadeUpLicenceFileIsRefusedAndSimsStaysOpen()
+        Dim lic As String = Path.Combine(Path.GetTempPath(), "admin_made_up.lic")
+        File.WriteAllText(lic, Convert.ToBase64String(New Byte(29) {}))
+        Dim a As New About
+        WithDialogs(Sub(d)
+                        Dim fd = d.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        If fd IsNot Nothing AndAlso TypeOf fd.GetValue(d) Is OpenFileDialog Then
+                            ' Mono's file dialog: the name typed, then Open.
+                            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd.GetValue(d)), ComboBox).Text = lic
+                            GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(fd.GetValue(d), {Nothing, EventArgs.Empty})
+                        Else
+                            CloseBoxes(d)
+                        End If
+                    End Sub, Sub()
+                                 a.Show()
+                                 a.LinkLabel1LinkClicked(Nothing, Nothing)
+                             End Sub)
+        Assert.Contains(boxes, Function(b) b.Contains("License Error"))
+        Assert.Contains(boxes, Function(b) b.Contains("Invalid or empty license"))
+        Assert.False(a.OK)
+        Assert.True(a.Visible)
+        a.Dispose()
+        File.Delete(lic)
+    End Sub
+
+    <Fact>
     Public Sub InputBoxReturnsTheTextOnlyWhenConfirmed()
         For Each ok As Boolean In {True, False}
             Dim got As String = Nothing

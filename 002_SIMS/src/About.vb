@@ -129,7 +129,8 @@ Partial Public Class About
 
             PlainText = desCrypt.DecryptData(cipherText)
 
-        Catch ex As System.Security.Cryptography.CryptographicException
+        Catch ex As Exception
+            ' Text that is no licence: .NET throws CryptographicException, Mono an ArgumentException.
             MessageBox.Show(ex.Message & Chr(13) & Chr(10) & "License Error")
         End Try
         Return PlainText
