@@ -45,6 +45,8 @@ Public Class ShellTests
         TestDb.SchoolDb(Name)
         Try
             Dim mf As New MainForm
+            ' The program's images (the stamp the profile falls back on) are beside the tests; Application.StartupPath is the runner's folder.
+            DBmodule.imPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "images")
             Assert.Empty(TestDb.WithDialogs(Sub() mf.Show()))
             Assert.Equal("New School", mf.dbLink.Text)
             Assert.True(mf.Login("admin", "admin"))
@@ -55,6 +57,10 @@ Public Class ShellTests
             Assert.Equal(-1, DBmodule.plim)
             Assert.Equal("New School", DBmodule.SchData(1))
             Assert.Equal("3.0.0", TestDb.Scalar("SELECT version FROM profile", Name))
+            Assert.Contains("admin", mf.statusLabel.Text)
+            mf.MnuLogoutClick(Nothing, Nothing)
+            Assert.True(mf.loginPanel.Visible)
+            Assert.DoesNotContain("admin", mf.statusLabel.Text)
             mf.Close()
         Finally
             TestDb.Exec("DROP DATABASE IF EXISTS " & Name & "_pictures")

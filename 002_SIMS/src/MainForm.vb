@@ -109,6 +109,7 @@ Public Class MainForm
 
     Public Sub focusLogin()
         LoggedIn = False
+        statusLabel.Text = ""
         ShowPanel(loginPanel)
         dataMigration1.Visible = False
         menuStrip1.Visible = False
