@@ -337,6 +337,22 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub NewSchoolRefusesANameWithoutSimsdb()
+        Dim mf As New MainForm
+        WithDialogs(Sub(d)
+                        If TypeOf d Is InputBoxForm Then
+                            CType(d, InputBoxForm).textBox1.Text = "admin_myschool"
+                            CType(d, InputBoxForm).Button1Click(Nothing, Nothing)
+                        Else
+                            CloseBoxes(d)
+                        End If
+                    End Sub, Sub() mf.BtnInstallClick(Nothing, Nothing))
+        mf.Dispose()
+        Assert.Equal({"The name of a school database must contain ""simsdb""."}, boxes.ToArray())
+        Assert.Equal(0L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM information_schema.schemata WHERE schema_name = 'admin_myschool'")))
+    End Sub
+
+    <Fact>
     Public Sub AMadeUpLicenceFileIsRefusedAndSimsStaysOpen()
         Dim lic As String = Path.Combine(Path.GetTempPath(), "admin_made_up.lic")
         File.WriteAllText(lic, Convert.ToBase64String(New Byte(29) {}))

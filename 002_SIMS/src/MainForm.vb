@@ -125,6 +125,11 @@ Public Class MainForm
     Sub BtnInstallClick(sender As Object, e As EventArgs)
         Dim name As String = InputX(Me, "New school database name (with ""simsdb"")").Trim
         If name = "" Then Exit Sub
+        ' The school list and the backup program find only databases whose names contain "simsdb".
+        If Not name.ToLower.Contains("simsdb") Then
+            MsgBox("The name of a school database must contain ""simsdb"".", MsgBoxStyle.Exclamation, "New school")
+            Exit Sub
+        End If
         If InstallNewSchool(name, Me) Then MsgBox("The school database " & name & " is ready. Log in as admin / admin.", MsgBoxStyle.Information, "New school")
         Getdbs()
     End Sub
