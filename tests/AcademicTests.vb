@@ -194,6 +194,9 @@ Public Class AcademicTests
                     Ctl(Of TextBox)(f, "textBox2").Text = "Jane Teacher"
                     f.comboBox2.SelectedValue = 2
                     Dim rights As DataGridView = Ctl(Of DataGridView)(f, "dataGridView1")
+                    ' On its tab the grid lies inside the page, so it scrolls to its last rows (rights 57-65).
+                    Ctl(Of TabControl)(f, "tabControl1").SelectedIndex = 1
+                    Assert.True(rights.Bottom <= rights.Parent.ClientSize.Height AndAlso rights.Right <= rights.Parent.ClientSize.Width, rights.Bounds.ToString & " in " & rights.Parent.ClientSize.ToString)
                     For Each r As DataGridViewRow In rights.Rows
                         r.Cells(0).Value = (CInt(r.Cells(2).Value) = 42)
                     Next

@@ -106,6 +106,8 @@ Partial Class Staff
         '
         Me.tabPage2.Name = "tabPage2"
         Me.tabPage2.Text = "Access rights"
+        ' Sized as in the tab control, so the anchored grid keeps inside it (Mono sizes a page only once shown).
+        Me.tabPage2.Size = New System.Drawing.Size(582, 474)
         Me.tabPage2.Controls.Add(Me.dataGridView1)
         Me.tabPage2.Controls.Add(Me.button3)
         '
