@@ -62,6 +62,8 @@ Public Class AutobackupTests
     Public Sub FullBackupRefusesADatabaseOfSixtyTables()
         Dim db As String = School("ab_simsdb_small", 60)
         ' The window's timers show the balloons while the backup runs on its own thread, as the routine runs it.
+        ' Mono may show the window while it is made (its Load starts the routine): with AppOpen off that routine ends at once.
+        XModule.AppOpen = False
         Dim f As New MainForm
         Dim icon = CType(GetType(MainForm).GetField("notifyIcon1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), NotifyIcon)
         Dim balloons As New List(Of String)

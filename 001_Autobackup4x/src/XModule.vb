@@ -81,8 +81,6 @@ Module XModule
             LoadConnectionSettings()
             Dim DT As DataTable = getAllDBs()
             For i1 As Integer = 0 To DT.Rows.Count - 1
-                ' After Exit no connection is opened: under Mono one opened while the program shuts down never returns.
-                If Not AppOpen Then Exit Sub
                 Dim DBN As String = DT.Rows(i1).Item(0).ToString
                 backDB = DBN
 
@@ -117,6 +115,8 @@ Module XModule
                     CreateBackup(DBN)
                 End If
                 System.Threading.Thread.Sleep(5000)
+                ' After Exit no connection is opened: under Mono one opened while the program shuts down never returns.
+                If Not AppOpen Then Exit Sub
             Next
             System.Threading.Thread.Sleep(60000)
         End While
