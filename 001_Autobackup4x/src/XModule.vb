@@ -111,10 +111,12 @@ Module XModule
                     RunBackup = False
                     Run = True
                 End If
-                If Run = True Then
+                If Run = True AndAlso AppOpen Then
                     CreateBackup(DBN)
                 End If
                 System.Threading.Thread.Sleep(5000)
+                ' After Exit no connection is opened: under Mono one opened while the program shuts down never returns.
+                If Not AppOpen Then Exit Sub
             Next
             System.Threading.Thread.Sleep(60000)
         End While
@@ -229,10 +231,6 @@ Module XModule
             End Try
         End Using
 
-        ' Every path after this point reaches the reset at the end, because the Try catches all
-        ' exceptions.
-        running = True
-
         Try
             ' The culture stays set on this thread for later passes, so later header parsing in
             ' LastBackupTime also uses en-US.
@@ -265,6 +263,9 @@ Module XModule
             ' 60 tables or fewer is treated as a damaged database, and existing backups are
             ' neither rotated nor replaced.
             If numTables > 60 Then
+                ' Set only for a database backed up, so a refused one shows its error and no success balloon.
+                ' Every path after this reaches the reset at the end, because the Try catches all exceptions.
+                running = True
                 If Not Directory.Exists(Dir & "\" & cDB) Then
                     Directory.CreateDirectory(Dir & "\" & cDB)
                 End If
