@@ -269,8 +269,10 @@ Public Class MarksTests
             ' Its pages (a 0 x 0 printable area under Mono) hold the three students on one page.
             Dim pages As Integer = 0, more As Boolean = True
             While more AndAlso pages < 20
-                Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(1169, 827)), New Rectangle(40, 40, 1089, 747), New Rectangle(0, 0, 1169, 827), New Printing.PageSettings)
+                Dim page As New Bitmap(1169, 827)   ' kept alive while drawn on: libgdiplus crashes on a Graphics whose bitmap was collected
+                Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(page), New Rectangle(40, 40, 1089, 747), New Rectangle(0, 0, 1169, 827), New Printing.PageSettings)
                 ms.pd_PrintPage(Nothing, e)
+                GC.KeepAlive(page)
                 pages += 1 : more = e.HasMorePages
             End While
             Assert.Equal(1, pages)

@@ -254,7 +254,9 @@ Public Class ReportsTests
         Dim cwd As String = Directory.GetCurrentDirectory()
         Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
         Using d As New ID_Designer
-            d.DrawShape(Graphics.FromImage(New Bitmap(320, 200)), New DataImage(10, 10, 60, 80))
+            Dim page As New Bitmap(320, 200)   ' kept alive while drawn on: libgdiplus crashes on a Graphics whose bitmap was collected
+            d.DrawShape(Graphics.FromImage(page), New DataImage(10, 10, 60, 80))
+            GC.KeepAlive(page)
         End Using
         Directory.SetCurrentDirectory(cwd)
     End Sub

@@ -269,8 +269,10 @@ Public Class StudentsTests
         Using rpt As New Printting.IncomeState
             rpt.PrintStatement()
             ' Its page on an A4 bitmap (printable area 0 x 0, as under Mono) holds both sides and the balance.
-            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(827, 1169)), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
+            Dim page As New Bitmap(827, 1169)   ' kept alive while drawn on: libgdiplus crashes on a Graphics whose bitmap was collected
+            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(page), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
             rpt.Statement(Nothing, e)
+            GC.KeepAlive(page)
             Assert.False(e.HasMorePages)
         End Using
     End Sub
@@ -290,8 +292,10 @@ Public Class StudentsTests
         Using p As New Printting.Annual_Budget With {.P_of = "Annual Budget", .p_from = ""}   ' its page on an A4 bitmap (printable area 0 x 0, as under Mono)
             p.fDS.Columns.AddRange({New DataColumn("0"), New DataColumn("1"), New DataColumn("2")})
             p.fDS.Rows.Add("2", "Salaries", "120000")
-            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(827, 1169)), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
+            Dim page As New Bitmap(827, 1169)   ' kept alive while drawn on: libgdiplus crashes on a Graphics whose bitmap was collected
+            Dim e As New Printing.PrintPageEventArgs(Graphics.FromImage(page), New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), New Printing.PageSettings)
             p.Receipt(Nothing, e)
+            GC.KeepAlive(page)
             Assert.False(e.HasMorePages)
         End Using
     End Sub
