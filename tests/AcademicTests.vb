@@ -310,6 +310,30 @@ Public Class AcademicTests
         Assert.Equal(4, Val(row.labsx(7)))
         Assert.Equal({"0", "1", "1"}, {row.labsx(15), row.labsx(16), row.labsx(17)})
         Assert.Equal({"1", "0", "1"}, {row.labsx(21), row.labsx(22), row.labsx(23)})
+        ' The administrator's Print > By Subjects, from the subjects panel, previews every class.
+        Dim previewed As DataTable = Nothing
+        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each w As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToArray()
+                                   If TypeOf w Is Subject_List4Coverage Then
+                                       CType(w, Subject_List4Coverage).SelSubj = " AND subjects_id IN (1) "
+                                       CType(w, Subject_List4Coverage).Button1Click(Nothing, Nothing)
+                                   ElseIf TypeOf w Is PrintPreviewDialog Then
+                                       Dim doc As Printing.PrintDocument = CType(w, PrintPreviewDialog).Document
+                                       Dim h = CType(GetType(Printing.PrintDocument).GetField("PrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(doc), [Delegate])
+                                       previewed = CType(h.Target.GetType.GetField("TB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(h.Target), DataTable)
+                                       w.Close()
+                                   Else
+                                       w.DialogResult = DialogResult.OK   ' the printer chosen
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Using panel As New Subjects_panel With {.VP = True}
+            panel.ToolStripMenuItem1Click(Nothing, Nothing)
+        End Using
+        t.Dispose()
+        Assert.Equal(1, previewed.Rows.Count)
         ' Print > By Subjects lists the classes the user teaches.
         Exec("INSERT INTO class_teachers VALUES (1, 1, 1, 1, 1, 'T0001')")
         Using p As New PrintSyllabusCoverage With {.IsSeq = True, .rat = sc.rats, .labs = sc.labs, .subjList = " AND subjects_id IN (1) "}

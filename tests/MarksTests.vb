@@ -256,6 +256,7 @@ Public Class MarksTests
     ' Job 5: the terminal master sheet's averages weigh subjects by coefficient and rank the students.
     <Fact>
     Public Sub MasterSheetAveragesAndRanks()
+        TestDb.Exec("REPLACE INTO settings (id, val) VALUES (54, 1)", MarksDb.Name)   ' teachers and signatures
         Using ms As New MasterSheet With {.cls = 1, .ser = 1, .strm = 1}
             TestDb.WithDialogs(Sub() ms.PrintMasterSheet(3))
             Dim dt As DataTable = CType(MarksDb.Field(ms, "DT"), DataTable)
@@ -274,6 +275,8 @@ Public Class MarksTests
                 ms.pd_PrintPage(Nothing, e)
                 GC.KeepAlive(page)
                 pages += 1 : more = e.HasMorePages
+                ' The summary table under the teachers' block is drawn unrotated, on the page.
+                If Not more Then Assert.True(e.Graphics.Transform.IsIdentity)
             End While
             Assert.Equal(1, pages)
         End Using

@@ -682,7 +682,7 @@ Public Class MasterSheet
 
                         End If
                     Next
-                    g.Transform.Reset()
+                    g.ResetTransform()
                 End If
             End If
 

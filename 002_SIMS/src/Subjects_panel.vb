@@ -310,6 +310,8 @@ Public Class Subjects_panel
                 pdsyl.subjList = sl.SelSubj
                 pdsyl.AllSections = sl.AllSections
                 pdsyl.GroupByClasses = sl.GroupByClasses
+                pdsyl.VP = VP
+                pdsyl.preview = True
                 If Me.checkBox1.Checked = True Then pdsyl.BySpec = True Else pdsyl.BySpec = False
                 If comboBox1.SelectedIndex > 0 Then
                     pdsyl.dept = comboBox1.SelectedValue
