@@ -683,6 +683,8 @@ Public Class MasterSheet
                         End If
                     Next
                     g.ResetTransform()
+                    ' What follows starts below the block, whose cells run w1s + w2s down the page.
+                    Y += w1s + w2s
                 End If
             End If
 
