@@ -63,8 +63,8 @@ Public Class MainForm
 	
 	Sub MainFormFormClosing(sender As Object, e As FormClosingEventArgs)
 		
-		' While AppOpen is true, closing the window only minimizes it, which hides it to the tray.
-		If XModule.AppOpen Then
+		' While AppOpen is true, a user close only minimizes the window, which hides it to the tray.
+		If XModule.AppOpen AndAlso e.CloseReason = CloseReason.UserClosing Then
 			Me.WindowState = FormWindowState.Minimized
 			e.Cancel = True
 		End If
