@@ -72,6 +72,7 @@ Module XModule
             End Using
         Catch ex As Exception
             'if exist the datatable contains all Database
+            ErrorMsg = "Could not list databases: " + ex.Message
         End Try
         Return dTable
     End Function
@@ -80,6 +81,10 @@ Module XModule
         While AppOpen
             LoadConnectionSettings()
             Dim DT As DataTable = getAllDBs()
+            Dim ForceRun As Boolean = RunBackup
+            If ForceRun = True Then
+                RunBackup = False
+            End If
             For i1 As Integer = 0 To DT.Rows.Count - 1
                 Dim DBN As String = DT.Rows(i1).Item(0).ToString
                 backDB = DBN
@@ -105,10 +110,9 @@ Module XModule
                 ElseIf (DateTime.Now > BackupTime) And (BkDate < BackupTime) Then
                     Run = True
                 End If
-                ' The flag is cleared on the first database handled, so only that one database
+                ' The flag is read once per pass, so every database handled in this pass
                 ' gets the forced backup.
-                If RunBackup = True Then
-                    RunBackup = False
+                If ForceRun = True Then
                     Run = True
                 End If
                 If Run = True AndAlso AppOpen Then
@@ -242,9 +246,12 @@ Module XModule
                     CMDMX.Connection = connMX
                     connMX.Open()
                     ' This sets a server-wide variable and needs privilege for it. If it fails,
-                    ' the catch skips the whole backup.
+                    ' the backup goes on without it.
                     CMDMX.CommandText = "SET GLOBAL max_allowed_packet = 1024*1024*1024*1024*1024"
-                    CMDMX.ExecuteNonQuery()
+                    Try
+                        CMDMX.ExecuteNonQuery()
+                    Catch ex As Exception
+                    End Try
                     connMX.Close()
                 End Using
             End Using
