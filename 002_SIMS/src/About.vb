@@ -179,5 +179,6 @@ Partial Public Class About
         If com = "R, Shift, Control" Then
             button2.Visible = True
         End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 End Class
