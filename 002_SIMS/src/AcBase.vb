@@ -59,10 +59,11 @@ Public class AcBase
 
     Public Sub OpenConnection()
 	    Try
-			' Errors only show a message and leave the connection closed.
+			' Errors show a message and are then passed on to the caller.
 			Connection.Open
 		Catch ex As Exception
 			MsgBox(ex.Message,MsgBoxStyle.OkOnly,"Open connection error")
+			Throw
 		End Try
 	End Sub
 
