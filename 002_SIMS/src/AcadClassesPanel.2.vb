@@ -194,7 +194,7 @@ Partial Public Class AcadClassesPanel
                     If mx > 0 Then
                         exlevel = " OR level <= " + mx.ToString
                     End If
-                    lnb2.SQL = "SELECT classname, series_name, name, classes_id, series_id, streams_id, classes.sections_id as sch_id, class_master, maximum, level FROM series INNER JOIN (streams INNER JOIN (classes INNER JOIN class_series ON classes.id = class_series.classes_id) ON streams.id = class_series.streams_id) ON series.id = class_series.series_id WHERE visible = true AND classes.sections_id=" + sch.ToString + exlevel + " ORDER BY cycle, level, classname, series_name, name;"
+                    lnb2.SQL = "SELECT classname, series_name, name, classes_id, series_id, streams_id, classes.sections_id as sch_id, class_master, maximum, level FROM series INNER JOIN (streams INNER JOIN (classes INNER JOIN class_series ON classes.id = class_series.classes_id) ON streams.id = class_series.streams_id) ON series.id = class_series.series_id WHERE visible = true AND (classes.sections_id=" + sch.ToString + exlevel + ") ORDER BY cycle, level, classname, series_name, name;"
                 Else
                     ' DISTINCT removes the repeats that arise when a teacher has several subjects
                     ' in the same class. Single quotes in the user number are doubled so that the
