@@ -31,6 +31,7 @@ Partial Public Class AcadClassesPanel
                                     For i = 0 To rows.Rows.Count - 1
                                         lv.ExecuteTransaction("DELETE FROM results WHERE registration_acadyears_id = " & DBmodule.CurrentAcadYear & " AND registration_students_snum='" & rows.Rows(i)(0) & "'")
                                     Next
+                                    lv.ExecuteTransaction("DELETE FROM registration WHERE acadyears_id=" & DBmodule.CurrentAcadYear & " AND class_series_streams_id=" & it.SubItems(6).Text & " AND class_series_classes_id=" & it.SubItems(4).Text & " AND class_series_series_id=" & it.SubItems(5).Text)
                                     If DBmodule.Dcount("class_series", "classes_id=" & it.SubItems(4).Text & " and series_id=" & it.SubItems(5).Text, "*", False, True) = 1 Then
                                         lv.ExecuteTransaction("DELETE FROM subject_offers WHERE ay_id= " & DBmodule.CurrentAcadYear & " AND classes_id=" & it.SubItems(4).Text & " AND series_id=" & it.SubItems(5).Text)
                                     End If
@@ -79,6 +80,11 @@ Partial Public Class AcadClassesPanel
         Else
             If MsgBox("Es tu sûr tu veus supprimer cette classe?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If Xinterface.Xinput("Pour accomplir l'effacement de classe, dactylographier 'OK' dans la boîte ci-dessous et cliquer sur supprimer.", "", "") <> "OK" Then Exit Sub
+                Dim admpassfr As String = DBmodule.Dlookup("upassword", "staff", "tnum = '" & CurrUserNum & "'", False)
+                If String.Compare(Xinterface.Xinput("Veuillez entrer le mot de passe administrateur pour supprimer la classe", "Authentifier", "Entrer"), admpassfr, False) <> 0 Then
+                    MsgBox("Mot de passe invalide")
+                    Exit Sub
+                End If
                 Dim it As ListViewItem = listView3.Items(ind)
 
                 Dim r As Integer = 0
@@ -120,40 +126,46 @@ Partial Public Class AcadClassesPanel
         Try
             imageList1.Images.Clear()
             imageList2.Images.Clear()
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "user.png"))
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "education.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "user.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "education.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "user.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "education.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "user.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "education.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "240.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "240.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "240.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "240.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "013.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "013.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "013.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "013.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "337.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "337.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "337.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "337.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "system folder.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "system folder.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "system folder.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "system folder.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "031.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "031.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "031.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "031.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "um.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "um.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "um.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "um.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "uf.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "uf.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "uf.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "uf.png"))
 
-            imageList2.Images.Add(Drawing.Image.FromFile(imloc & "bursar.png"))
-            imageList1.Images.Add(Drawing.Image.FromFile(imloc & "bursar.png"))
+            imageList2.Images.Add(LoadImageCopy(imloc & "bursar.png"))
+            imageList1.Images.Add(LoadImageCopy(imloc & "bursar.png"))
 
             listView3.BackColor = DBmodule.clor
         Catch ex As Exception
 
         End Try
     End Sub
+
+    Private Shared Function LoadImageCopy(ByVal path As String) As Drawing.Image
+        Using img As Drawing.Image = Drawing.Image.FromFile(path)
+            Return New Drawing.Bitmap(img)
+        End Using
+    End Function
 
     Public Sub ComboBox5SelectionChangeCommitted(sender As Object, e As EventArgs)
         DBmodule.ChangeViews(sender, listView3)
