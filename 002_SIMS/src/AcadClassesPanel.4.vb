@@ -9,6 +9,7 @@ Partial Public Class AcadClassesPanel
         For i As Integer = 0 To listView3.Items.Count - 1
             If listView3.Items(i).Selected = True Then
                 With listView3.Items(i)
+                    Dim sg As Ranking_Level = Nothing
                     Try
                         Dim prev As Boolean = False
 
@@ -18,7 +19,7 @@ Partial Public Class AcadClassesPanel
                             tsts.Dispose()
                         End If
 
-                        Dim sg = New Ranking_Level
+                        sg = New Ranking_Level
                         sg.Ann = ann
                         sg.seq = Seq
                         sg.mock = mock
@@ -103,6 +104,7 @@ Partial Public Class AcadClassesPanel
                         sg.Dispose()
 
                     Catch ex As Exception
+                        If sg IsNot Nothing Then sg.Dispose()
                         MsgBox(ex.Message)
                     End Try
                 End With
@@ -251,7 +253,7 @@ Partial Public Class AcadClassesPanel
 
         ' Adding a stream needs a selected class under the cursor, so it is disabled whenever m is
         ' False, even when permission 29 allows it.
-        Me.addStreamToolStripMenuItem.Enabled = m
+        Me.addStreamToolStripMenuItem.Enabled = m AndAlso SecurityVal(29) = True
         ' These items are forced visible after the hide loop, so they appear even when no selected
         ' class is under the cursor. Their Enabled state still follows the permission checks
         ' above.
@@ -372,7 +374,7 @@ Partial Public Class AcadClassesPanel
                 cco.Dispose()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -448,7 +450,7 @@ Partial Public Class AcadClassesPanel
                 cco.Dispose()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -481,7 +483,7 @@ Partial Public Class AcadClassesPanel
                 cco.Dispose()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
