@@ -210,9 +210,11 @@ Public Partial Class AcadSubjectsPanel
 					scform.ShowDialog(Me)
 					If scform.OK Then
 						If DBmodule.Dcount("syllabus_coverage LEFT JOIN syllabus_coverage_plan ON (xay=ay AND xsubj=subj AND xcls=cls AND xser=ser AND xstrm=strm AND seq=" & sq & ")", s1cas, "*", False,true) = 0 Then
+							scform.Dispose
 							Exit Sub
 						End If
 					Else
+						scform.Dispose
 						Exit Sub
 					End If
 					scform.Dispose
@@ -268,30 +270,35 @@ Public Partial Class AcadSubjectsPanel
 			End If
 		End If
 	End Sub
+	Private Function LoadThemeImage(path As String) As Image
+		Using img As Image = Image.FromFile(path)
+			Return New Bitmap(img)
+		End Using
+	End Function
 	Private Sub SetTheme
 		Try
 			imageList1.Images.Clear
 			imageList2.Images.Clear
-			imageList2.Images.Add(Image.FromFile(imloc & "user.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "education.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "user.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "education.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "240.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "240.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "013.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "013.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "337.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "337.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "system folder.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "system folder.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "031.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "031.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "um.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "um.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "uf.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "uf.png"))
-			imageList2.Images.Add(Image.FromFile(imloc & "bursar.png"))
-			imageList1.Images.Add(Image.FromFile(imloc & "bursar.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "user.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "education.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "user.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "education.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "240.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "240.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "013.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "013.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "337.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "337.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "system folder.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "system folder.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "031.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "031.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "um.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "um.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "uf.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "uf.png"))
+			imageList2.Images.Add(LoadThemeImage(imloc & "bursar.png"))
+			imageList1.Images.Add(LoadThemeImage(imloc & "bursar.png"))
 			
 			listView4.BackColor = DBmodule.clor
 		Catch ex As Exception
@@ -400,6 +407,7 @@ Public Partial Class AcadSubjectsPanel
 						dno = True
 					Catch ex As Exception
 						db0.RollbackTransaction
+						MessageBox.Show(ex.Message, "Delete Subjects")
 					End Try
 				End Using
 				If dno Then
