@@ -9,11 +9,11 @@ Public Partial Class AddClass
 	Public teacher As String
 	Public Edit As Boolean = False
 	''' <summary>
-	''' The placeholders are replaced in the field itself, so the templates hold real values after
-	''' the first save attempt.
+	''' The placeholders are replaced in local copies, so the templates keep their placeholders
+	''' for every save attempt.
 	''' </summary>
-	Dim dummy As String = "INSERT INTO class_series(classes_id, series_id, streams_id, maximum, class_master) VALUES (@1,@2,@3,@4,'@6');"
-	Dim updt As String = "UPDATE class_series SET classes_id=@1, series_id=@2, streams_id=@3, maximum=@4, class_master='@6' WHERE <condition>;"
+	Dim dummy As String = "INSERT INTO class_series(classes_id, series_id, streams_id, maximum, class_master) VALUES (@1,@2,@3,@4,@6);"
+	Dim updt As String = "UPDATE class_series SET classes_id=@1, series_id=@2, streams_id=@3, maximum=@4, class_master=@6 WHERE <condition>;"
 	Dim con As String = " classes_id=@1 AND series_id=@2 AND streams_id=@3"
 
 	Public Sub New()
@@ -65,6 +65,9 @@ Public Partial Class AddClass
 		Dim cls As Integer = 0
 		Dim ser As Integer = 0
 		Dim sct As Integer = 0
+		Dim dummy As String = Me.dummy
+		Dim updt As String = Me.updt
+		Dim con As String = Me.con
 		Try
 			cls = CInt(ComboBox2.SelectedValue)
 			If cls = 0 Then MsgBox("Please Select Class") : Exit Sub
@@ -118,7 +121,7 @@ Public Partial Class AddClass
 					dummy = Replace(dummy, "@4", CStr(NumericUpDown1.value))
 					' An empty master is written as Null; single quotes in the staff number are
 					' doubled to fit the quoted value.
-					dummy = Replace(dummy, "@6", CStr (IIf(tchr="","Null",Replace(tchr, "'", "''"))))
+					dummy = Replace(dummy, "@6", CStr (IIf(tchr="","Null","'" & Replace(tchr, "'", "''") & "'")))
 					If RunQuery(dummy, True, False) Then
 						XMessagebox("Class created successfully.", 1, Nothing)
 						OK = True
@@ -136,7 +139,7 @@ Public Partial Class AddClass
 					updt = Replace(updt, "@2", CStr(ser))
 					updt = Replace(updt, "@3", CStr(sct))
 					updt = Replace(updt, "@4", CStr(NumericUpDown1.value))
-					updt = Replace(updt, "@6", CStr (IIf(tchr="","Null",Replace(tchr, "'", "''"))))
+					updt = Replace(updt, "@6", CStr (IIf(tchr="","Null","'" & Replace(tchr, "'", "''") & "'")))
 					Using lnx as New TalneVel
 						Try
 							lnx.InitializeTransaction
