@@ -46,6 +46,7 @@ Public Partial Class AddConcurrentGroup
                 Me.Close 
 			End If
 		Catch ex As Exception
+			MsgBox(ex.Message)
 		End Try
 	End Sub
 	
@@ -70,6 +71,7 @@ Public Partial Class AddConcurrentGroup
 	Public Sub ComboBox3SelectionChangeCommitted(sender As Object, e As EventArgs)
 		LoadCombo(comboBox1, "classes", "classname", "id", -1, "sections_id=" & comboBox3.SelectedValue, "", "") 
 		comboBox1.SelectedIndex = -1
+		comboBox2.DataSource = Nothing
 		
 		Button1.Enabled = 0
 	End Sub
