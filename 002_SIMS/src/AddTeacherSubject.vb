@@ -104,8 +104,8 @@ s += string.format(" WHERE cls={0} AND ser={1} AND class_teachers.subjects_id IS
     End Sub
 
     ''' <summary>
-    ''' SelectionChangeCommitted fires only on user picks, so reloading this list in code does not
-    ''' refilter subjects.
+    ''' SelectionChangeCommitted fires only on user picks, so a section change that reloads this
+    ''' list in code refilters (or clears) the subjects itself.
     ''' </summary>
     Sub ComboBox1SelectionChangeCommitted(sender As Object, e As EventArgs)
         FilterSubjects()
@@ -114,6 +114,11 @@ s += string.format(" WHERE cls={0} AND ser={1} AND class_teachers.subjects_id IS
     Sub ComboBox3SelectionChangeCommitted(sender As Object, e As EventArgs)
 
         DBmodule.LoadRegClx(ComboBox1, comboBox3.SelectedValue)
+        If ComboBox1.SelectedIndex > -1 Then
+            FilterSubjects()
+        Else
+            ComboBox2.DataSource = Nothing
+        End If
 
     End Sub
 
