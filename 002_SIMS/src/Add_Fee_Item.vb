@@ -26,8 +26,8 @@ Public Partial Class Add_Fee_Item
 				Me.Close
 			End If
 		Else
-			' Insert is refused when one row already has this description.
-			If (Dcount("fee_items","description = '" & me.textBox1.text.Replace("'","''") & "'","*", False, True) = 1) then
+			' Insert is refused when any row already has this description.
+			If (Dcount("fee_items","description = '" & me.textBox1.text.Replace("'","''") & "'","*", False, True) >= 1) then
 				MsgBox("Fee Item exists, Enter a new item")
 			Else
 				If RunQuery("INSERT INTO fee_items (description, default_amount, school_acc) VALUES ('" & me.textBox1.text.Replace("'","''") & "', " & Val(me.textBox2.text).ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & me.radioButton1.Checked & ");", False, False) then
