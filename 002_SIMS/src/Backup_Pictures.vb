@@ -15,6 +15,7 @@ Partial Public Class Backup_Pictures
 	Public pic_dir As String = ""
 	Public cls, ser, strm As Integer
 	Dim cond As String = ""
+	Dim worker As Threading.Thread
 	
 	Public Sub New()
 		' The Me.InitializeComponent call is required for Windows Forms designer support.
@@ -28,6 +29,7 @@ Partial Public Class Backup_Pictures
 	End Sub
 	
 	Public Sub Button1Click(sender As Object, e As EventArgs)
+		If worker IsNot Nothing AndAlso worker.IsAlive Then Return
 		lst.Clear
 		ConnSett.Clear
 		nmlst.Clear
@@ -96,6 +98,7 @@ Partial Public Class Backup_Pictures
 				' Copying runs off the UI thread; the timer only polls done to show progress.
 				Dim t As New Threading.Thread(AddressOf BackupPics)
 				t.IsBackground = true
+				worker = t
 				t.Start
 			Else
 				MsgBox("No pisture was Found")
