@@ -213,7 +213,7 @@ Public Partial Class Carte_Scolaire_Classes
                     ' CONCAT with '' makes ccd a string column, so the loop below can overwrite
                     ' the numeric code with words. The '' nc and reason columns give empty text
                     ' cells to fill in. Students with a null or empty UID are left out.
-                    sql = "SELECT sname, UID, '" & classnename.Replace("'", "''") & "' as classname, ROUND((COALESCE(" & f1 & ", 0)+COALESCE(" & f2 & ",0)+COALESCE(" & f3 & ",0))/" & promText & ",2) as ann, CONCAT(ccd" & CurrentTerm & ", '') as ccd, '' as nc, '' as reason, nt3 as comment FROM students" & _
+                    sql = "SELECT sname, UID, '" & classnename.Replace("'", "''") & "' as classname, ROUND((COALESCE(" & f1 & ", 0)*" & T1Weight & "+COALESCE(" & f2 & ",0)*" & T2Weight & "+COALESCE(" & f3 & ",0)*" & T3Weight & ")/" & promText & ",2) as ann, CONCAT(ccd" & CurrentTerm & ", '') as ccd, '' as nc, '' as reason, nt3 as comment FROM students" & _
                             " INNER JOIN (" & _
                                 results(CurrentAcadYear, "", classids(0), classids(1), 0, 0) & _
                             ") X ON (students.snum = students_snum) WHERE ay=" & CurrentAcadYear & " AND (UID IS NULL OR UID = '') = FALSE GROUP BY snum ORDER BY LOWER(sname);"
