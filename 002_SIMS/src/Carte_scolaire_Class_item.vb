@@ -49,9 +49,9 @@ Public Partial Class Carte_scolaire_Class_item
 					Dim clazzCol As Integer = -1
 					For col As Integer = 1 To columns
 						Dim s As String = wsheet.Cells(1, col).Text.Trim()
-						' A header matches when it is contained in "class,classe", ignoring case;
+						' A header matches when it equals "class" or "classe", ignoring case;
 						' if several columns match, the last one wins.
-						If "class,classe".Contains(s.ToLower) Then
+						If s.ToLower = "class" OrElse s.ToLower = "classe" Then
 							clazzCol = col
 						End If
 					Next
