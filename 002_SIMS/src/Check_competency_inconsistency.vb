@@ -38,9 +38,10 @@ Public Partial Class Check_competency_inconsistency
         ' exit.
         th = New Threading.Thread(AddressOf UpdateMarks)
         th.IsBackground = True
+        done = 0
+        finished = False
         th.Start()
         Me.button1.Enabled = False
-        finished = False
         Me.timer1.Enabled = True
     End Sub
 
