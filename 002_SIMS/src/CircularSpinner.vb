@@ -124,4 +124,12 @@ Public Class CircularSpinner
     Public Sub [Stop]()
         spinTimer.Stop()
     End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing Then
+            spinTimer.Stop()
+            spinTimer.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
 End Class
