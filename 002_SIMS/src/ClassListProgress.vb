@@ -137,7 +137,7 @@ Public Partial Class ClassListProgress
             ht.Add(New Hashtable())
             ht(4).Add("exams", terms)
             ht.Add(New Hashtable())
-            ht(5).Add("aylock", 1)
+            ht(5).Add("aylock", CInt(ayLockStr))
             ht.Add(New Hashtable())
             If DynamicExams Then
                 ht(6).Add("dynamic", 1)
@@ -542,6 +542,7 @@ Public Partial Class ClassListProgress
                 DT_part.Rows(i).Item("del") = 0
             Next
             noDeleteAtServer = False
+            uploadList = False
             ' Each batch gets up to six attempts. Attempts 0 to 3 send JSON, and attempts 4 and 5
             ' send the same rows as CSV.
             For j As Integer = 0 To 5
@@ -609,7 +610,7 @@ Public Partial Class ClassListProgress
                             sub_n = k + 1
                             If shift Then
                                 ' Exit For leaves only the retry loop. After six failed attempts
-                                ' the loop also moves on to the next batch, and er keeps the last
+                                ' the function returns False, and er keeps the last
                                 ' error.
                                 Exit For
                             End If
@@ -632,6 +633,9 @@ Public Partial Class ClassListProgress
                 noDeleteAtServer = Not noDeleteAtServer
 
             Next
+            If Not uploadList Then
+                Return False
+            End If
 
         Next
         Return uploadList
@@ -679,7 +683,6 @@ Public Partial Class ClassListProgress
                         client.Headers("count") = "true"
                         client.Headers("merge") = "true"
                         client.Headers("method") = "POST"
-                        Json_data = "{[]}"
                         Dim rtext As String = client.UploadString(Webaddress, "POST", API_Encode(Json_data))
                         If rtext.Length = 0 Then
                             er = "Empty response from Server"
@@ -858,7 +861,6 @@ Public Partial Class ClassListProgress
         running = false
         button1.Enabled = false
         If complete Then
-            OK = false
             Close()
         Else
             Try
@@ -883,8 +885,7 @@ Public Partial Class ClassListProgress
 
 
     Sub Close_timerTick(sender As Object, e As EventArgs)
-        ' Both ways of closing set OK to False before Close.
-        OK = false
+        ' Both ways of closing leave OK as Timer1Tick set it.
         Close()
     End Sub
 End Class
