@@ -116,10 +116,10 @@ Public Class ClassLists
     Dim printDialog1 As New PrintDialog         'Printer dialogue
     Private pages As Integer = 1
     Sub ClassList(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
-        ' With a list of classes, the entry format is "cls-ser-strm". When the current fields
-        ' differ from the entry at cc, load that class. If it has no students, step cc forward
-        ' until a class with rows is found.
-        If classes IsNot Nothing AndAlso classes(cc) <> String.Format("{0}-{1}-{2}", cls, ser, strm) Then NextClass()
+        ' With a list of classes, the entry format is "cls-ser-strm". On the first page of a class,
+        ' or when the current fields differ from the entry at cc, load that class. If it has no
+        ' students, step cc forward until a class with rows is found.
+        If classes IsNot Nothing AndAlso (pg = 1 OrElse classes(cc) <> String.Format("{0}-{1}-{2}", cls, ser, strm)) Then NextClass()
         ' Nothing to print (an empty single class, or no non-empty class left in the list). End
         ' the job and rewind the class index.
         If MKS.Rows.Count = 0 Then
@@ -179,8 +179,10 @@ Public Class ClassLists
         End If
         ' The school header is drawn on the first page of each class only, and it sets where the
         ' rest of the page starts.
+        Dim hdr As Integer = 0
         If pg = 1 Then
-            hy = Header(g, Not strlin)
+            hdr = Header(g, Not strlin) - hy
+            hy += hdr
         End If
 
         If lng = "en" Then
@@ -234,6 +236,8 @@ Public Class ClassLists
 
         _width = PR.Width - pm * 2
         _length = PR.Height - pm * 2
+        ' On the first page of a class, count its pages so every footer shows the right total.
+        If pg = 1 Then pages = CountPages(hy, hy - hdr, CInt(2 * MyLabel.GetHeight(g)), MyLabel.GetHeight(g) + adh, pm + _length - MyLabel.GetHeight(g) - adh, MKS.Rows.Count)
         For l As Integer = curSt To MKS.Rows.Count - 1
             Dim xC As Integer = 0
             ' Column headings are repeated at the first row of every page.
@@ -502,6 +506,18 @@ Public Class ClassLists
             cw(i) = cols(i) * w
         Next
     End Sub
+    Private Function CountPages(firstTop As Integer, otherTop As Integer, headH As Integer, rowH As Single, limit As Single, rows As Integer) As Integer
+        Dim n As Integer = 1
+        Dim y As Integer = firstTop + headH
+        For l As Integer = 0 To rows - 1
+            y += rowH
+            If y > limit And l < rows - 1 Then
+                n += 1
+                y = otherTop + headH
+            End If
+        Next
+        Return n
+    End Function
     Private Sub ReadClassData()
         Dim str2 As String = ""
         If subjectID <> "" Then   'if subject is defined
@@ -557,8 +573,9 @@ Public Class ClassLists
             ADO.DataReader.Close()
             ADO.CloseConnection()
         Catch ex As Exception
-            ' On error the message is shown and MKS keeps whatever was loaded. An empty result
+            ' On error the message is shown and MKS is emptied. An empty result
             ' makes the callers skip the class.
+            MKS.Rows.Clear()
             MessageBox.Show(ex.Message, "Read Class data")
         Finally
             If ADO IsNot Nothing Then ADO.Dispose()
