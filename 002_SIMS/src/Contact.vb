@@ -109,8 +109,12 @@ Private Sub CheckTable() 'add queries as/when
         Dim sqlConString As String = "server="& DBmodule.server &";uid="& DBmodule.uid &";pwd="& DBmodule.pwd &";database=" & DBmodule.db & ";"
         ' The script is looked up relative to the application's startup folder.
         Dim sqlFilePath As String = Application.StartupPath & "\db upgrade\contacts.sim"
-        mb = New MySql.Data.MySqlClient.MySqlBackup(sqlConString)
-        mb.Import(sqlFilePath)
+        Try
+            mb = New MySql.Data.MySqlClient.MySqlBackup(sqlConString)
+            mb.Import(sqlFilePath)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error Upgrading contact tables")
+        End Try
     End Sub
     
     
