@@ -107,7 +107,7 @@ Partial Public Class CopySubjectsTo
                             ' With INSERT IGNORE, a class that already has this offer keeps it
                             ' unchanged and raises no error. ppd and dpw are always 1.
                             Tab = "INSERT IGNORE INTO subject_offers(subjects_id, classes_id, series_id, subject_status_id, coef, subject_type_id, ppd, dpw, ay_id) VALUES ({0}, {1}, {2}, {3}, {4}, {5}, {6}, {7}, {8});"
-                            Tab = String.Format(Tab, SubjID, cid(0), cid(1), SubjStatus, SubjCoef, SubjType, 1, 1, CurrentAcadYear)
+                            Tab = String.Format(System.Globalization.CultureInfo.InvariantCulture, Tab, SubjID, cid(0), cid(1), SubjStatus, SubjCoef, SubjType, 1, 1, CurrentAcadYear)
                             scr.ExecuteTransaction(Tab)
                             'Copy Registrations if status = 1
                             If SubjStatus = 1 Then
@@ -120,7 +120,7 @@ Partial Public Class CopySubjectsTo
                                     ' INSERT IGNORE means a student who already has a result for
                                     ' this subject keeps it and is not duplicated.
                                     Tab = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES ({0}, {1}, '{2}', {3}, {4})"
-                                    Tab = String.Format(Tab, SubjID, CurrentAcadYear, d.Rows(rw).Item(0), cid(0), SubjCoef)
+                                    Tab = String.Format(System.Globalization.CultureInfo.InvariantCulture, Tab, SubjID, CurrentAcadYear, d.Rows(rw).Item(0), cid(0), SubjCoef)
                                     scr.ExecuteTransaction(Tab)
                                 Next
                             End If
