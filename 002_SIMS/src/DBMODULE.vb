@@ -236,7 +236,7 @@ Partial Module DBmodule
 
     ''' <summary>
     ''' Converts any value to Decimal and never throws. Nothing, DBNull, empty text and
-    ''' unparseable text all give 0. The final parse uses the current culture's number format.
+    ''' unparseable text all give 0. The final parse uses the invariant culture's number format.
     ''' </summary>
     Public Function xVal(ByVal xvalue As Object) As Decimal
         Try
@@ -273,7 +273,7 @@ que:
             ' vx can only be empty here if the input held nothing but spaces.
             If vx = "" Then
                 Return 0
-            ElseIf Decimal.TryParse(vx, s) Then
+            ElseIf Decimal.TryParse(vx, NumberStyles.Number, CultureInfo.InvariantCulture, s) Then
                 Return s
             Else
                 Return 0
@@ -625,9 +625,8 @@ que:
                     Dim bytes As Byte() = TryCast(db.DataReader(0), Byte())
 
                     If bytes IsNot Nothing Then
-                        Using stream As Stream = New MemoryStream(bytes)
-                            Return Image.FromStream(stream)
-                        End Using
+                        Dim stream As Stream = New MemoryStream(bytes)
+                        Return Image.FromStream(stream)
                     End If
                 End If
 
@@ -663,9 +662,8 @@ que:
                     Dim bytes As Byte() = TryCast(db.DataReader(0), Byte())
 
                     If bytes IsNot Nothing Then
-                        Using stream As Stream = New MemoryStream(bytes)
-                            Return Image.FromStream(stream)
-                        End Using
+                        Dim stream As Stream = New MemoryStream(bytes)
+                        Return Image.FromStream(stream)
                     End If
                 End If
 
