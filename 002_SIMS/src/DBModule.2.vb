@@ -268,7 +268,7 @@ Partial Module DBmodule
                 top += 1
             End If
 
-            h = Math.Max(g.MeasureString(en(5), fnb, lineWidth).Height, g.MeasureString(fr(5), fn1, lineWidth).Height)
+            h = Math.Max(g.MeasureString(en(5), fnb, lineWidth).Height, g.MeasureString(fr(5), fnb, lineWidth).Height)
             g.DrawString(en(5), fnb, Brushes.Black, New Rectangle(left, top, lineWidth, h), sf)
             g.DrawString(fr(5), fnb, Brushes.Black, New Rectangle(width, top, lineWidth, h), sf)
 
@@ -277,7 +277,7 @@ Partial Module DBmodule
             ' The short school name is printed only when this flag is set; Header2 prints it in
             ' every case.
             If ShowShortNameOnLetterHead Then
-                h = Math.Max(g.MeasureString(en(6), fn1, lineWidth).Height, g.MeasureString(fr(6), fn1, lineWidth).Height)
+                h = Math.Max(g.MeasureString(en(6), fnb, lineWidth).Height, g.MeasureString(fr(6), fnb, lineWidth).Height)
                 g.DrawString(en(6), fnb, Brushes.Black, New Rectangle(left, top, lineWidth, h), sf)
                 g.DrawString(fr(6), fnb, Brushes.Black, New Rectangle(width, top, lineWidth, h), sf)
                 top += h
@@ -298,6 +298,10 @@ Partial Module DBmodule
             ' The logo sits in the gap between the columns, ending 5 units before the French
             ' column. In portrait it spans 365 to 465, between 360 and 470.
             g.DrawImage(logo, New Rectangle(width - 105, top, 100, 100))
+            p.Dispose()
+            fn1.Dispose()
+            fnb.Dispose()
+            sf.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Error printing header")
         End Try
@@ -527,7 +531,7 @@ Partial Module DBmodule
                 g.DrawString(txt, fn1, Brushes.Black, lineEn, sf)
                 txt = "______"
                 g.DrawString(txt, fn1, Brushes.Black, lineFr, sf)
-                y += h + spacesize
+                y += lineheight + spacesize
             End If
 
 
@@ -564,7 +568,7 @@ Partial Module DBmodule
             txt = en(7)
 
             g.DrawString(txt, fn1, Brushes.Black, lineFr, sf)
-            y += h
+            y += lineheight
             Header2 = y
             top_margin = 30
             ' The result is never less than 130, so text printed below clears a logo at 30 that
@@ -586,6 +590,9 @@ Partial Module DBmodule
             End If
 
             g.DrawImage(logo, lineEn)
+            fn1.Dispose()
+            fnb.Dispose()
+            sf.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error Loading Header")
         End Try
