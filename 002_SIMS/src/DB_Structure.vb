@@ -106,9 +106,8 @@ Module DB_Structure
 
             If onfly Then
                 Try
-                    Dim myconct As MySql.Data.MySqlClient.MySqlConnection
+                    Using myconct As New MySql.Data.MySqlClient.MySqlConnection(constr)
                     Dim myCommand As MySql.Data.MySqlClient.MySqlCommand
-                    myconct = New MySql.Data.MySqlClient.MySqlConnection(constr)
                     myCommand = New MySql.Data.MySqlClient.MySqlCommand
                     myCommand.Connection = myconct
                     myconct.Open()
@@ -134,6 +133,7 @@ Module DB_Structure
                         End While
                     End Using
                     myconct.Close()
+                    End Using
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Error Creating Extra databases")
                 End Try
@@ -158,7 +158,7 @@ Module DB_Structure
         CheckPictureSchema()
         Using LNCon As New TalneVel
             Try
-                If ID = "" Then LNCon.SQL = "SELECT * FROM students WHERE photo <> Null;" Else LNCon.SQL = "SELECT * FROM students WHERE photo <> Null AND snum = @1;"
+                If ID = "" Then LNCon.SQL = "SELECT * FROM students WHERE photo IS NOT NULL;" Else LNCon.SQL = "SELECT * FROM students WHERE photo IS NOT NULL AND snum = @1;"
                 LNCon.InitializeCommand()
                 If ID <> "" Then LNCon.AddParameter("@1", MySql.Data.MySqlClient.MySqlDbType.VarChar, 50, ID)
                 LNCon.OpenConnection()
@@ -237,7 +237,7 @@ Module DB_Structure
             Try
                 LNCon.SQL = "SELECT COUNT(*) as cnt FROM information_schema.tables WHERE table_schema = @1 AND table_name = 'students'"
                 LNCon.InitializeCommand()
-                LNCon.AddParameter("@1", MySql.Data.MySqlClient.MySqlDbType.VarChar, 64, db)
+                LNCon.AddParameter("@1", MySql.Data.MySqlClient.MySqlDbType.VarChar, 64, db & "_pictures")
                 LNCon.OpenConnection()
 
                 LNCon.DataReader = LNCon.Command.ExecuteReader()
@@ -792,10 +792,10 @@ Module DB_Structure
                                 Case Else
                                     ex = ExamPercent3("")
                             End Select
-                            sql.Append("ex" & k & "percent=" & ex)
+                            sql.Append("ex" & k & "percent=" & ex.ToString(System.Globalization.CultureInfo.InvariantCulture))
                             Dim seq As Single = (100 - ex) / 2
-                            sql.Append(", seq" & (2 * k - 1) & "percent=" & seq)
-                            sql.Append(", seq" & 2 * k & "percent=" & seq)
+                            sql.Append(", seq" & (2 * k - 1) & "percent=" & seq.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            sql.Append(", seq" & 2 * k & "percent=" & seq.ToString(System.Globalization.CultureInfo.InvariantCulture))
                         Next
                         DBSQL("UPDATE subject_offers SET " & sql.ToString & " WHERE 1=1")
 
@@ -1039,8 +1039,8 @@ Module DB_Structure
         Dim appParts() As String = Version.Split(".")
         Dim dbParts() As String = v.Split(".")
         If appParts.Length = 3 And dbParts.Length = 3 Then
-            If Val(appParts(0)) > Val(dbParts(0)) Then Return True
-            If Val(appParts(1)) > Val(dbParts(1)) Then Return True
+            If Val(appParts(0)) <> Val(dbParts(0)) Then Return Val(appParts(0)) > Val(dbParts(0))
+            If Val(appParts(1)) <> Val(dbParts(1)) Then Return Val(appParts(1)) > Val(dbParts(1))
             If Val(appParts(2)) > Val(dbParts(2)) Then Return True
             Return False
         End If
