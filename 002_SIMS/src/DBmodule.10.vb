@@ -201,16 +201,16 @@ Partial Module DBmodule
     Public Function Position(ByVal rank As Integer) As String
         Dim rtr = ""
         If lng = "en" Then
-            Select Case rank
+            Select Case If(rank Mod 100 >= 11 AndAlso rank Mod 100 <= 13, 0, rank Mod 10)
                 Case 0
-                    rtr = "0th"
-                ' 1, 21 and 31 take "st", and likewise for "nd" and "rd", while 11, 12 and 13 fall
-                ' to "th". For example, 22 gives "22nd" and 12 gives "12th".
-                Case 1, 21, 31
+                    rtr = rank & "th"
+                ' A rank ending in 1 takes "st", and likewise 2 "nd" and 3 "rd", while those ending in
+                ' 11, 12 and 13 fall to "th". For example, 42 gives "42nd" and 112 gives "112th".
+                Case 1
                     rtr = rank & "st"
-                Case 2, 22, 32
+                Case 2
                     rtr = rank & "nd"
-                Case 3, 23, 33
+                Case 3
                     rtr = rank & "rd"
                 Case Else
                     rtr = rank & "th"
@@ -287,7 +287,7 @@ Partial Module DBmodule
                 .FilterIndex = 4
                 If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
-                    Using pkg As New ExcelPackage(New FileInfo(.FileName))
+                    Using pkg As New ExcelPackage()
                         Dim sheet = pkg.Workbook.Worksheets.Add("Sheet1")
                         Dim coldgv As String = ""
                         Dim sc() As String
@@ -311,13 +311,14 @@ Partial Module DBmodule
                             End If
                         Next
                         sc = cols.Split(",")
+                        rowsp = If(withRowHeader, 2, 1)
                         For col = 0 To sc.Length - 1
                             Dim rg As ExcelRange
-                            rg = sheet.Cells(1, col + 1)
+                            rg = sheet.Cells(1, col + rowsp)
                             If CInt(Trim(sc(col))) = dgvColSpan Then
-                                sheet.Column(col + 1).Width = 36
+                                sheet.Column(col + rowsp).Width = 36
                             Else
-                                sheet.Column(col + 1).Width = 13
+                                sheet.Column(col + rowsp).Width = 13
                             End If
 
                             rg.Style.Font.Bold = True
@@ -350,7 +351,7 @@ Partial Module DBmodule
                             Next
                         Next
 
-                        pkg.Save()
+                        pkg.SaveAs(New FileInfo(.FileName))
                         ' Set only after Save succeeds, so cancelling the dialog or a failed save
                         ' shows no success message.
                         chk = True
