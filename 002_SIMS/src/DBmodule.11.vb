@@ -55,7 +55,7 @@ Partial Module DBmodule
                                     sname = Left(sname, 11) & " " & Left(.DataReader(0), 11) & "_" & .DataReader(4) & .DataReader(5) & .DataReader(6)
                                     cleanname = ""
                                     For n = 0 To sname.Length - 1
-                                        If Char.IsLetterOrDigit(sname(n)) Or sname(n) <> "-" Then
+                                        If Char.IsLetterOrDigit(sname(n)) Or (sname(n) <> "-" And ":\/?*[]".IndexOf(sname(n)) < 0) Then
                                             cleanname = cleanname & sname(n)
                                         Else
                                             cleanname &= "_"
@@ -304,11 +304,11 @@ Partial Module DBmodule
         Try
             Dim b As Decimal = 0, d As Decimal = 0
             If year = 0 Then
-                b = CDec(DSum("payment", "amt", "students_snum='" & sid & "'", False))
-                d = CDec(DSum("registration", "fees", "students_snum='" & sid & "'", False))
+                b = FeePaid(sid)
+                d = FeeDue(sid)
             Else
-                b = CDec(DSum("payment", "amt", "students_snum='" & sid & "' AND yr=" & year, False))
-                d = CDec(DSum("registration", "fees", "students_snum='" & sid & "' AND acadyears_id=" & year, False))
+                b = FeePaid(sid, year)
+                d = FeeDue(sid, year)
             End If
             FeeOwed = (d) - (b)
             If FeeOwed < 0 Then FeeOwed = 0
@@ -329,6 +329,7 @@ Partial Module DBmodule
                 b = (DSum("payment", "amt", "students_snum='" & sid & "' AND yr=" & year, False))
             End If
         Catch ex1 As Exception
+            MessageBox.Show(ex1.Message & vbCrLf & ex1.StackTrace, "Error getting fees paid")
         End Try
         If b IsNot DBNull.Value Then d = CDec(b)
         FeePaid = d
