@@ -41,6 +41,7 @@ Partial Module DBmodule
         Do
             ms = New MemoryStream
             mage = New Bitmap(im, m, n)
+            If cm > 0 Then im.Dispose()
             mage.Save(ms, Imaging.ImageFormat.Jpeg)
             ' Whole kilobytes, rounded. Imsize returns bytes instead.
             imgSize = ms.Length / 1024
@@ -325,6 +326,7 @@ Partial Module DBmodule
             ' returned.
             gr = Graphics.FromImage(img)
             gr.FillRectangle(bs, bnds)
+            bmp.Dispose()
             bmp = img
             gr.Dispose()
 
