@@ -338,13 +338,13 @@ Partial Module DBmodule
         If old = "" Then Return True
         Dim v1() As String = current.Split(".")
         Dim v2() As String = old.Split(".")
-        If v1.Length > v2.Length Then Return True
-        ' Past this point both versions need at least three numeric parts. A shorter or
-        ' non-numeric part throws instead of returning.
+        ' Both versions need at least three numeric parts. A non-numeric part, or a part missing
+        ' before a longer current version is decided, throws instead of returning.
         If CInt(v1(0)) > CInt(v2(0)) Then Return True
         If CInt(v1(0)) < CInt(v2(0)) Then Return False
         If CInt(v1(1)) > CInt(v2(1)) Then Return True
         If CInt(v1(1)) < CInt(v2(1)) Then Return False
+        If v1.Length > v2.Length AndAlso v2.Length < 3 Then Return True
         If CInt(v1(2)) > CInt(v2(2)) Then Return True
         Return False
     End Function
