@@ -102,7 +102,7 @@ Partial Module DBmodule
                 End If
             Else
                 'update
-                rst = Dlookup("val", "settings", "id=" & obj).ToString
+                rst = Replace(Dlookup("val", "settings", "id=" & obj).ToString, "'", "''")
                 ary = rst.Split("‡")
                 If ary.Length > 1 Then
                     If lng = "en" Then
@@ -111,7 +111,7 @@ Partial Module DBmodule
                         rst = ary(0) & "‡" & val
                     End If
                 Else
-                    rst = rst & "‡" & rst
+                    rst = If(lng = "en", val & "‡" & rst, rst & "‡" & val)
                 End If
                 qu = "UPDATE settings SET val='" & rst & "' WHERE id=" & obj & ";"
                 RunQuery(qu)
@@ -317,7 +317,7 @@ Partial Module DBmodule
                 End If
             Else
                 'update
-                rst = Dlookup("val", "settings", "id=" & obj).ToString
+                rst = Replace(Dlookup("val", "settings", "id=" & obj).ToString, "'", "''")
                 ary = rst.Split("‡")
                 If ary.Length > 1 Then
                     If lng = "en" Then
@@ -326,7 +326,7 @@ Partial Module DBmodule
                         rst = ary(0) & "‡" & val
                     End If
                 Else
-                    rst = rst & "‡" & rst
+                    rst = If(lng = "en", val & "‡" & rst, rst & "‡" & val)
                 End If
                 qu = "UPDATE settings SET val='" & rst & "' WHERE id=" & obj & ";"
                 RunQuery(qu)
@@ -521,7 +521,7 @@ Partial Module DBmodule
                 End If
             Else
                 'update
-                rst = Dlookup("val", "settings", "id=" & obj).ToString
+                rst = Replace(Dlookup("val", "settings", "id=" & obj).ToString, "'", "''")
                 ary = rst.Split("‡")
                 If ary.Length > 1 Then
                     If lng = "en" Then
@@ -530,7 +530,7 @@ Partial Module DBmodule
                         rst = ary(0) & "‡" & val
                     End If
                 Else
-                    rst = rst & "‡" & rst
+                    rst = If(lng = "en", val & "‡" & rst, rst & "‡" & val)
                 End If
                 qu = "UPDATE settings SET val='" & rst & "' WHERE id=" & obj & ";"
                 RunQuery(qu)
