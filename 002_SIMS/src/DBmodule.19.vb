@@ -43,6 +43,7 @@ Partial Module DBmodule
                     L.CommitTransaction()
                 Catch ex As Exception
                     L.RollbackTransaction()
+                    MessageBox.Show(ex.Message, "Master sheet setting error")
                 End Try
             End Using
         End If
@@ -87,6 +88,7 @@ Partial Module DBmodule
                     L.CommitTransaction()
                 Catch ex As Exception
                     L.RollbackTransaction()
+                    MessageBox.Show(ex.Message, "Master sheet setting error")
                 End Try
             End Using
         End If
