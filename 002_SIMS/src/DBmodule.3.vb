@@ -36,7 +36,6 @@ Partial Module DBmodule
                                     SMSqueue.Rows(n)(2) = -1
                                 Else
                                     SMSqueue.Rows(n)(2) += 1
-                                    n += 1
                                 End If
                             End If
                         End If
@@ -262,21 +261,21 @@ Partial Module DBmodule
                     Dim n As Long = 0
                     Dim i As Long = 0
                     Dim clex As String
+                    dt.Columns.Add("class")
+                    dt.Columns.Add("Sqlwhere")
+                    dt.Rows.Add()
+                    ' Row 0 is the "all" entry with an empty filter, so SelectedValue = ""
+                    ' selects it.
+                    dt.Rows(0)(0) = "<< All Classes >>"
+                    dt.Rows(0)(1) = ""
+                    n = 2
+                    Do While n <= 3
+                        ' Adds columns named "2" and "3". Rows are filled by position:
+                        ' column 2 holds classes_id and column 3 holds series_id.
+                        dt.Columns.Add(n)
+                        n += 1
+                    Loop
                     If .DataReader.HasRows Then
-                        dt.Columns.Add("class")
-                        dt.Columns.Add("Sqlwhere")
-                        dt.Rows.Add()
-                        ' Row 0 is the "all" entry with an empty filter, so SelectedValue = ""
-                        ' selects it.
-                        dt.Rows(0)(0) = "<< All Classes >>"
-                        dt.Rows(0)(1) = ""
-                        n = 2
-                        Do While n <= 3
-                            ' Adds columns named "2" and "3". Rows are filled by position:
-                            ' column 2 holds classes_id and column 3 holds series_id.
-                            dt.Columns.Add(n)
-                            n += 1
-                        Loop
 
                         n = 1
                         Do While .DataReader.Read
