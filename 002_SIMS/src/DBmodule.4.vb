@@ -230,6 +230,7 @@ Partial Module DBmodule
             myEncoderParameter = New EncoderParameter(myEncoder, 100L)
             myEncoderParameters.Param(0) = myEncoderParameter
             myImage.Save(path, myImageCodecInfo, myEncoderParameters)
+            Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error Saving images")
         End Try
@@ -238,6 +239,7 @@ Partial Module DBmodule
     Public Function CopyToStandaloneBitmap(ByRef InputImage As Image) As Image
         Dim MemImage As New MemoryStream()
         InputImage.Save(MemImage, System.Drawing.Imaging.ImageFormat.Jpeg)
+        MemImage.Position = 0
         Return Image.FromStream(MemImage)
     End Function
 
