@@ -51,19 +51,20 @@ Partial Module DBmodule
         Dim selval As Object = -1
         If IsNothing(cmb.SelectedValue) Then selval = -1 Else selval = cmb.SelectedValue
 
-        Dim dt As New DataTable
+        Dim dt As DataTable = SDS.Tables(tbl)
 
         If empty_first_entry Then
             Dim dr As DataRow
-            dr = SDS.Tables(tbl).NewRow
-            SDS.Tables(tbl).Rows.InsertAt(dr, 0)
+            dt = dt.Copy
+            dr = dt.NewRow
+            dt.Rows.InsertAt(dr, 0)
         End If
 
         Try
             cmb.DataSource = Nothing
             cmb.DisplayMember = String.Empty
             cmb.ValueMember = String.Empty
-            cmb.DataSource = SDS.Tables(tbl)
+            cmb.DataSource = dt
             cmb.DisplayMember = DisplayMember
             cmb.ValueMember = DisplayValue
             If selectedValue > -1 Then cmb.SelectedValue = selectedValue Else cmb.SelectedValue = selval
@@ -221,7 +222,7 @@ Partial Module DBmodule
                 If sql(a) = "'" _
                     AndAlso (a > 0 And a < sql.Length - 1) _
                     AndAlso Not (sql(a - 1) = " " Or sql(a - 1) = "," Or sql(a - 1) = "=") _
-                    And Not (sql(a + 1) = " " Or sql(a + 1) = "," Or sql(a + 1) = "=" Or sql(a + 1) = ")" Or sql(a + 1) = ";") Then
+                    AndAlso Not (sql(a + 1) = " " Or sql(a + 1) = "," Or sql(a + 1) = "=" Or sql(a + 1) = ")" Or sql(a + 1) = ";") Then
                     pr &= "'"
                 End If
 
@@ -450,7 +451,7 @@ Partial Module DBmodule
             Try
                 matr = Replace(Prefix, "'", "''") & "%"
 
-                db.SQL = strSql & " staff WHERE tnum LIKE '" & matr & "'  ORDER BY tnum DESC LIMIT 1;"
+                db.SQL = strSql & " staff WHERE tnum LIKE '" & matr & "' AND length(tnum) = " & Prefix.Length + 4 & "  ORDER BY tnum DESC LIMIT 1;"
 
                 db.InitializeCommand()
                 db.OpenConnection()
@@ -580,7 +581,7 @@ Partial Module DBmodule
             w = String.Format("ay = {0} AND seq LIKE '{1}%'", CurrentAcadYear, Replace(tm, "'", "''"))
         End If
 
-        dtmp = getdatatable("SELECT students_snum, COUNT(NOT present) as abs FROM attendance WHERE " & w & " GROUP BY students_snum", "", True, 0)
+        dtmp = getdatatable("SELECT students_snum, COUNT(CASE WHEN NOT present THEN 1 END) as abs FROM attendance WHERE " & w & " GROUP BY students_snum", "", True, 0)
 
         For i As Integer = 0 To dtmp.Rows.Count - 1
             With dtmp.Rows(i)
