@@ -147,7 +147,7 @@ Partial Module DBmodule
         ' Sums the weights of only those terms whose average is not NULL, and is returned as n.
         ' When no term has an average this is 0, and MySQL returns NULL for the division below.
         Dim w As String = "(if(" & av1 & " is null, 0, " & T1Weight & ") + if(" & av2 & " is null, 0, " & T2Weight & ") + if(" & av3 & " is null, 0, " & T3Weight & "))"
-        Dim av As String = ", ROUND((COALESCE(" & av1 & ", 0)+COALESCE(" & av2 & ",0)+COALESCE(" & av3 & ",0))/" & w & ",2) as ann"
+        Dim av As String = ", ROUND((COALESCE(" & av1 & ", 0)*" & T1Weight & "+COALESCE(" & av2 & ",0)*" & T2Weight & "+COALESCE(" & av3 & ",0)*" & T3Weight & ")/" & w & ",2) as ann"
 
         ' LEFT JOIN keeps students who have no countable subjects, with NULL pass counts and
         ' annpaps.
