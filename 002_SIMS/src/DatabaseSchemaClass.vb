@@ -17,7 +17,7 @@ Public Class DatabaseSchemaClass
         VARCHAR
         INT
         [Double]
-        [Date] = 3
+        [Date]
         DateTime
     End Enum
 
