@@ -20,7 +20,7 @@ Partial Public Class Database_user
 	        Me.textBox2.Text = userhost
 	        Using db as TalneVel = new TalneVel
                    Try
-                       db.SQL = "Select * from mysql.user WHERE User = '" & MySqlHelper.EscapeString(username) & "';"
+                       db.SQL = "Select * from mysql.user WHERE User = '" & MySqlHelper.EscapeString(username) & "' AND Host = '" & MySqlHelper.EscapeString(userhost) & "';"
                        Dim dt as new DataTable
                        db.FillDataTable(dt, False)
 	                If dt.Rows.Count > 0 Then
@@ -146,7 +146,7 @@ Partial Public Class Database_user
 				sb.AppendLine("    <Um></Um>")
 				sb.AppendLine("    <sch>1</sch>")
 	            sb.AppendLine("    <server>" & Environment.MachineName & "</server>")
-				sb.AppendLine("    <uid>" & Me.textBox1.Text & "</uid>")
+				sb.AppendLine("    <uid>" & System.Security.SecurityElement.Escape(Me.textBox1.Text) & "</uid>")
 				sb.AppendLine("    <pwd>" & LicCrypt.Encrypt(Me.textBox3.text,"abcdefgh") & "</pwd>")
 				sb.AppendLine("    <db>" & DBmodule.db & "</db>")
 				sb.AppendLine("    <theme>1</theme>")
