@@ -78,6 +78,10 @@ Partial Public Class Databases_List
 	End Sub
 	
 	Public Sub ContextMenuStrip1Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+		If pp Is Nothing Then
+			e.Cancel = True
+			Exit Sub
+		End If
 		With dataGridView1.Rows(pp.RowIndex)
 			' A database that is not online has nothing to toggle, so the item is disabled.
 			If .Cells(2).Value = False Then 
