@@ -143,8 +143,7 @@ Public Class Decision_Ranges
                     Dim p2 As Panel = flowLayoutPanel1.Controls(j)
                     ' Strict comparisons let two ranges share an end. For example, 0 to 10 and 10
                     ' to 20 pass, and an average of 10 falls only in the second.
-                    If (CType(p2.Controls(2), NumericUpDown).Value < ib And ib < CType(p2.Controls(4), NumericUpDown).Value) Or _
-                        (CType(p2.Controls(2), NumericUpDown).Value < ub And ub < CType(p2.Controls(4), NumericUpDown).Value) Then
+                    If CType(p2.Controls(2), NumericUpDown).Value < ub And ib < CType(p2.Controls(4), NumericUpDown).Value Then
                         MessageBox.Show("'" & CType(p.Controls(0), Label).Text & "' and '" & CType(p2.Controls(0), Label).Text & "' ranges overlap." & vbCrLf & "Fix and try again.", "Overlaping Ranges")
                         Return
                     End If
