@@ -59,7 +59,7 @@ Public Partial Class Direct_Register
 				"series INNER JOIN (streams INNER JOIN " & _
 				"(classes INNER JOIN class_series ON classes.id = class_series.classes_id) " & _
 				"ON streams.id = class_series.streams_id) " & _
-				"ON (series.id = class_series.series_id) INNER JOIN sections ON (classes.sections_id=sections.id) WHERE visible = true AND (classes.sections_id=" & sch & " OR classes.level <= " & MaxGeneralLevel("") & ") ORDER BY class_series.classes_id ASC, class_series.series_id ASC, class_series.streams_id ASC;"
+				"ON (series.id = class_series.series_id) INNER JOIN sections ON (classes.sections_id=sections.id) WHERE visible = true AND (classes.sections_id=" & If(secID > 0, secID.ToString(), CStr(sch)) & " OR classes.level <= " & MaxGeneralLevel("") & ") ORDER BY class_series.classes_id ASC, class_series.series_id ASC, class_series.streams_id ASC;"
 		Dim dt As DataTable = getdatatable(sttm, "", True, 0)
 		' Create a dictionary to keep track of the existing menu items
 		Dim menuItems As New Dictionary(Of Integer, ToolStripMenuItem)()
