@@ -124,6 +124,7 @@ Public Partial Class Exporting_IDs
 				Dim z As Integer = 0
 				Dim pageFront As String = System.Windows.Forms.Application.StartupPath & "\TempID.jpg"
 				Dim s1 As String = ""
+				Try
 				For y = 0 To totalPhotos - 1
 					Try
 						If StudID.fromDB Then
@@ -144,6 +145,7 @@ Public Partial Class Exporting_IDs
 								nimg = ID_Image.IDCard( IDNo )
 							End If
 							g1.DrawImage(nimg, marginL + ((cHight + nx) * c), volY + (cWidth + marginH) * h, cHight, cWidth)
+							nimg.Dispose()
 							If template > 2 Then
 								idp = LoadTemplate(template,2)
 								nimg = ID_Image.IDCard2( IDNo, LoadIDPage(idp), q )
@@ -154,14 +156,21 @@ Public Partial Class Exporting_IDs
 							' x=52q, so each back sits opposite its front across the sheet's
 							' vertical centre.
 							g2.DrawImage(nimg, PHight - marginL - cHight - (c * (cHight + nx)), volY + (cWidth + marginH) * h , cHight, cWidth)
+							nimg.Dispose()
 						Else
 							Dim img As System.Drawing.Image = New Bitmap(StudID.ImgLink(IDNo, True))
 							img.RotateFlip(RotateFlipType.RotateNoneFlipX)
 							g1.DrawImage(img, marginL + ((cHight + nx) * c), volY + (cWidth + marginH) * h, cHight, cWidth)
+							img.Dispose()
 							img = New Bitmap(StudID.ImgLink(IDNo, False))
 							img.RotateFlip(RotateFlipType.RotateNoneFlipX)
 							g2.DrawImage(img, PHight - marginL - cHight - (c * (cHight + nx)), volY + (cWidth + marginH) * h, cHight, cWidth)
+							img.Dispose()
 						End If
+					Catch ex As Exception
+						MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Error generating Images")
+					End Try
+					Try
 
 						' c alternates between the two columns, and h moves to the next row after
 						' the right-hand card.
@@ -239,6 +248,13 @@ Public Partial Class Exporting_IDs
 					End If
 
 				Next
+				Finally
+					g1.Dispose
+					g2.Dispose
+					ID1.Dispose
+					ID2.Dispose
+					image1.Dispose
+				End Try
 
 			Catch ex As Exception
 				MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Error Generating Images")
@@ -270,6 +286,7 @@ Public Partial Class Exporting_IDs
 						End If
 						s1 = IO.Path.Combine(fld, cls, IDNo & "a.jpg")
 						SaveImage(img, s1)
+						img.Dispose()
 						If template > 2 Then
 							idp = LoadTemplate(template,2)
 							img = ID_Image.IDCard2( IDNo, LoadIDPage(idp), q )
@@ -278,6 +295,7 @@ Public Partial Class Exporting_IDs
 						End If
 						s1 = IO.Path.Combine(fld, cls, IDNo & "b.jpg")
 						SaveImage(img, s1)
+						img.Dispose()
 					Else
 						s1 = IO.Path.Combine(fld, cls, IDNo & "a.jpg")
 						' Overwrite is True, so an earlier export of the same ID is replaced.
@@ -300,6 +318,7 @@ Public Partial Class Exporting_IDs
 				Next
 			Catch ex As Exception
 				MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, "Error Generating Images")
+				Throw
 
 			End Try
 		End If
