@@ -224,6 +224,9 @@ Public Partial Class Grade
 		If MsgBox("Are you sure you want to delete the Grade Range?", vbYesNo) = vbYes Then
 			If DBmodule.RunQuery(sq, False, False) Then
 				DBmodule.XMessagebox("Grade deleted!", 2, Nothing)
+				deleteThisGradeToolStripMenuItem.Enabled=false
+				editGradeToolStripMenuItem.Enabled=false
+				button3.Visible=false
 				LoadGrades(cycle)
 				' Keeps DBmodule.GTable in step with the deleted row, with both remark languages.
 				DBmodule.LoadDatatable(DBmodule.GTable,"grading", "cycle="  & cycle , "lm desc","id, lm, grade, remark_en, remark_fr, sremark, points")
