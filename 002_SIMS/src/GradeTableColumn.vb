@@ -23,8 +23,8 @@ Public Class GradeTableColumn
         _colWidth = 1
         _headFont = New Font("arial", 9, Drawing.FontStyle.Bold)
         _bodyFont = New Font("arial", 9)
-        cTxtAlign = CType(0, ContentAlignment)
-        rTxtAlign = CType(0, ContentAlignment)
+        cTxtAlign = ContentAlignment.TopLeft
+        rTxtAlign = ContentAlignment.TopLeft
     End Sub
     <Category("Design")>
     Public ReadOnly Property Name As String
