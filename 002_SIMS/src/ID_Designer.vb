@@ -390,6 +390,7 @@ Public Partial Class ID_Designer
                         m_img = New Bitmap(stamp)
                 End Select
                 If Not m_img Is Nothing Then gcanvas.DrawImage(RoundImageConers(m_img, t.Rec, t.BorderRad), t.Rec)
+                If Not m_img Is Nothing Then m_img.Dispose()
                 If t.bw > 0 Then gcanvas.DrawPath((pnb), GetPath(t.Rec, t.BorderRad))
             Case "FeeCard"
                 t.DrawTable()
@@ -554,7 +555,7 @@ Public Partial Class ID_Designer
             ElseIf xX > rc1.X - bw And xX < rc1.X + rc1.Width + bw And xY > rc1.Y - bw And xY < rc1.Y + rc1.Height + bw Then
                 _MT = RESIZE_BAR_RIGHT
                 sStartX = CShort(xX)
-            ElseIf xX > rc2.X - bw And xX < rc2.X + rc.Width + bw And xY > rc2.Y - bw And xY < rc2.Y + rc2.Height + bw Then
+            ElseIf xX > rc2.X - bw And xX < rc2.X + rc2.Width + bw And xY > rc2.Y - bw And xY < rc2.Y + rc2.Height + bw Then
                 _MT = RESIZE_BAR_BOTTOM_RIGHT
                 sStartX = CShort(xX)
                 sStartY = CShort(xY)
@@ -601,7 +602,7 @@ Public Partial Class ID_Designer
                 pictureBox3.Cursor = Cursors.SizeNS
             ElseIf xX > rc1.X - bw And xX < rc1.X + rc1.Width + bw And xY > rc1.Y - bw And xY < rc1.Y + rc1.Height + bw Then
                 pictureBox3.Cursor = Cursors.SizeWE
-            ElseIf xX > rc2.X - bw And xX < rc2.X + rc.Width + bw And xY > rc2.Y - bw And xY < rc2.Y + rc2.Height + bw Then
+            ElseIf xX > rc2.X - bw And xX < rc2.X + rc2.Width + bw And xY > rc2.Y - bw And xY < rc2.Y + rc2.Height + bw Then
                 pictureBox3.Cursor = Cursors.SizeNWSE
             Else
                 pictureBox3.Cursor = Cursors.Default
@@ -748,7 +749,7 @@ Public Partial Class ID_Designer
             Dim bytes() As Byte
             Using mstream As New System.IO.MemoryStream()
                 bmp.Save(mstream, System.Drawing.Imaging.ImageFormat.Png)
-                bytes = mstream.GetBuffer()
+                bytes = mstream.ToArray()
             End Using
             objData.AddParameter("@img", MySql.Data.MySqlClient.MySqlDbType.LongBlob, 5000000, bytes)
         End If
@@ -773,7 +774,7 @@ Public Partial Class ID_Designer
             Dim bytes() As Byte
             Using mstream As New System.IO.MemoryStream()
                 bmp.Save(mstream, System.Drawing.Imaging.ImageFormat.Png)
-                bytes = mstream.GetBuffer()
+                bytes = mstream.ToArray()
             End Using
             objData.AddParameter("@im", MySql.Data.MySqlClient.MySqlDbType.LongBlob, 5000000, bytes)
         End If
