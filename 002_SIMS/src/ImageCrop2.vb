@@ -84,21 +84,24 @@ Public Class ImageCrop2
         Try
             GetCorners()
             Dim gp = e.Graphics
-            gp.FillRectangle(New SolidBrush(Color.FromArgb(50, 0, 0, 0)), SelRec)
-            gp.DrawRectangle(New Pen(Brushes.Yellow, 1), SelRec)
-            ' secConers has eight elements, indices 0 to 7, one handle each.
-            For i As Integer = 0 To 7
-                gp.FillRectangle(Brushes.White, secConers(i))
-                gp.DrawRectangle(New Pen(Brushes.Yellow, 1), secConers(i))
+            Using selBrush As New SolidBrush(Color.FromArgb(50, 0, 0, 0)), selPen As New Pen(Brushes.Yellow, 1)
+                gp.FillRectangle(selBrush, SelRec)
+                gp.DrawRectangle(selPen, SelRec)
+                ' secConers has eight elements, indices 0 to 7, one handle each.
+                For i As Integer = 0 To 7
+                    gp.FillRectangle(Brushes.White, secConers(i))
+                    gp.DrawRectangle(selPen, secConers(i))
 
-            Next
+                Next
+            End Using
             Dim bm As Bitmap = crobPictureBox.Image
-            PreviewBox.Image = bm.Clone(SelRec, bm.PixelFormat)
+            SetPreview(bm.Clone(SelRec, bm.PixelFormat))
 
         Catch ex As Exception
         End Try
     End Sub
     Public Sub Crop()
+        If th IsNot Nothing Then th.Join()
         th = New Threading.Thread(AddressOf Docrop)
         ' Background STA thread, so it never keeps the process alive after the dialog closes.
         th.SetApartmentState(Threading.ApartmentState.STA)
@@ -107,14 +110,28 @@ Public Class ImageCrop2
     End Sub
     Public Sub Docrop()
         Try
-            bm = New Bitmap(Oim)
+            Dim full As New Bitmap(Oim)
+            Dim cropped As Bitmap = Nothing
             ' z scales the selection from picture box coordinates to Oim pixels, for example z = 2
             ' turns (10, 20, 50, 40) into (20, 40, 100, 80).
             Dim rec As New Rectangle(z * SelRec.X, z * SelRec.Y, z * SelRec.Width, z * SelRec.Height)
-            bm = bm.Clone(rec, bm.PixelFormat)
-            PreviewBox.Image = bm
+            Try
+                cropped = full.Clone(rec, full.PixelFormat)
+            Finally
+                full.Dispose()
+            End Try
+            Dim shown As Image = CType(cropped.Clone(), Image)
+            Dim old As Bitmap = bm
+            bm = cropped
+            If old IsNot Nothing Then old.Dispose()
+            Me.BeginInvoke(New Action(Of Image)(AddressOf SetPreview), shown)
         Catch ex As Exception
         End Try
+    End Sub
+    Private Sub SetPreview(ByVal img As Image)
+        Dim old As Image = PreviewBox.Image
+        PreviewBox.Image = img
+        If old IsNot Nothing AndAlso old IsNot Oim AndAlso old IsNot bm AndAlso old IsNot crobPictureBox.Image Then old.Dispose()
     End Sub
 
 
@@ -151,6 +168,7 @@ Public Class ImageCrop2
     Public Sub Button2Click(ByVal sender As Object, ByVal e As EventArgs) Handles button2.Click
         ' bm holds the latest crop; if no crop has finished, it is still the blank 100 by 100
         ' bitmap.
+        If th IsNot Nothing Then th.Join()
         CroppedImage = bm
         done = True
         Me.Close()
