@@ -92,7 +92,7 @@ Public Partial Class ImportWorkbook
                 Try
                 ' FileShare.ReadWrite lets the workbook be read while another program still has it
                 ' open.
-                Dim stream As New FileStream(FileName,FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                Using stream As New FileStream(FileName,FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 Using package As New ExcelPackage(stream)
                     dim sheetNo as integer = 0
                         for j = 1 to package.Workbook.Worksheets.count
@@ -237,6 +237,7 @@ Public Partial Class ImportWorkbook
                             Finally
                             End Try
                         next
+                End Using
                 End Using
                 Catch ex As Exception
                     MessageBox.Show(ex.Message,"Error Opening Workbook")
@@ -417,6 +418,7 @@ Public Partial Class ImportWorkbook
                 End Try
             Next
         Catch ex As Exception
+            Throw
         End Try
         ' Setting e.Cancel here makes RunWorkerCompleted show "Task cancelled!" instead of
         ' reporting completion.
@@ -530,7 +532,6 @@ Public Partial Class ImportWorkbook
                                 
                                 Dim lm = False
                                 vf = False
-                                sc = False
                                 ' Unlocked mode checks each term cell on its own. Blanks are
                                 ' skipped, marks from 0 to 20 turn light green, and all others
                                 ' turn red and are later left out by SaveMarks.
@@ -649,7 +650,7 @@ mknull:
             ' length rounds half to even, so 10 characters give 7.5, which becomes 8, and 6
             ' characters give 4.5, which becomes 4.
             Dim val as integer = 3*Trim(sname).length / 4
-            rs = DBmodule.Dlookup("snum","students","lcase(sname) like '" & Replace(Strings.Left (LCase (Trim(sname)),val ), "'", "''") & "'", False)
+            rs = DBmodule.Dlookup("snum","students","lcase(sname) like '" & Replace(Strings.Left (LCase (Trim(sname)),val ), "'", "''") & "%'", False)
         End If
         Return rs
     End Function
