@@ -65,6 +65,7 @@ Public Partial Class In_Exp_Groups
 			OK = true
 			LoadGroups
 		End If
+		a.Dispose
 	End Sub
 	
 	Sub Button3Click(sender As Object, e As EventArgs)
