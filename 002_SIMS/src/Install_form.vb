@@ -117,6 +117,13 @@ Public Class Install_form
 
         ' Cleared so that running Finish again does not queue the statements a second time.
         QueryList.Clear()
+        sectionMap.Clear()
+        classMap.Clear()
+        streamMap.Clear()
+        seriesMap.Clear()
+        subjectMap.Clear()
+        streamList.Clear()
+        subjectList.Clear()
 
         If TableExists("profile", "online_read_only", cdb) = False Then
             ' This is the only statement here that runs immediately. Everything else is only
@@ -231,15 +238,15 @@ Public Class Install_form
         DT = GetPoolData("SELECT subjects.* FROM subjects INNER JOIN subject_offers ON (ay_id= " & CurrentAcadYear & " AND subjects_id=id AND subjects.sections_id=subject_offers.sections_id) WHERE subjects.sections_id=" & id & " AND series_id IN (" & String.Join(", ", ST.ToArray) & ") GROUP BY id")
         indx = 1
         rmvList = New List(Of Integer)
-        Dim title As String
+        Dim title As String, sharedList As New List(Of String)
         For i As Integer = 0 To DT.Rows.Count - 1
             title = DT.Rows(i)("subject_title").ToString.ToLower()
             k = String.Format("{0}-{1}", DT.Rows(i)("sections_id"), DT.Rows(i)("id"))
-            ' Subjects are shared by lowercase title. The earlier row was queued by a previous
-            ' section, so this UPDATE follows its INSERT in QueryList.
+            ' Subjects are shared by lowercase title. The UPDATE is held until this section's
+            ' INSERT is queued, so it follows the earlier row's INSERT in QueryList.
             If subjectList.ContainsKey(title) Then
                 subjectMap(k) = subjectList(title)
-                QueryList.Add("UPDATE subjects SET shared = 1 WHERE id = " & subjectList(title))
+                sharedList.Add("UPDATE subjects SET shared = 1 WHERE id = " & subjectList(title))
                 rmvList.Insert(0, i)
                 Continue For
             End If
@@ -258,6 +265,7 @@ Public Class Install_form
         Next
 
         InsertRows("subjects", DT)
+        QueryList.AddRange(sharedList)
 
         'CLASS_SERIES
         DT = GetPoolData("SELECT * FROM class_series WHERE sections_id=" & id & " AND series_id IN (" & String.Join(", ", ST.ToArray) & ")")
