@@ -85,7 +85,7 @@ Public Class JSON3
             Dim sb As New System.Text.StringBuilder
 
 
-            While charAt(i) <> """"
+            While i < str.Length AndAlso charAt(i) <> """"
                 If charAt(i) = "\" Then
                     Dim c1 = charAt(i + 1)
                     ' \b and \f are consumed and dropped. For an escape not listed here only the
@@ -233,10 +233,10 @@ Public Class JSON3
             Throw New Exception("Invalid JSON string")
         End If
 
-        ' Decimal.TryParse uses its default number styles and the current culture, so an exponent
+        ' Decimal.TryParse uses the Number styles and the invariant culture, so an exponent
         ' such as "1e5" is scanned but not accepted, and the value comes back as Nothing. Every
         ' number that parses comes back as a Decimal.
-        If Decimal.TryParse(valueText, value) Then Return value
+        If Decimal.TryParse(valueText, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, value) Then Return value
 
         Return Nothing
     End Function
@@ -263,12 +263,14 @@ Public Class JSON3
             ' still indent one level deeper.
             For idx As Integer = 0 To obj.count - 1
                 Dim val As Object = obj(idx)
-                If val.GetType Is GetType(System.[String]) Then
+                If val Is Nothing Then
+                    resBuilder.Append("null")
+                ElseIf val.GetType Is GetType(System.[String]) Then
                     resBuilder.Append(ControlChars.Quote & StripStr(CStr(val)) + ControlChars.Quote)
                 ElseIf IsObject(val) Then
                     resBuilder.Append(JsonEncode(val, spaceTabs + 1))
                 Else
-                    resBuilder.Append(val.ToString())
+                    resBuilder.Append(ValueToJson(val))
                 End If
                 If idx < obj.count - 1 Then
                     resBuilder.Append(",")
@@ -296,7 +298,7 @@ Public Class JSON3
                 ' nested one level deep indents its entries and its closing brace by 3 spaces.
                 resBuilder.Append(" "c, mult * spaceTabs)
 
-                resBuilder.Append(ControlChars.Quote + key + ControlChars.Quote + (": "))
+                resBuilder.Append(ControlChars.Quote + StripStr(key) + ControlChars.Quote + (": "))
 
                 If obj(key) Is Nothing Then
                     resBuilder.Append("null")
@@ -307,7 +309,7 @@ Public Class JSON3
                 ElseIf IsObject(obj(key)) Then
                     resBuilder.Append(JsonEncode(obj(key), spaceTabs + 1))
                 Else
-                    resBuilder.Append(obj(key).ToString())
+                    resBuilder.Append(ValueToJson(obj(key)))
 
                 End If
 
@@ -392,9 +394,9 @@ Public Class JSON3
                                 val = dt.Rows(j)(col).ToString
                         End Select
 
-                        resBuilder.Append(ControlChars.Quote + dt.Columns(col).ColumnName + ControlChars.Quote + (" : ") + val + " ")
+                        resBuilder.Append(ControlChars.Quote + StripStr(dt.Columns(col).ColumnName) + ControlChars.Quote + (" : ") + val + " ")
                     Else
-                        resBuilder.Append(ControlChars.Quote + dt.Columns(col).ColumnName + ControlChars.Quote + " : null")
+                        resBuilder.Append(ControlChars.Quote + StripStr(dt.Columns(col).ColumnName) + ControlChars.Quote + " : null")
                     End If
                 Next
                 resBuilder.Append(" }")
@@ -407,6 +409,11 @@ Public Class JSON3
 
         Return resBuilder.ToString
     End Function
+    Private Function ValueToJson(ByVal val As Object) As String
+        If TypeOf val Is Boolean Then Return If(CBool(val), "true", "false")
+        Return Convert.ToString(val, System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     Private Function IsObject(ByVal obj As Object) As Boolean
         If TypeOf obj Is IList OrElse TypeOf obj Is IDictionary OrElse TypeOf obj Is DataTable Then
             Return True
@@ -431,7 +438,11 @@ Public Class JSON3
                     Case ControlChars.Tab
                         sb.Append("\t")
                     Case Else
-                        sb.Append(c)
+                        If AscW(c) < 32 Then
+                            sb.Append("\u" + AscW(c).ToString("x4"))
+                        Else
+                            sb.Append(c)
+                        End If
                 End Select
             Else
                 sb.Append("\u" + AscW(c).ToString("x4"))
