@@ -106,6 +106,7 @@ Public Partial Class Marks_Messaging
             Dim sn = fld(2).Substring(3)
             Upload(sb.ToString(), sn, CurrentAcadYear, CurrentTerm)
         Catch ex As Exception
+            status = ex.Message
         End Try
 
         ' Clearing this lets the timer hide the picture, re-enable the button and stop itself.
