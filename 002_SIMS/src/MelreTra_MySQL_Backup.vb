@@ -36,7 +36,7 @@ Public Class MelreTra_MySQL_Backup
 
         Dim dt As New DataTable()
 
-        Using da As New MySqlDataAdapter("SHOW TABLES", _connString)
+        Using da As New MySqlDataAdapter("SHOW FULL TABLES WHERE Table_type = 'BASE TABLE'", _connString)
             da.Fill(dt)
         End Using
 
@@ -286,7 +286,10 @@ Public Class MelreTra_MySQL_Backup
 
                             sb.Append(text)
                         Case Else
-                            sb.Append(typeName)
+                            Dim text As String = DT.Rows(r)(c).ToString()
+                            text = text.Replace("\", "\\")
+                            text = text.Replace("'", "''")
+                            sb.Append("'" & text & "'")
                     End Select
                 End If
 
@@ -323,8 +326,8 @@ Public Class MelreTra_MySQL_Backup
     End Sub
 
     ''' <summary>
-    ''' Any failure is swallowed. If a query fails, the header and USE line are not written and the
-    ''' earlier defaults remain.
+    ''' Any failure is passed on to the caller. If a query fails, the header and USE line are not
+    ''' written.
     ''' </summary>
     Public Sub BasicInfo()
 
@@ -375,7 +378,7 @@ Public Class MelreTra_MySQL_Backup
             sb.AppendLine(String.Format("USE {0};", Me.MyDatabaseName))
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
