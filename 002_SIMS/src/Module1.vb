@@ -20,7 +20,7 @@ Module Module1
     Public _imFields As List(Of String) = New List(Of String)
     ''' <summary>
     ''' Rebuilds the ColData columns on every call, and their order matters: GetStudentData copies
-    ''' from Seq1Avg to the end. _imFields is filled only on the first call.
+    ''' from the first column after fee_balance to the end. _imFields is filled only on the first call.
     ''' </summary>
     Public Sub SetColData()
         If _imFields.Count = 0 Then
@@ -192,7 +192,7 @@ Module Module1
         ColData.Columns.Add("AnnualgenSat", Type.GetType("System.Int16"))
     End Sub
     ''' <summary>
-    ''' Copies one student's result values into the ColData row R. Every column from Seq1Avg onward
+    ''' Copies one student's result values into the ColData row R. Every column after fee_balance
     ''' must exist in both student.Student_Data's table and R's table; each missing column shows its
     ''' own message box and is skipped.
     ''' </summary>
@@ -220,10 +220,10 @@ Module Module1
             sb.AppendLine(cn)
         Next
 
-        ' Copying starts at the Seq1Avg column and runs to the last column, so only columns that
-        ' SetColData adds at or after Seq1Avg, plus disciplinary columns appended above, reach R.
-        ' School and student identity columns added earlier are never copied here.
-        i = ColData.Columns.IndexOf("Seq1Avg")
+        ' Copying starts at the first column after fee_balance and runs to the last column, so only
+        ' columns that SetColData adds after fee_balance, plus disciplinary columns appended above,
+        ' reach R. School and student identity columns added earlier are never copied here.
+        i = ColData.Columns.IndexOf("fee_balance") + 1
         For z As Integer = i To ColData.Columns.Count - 1
             Dim cnme As String = ColData.Columns(z).ColumnName
             ' Names are lowercased before the check, so Term1Remark to Term3Remark and
@@ -482,9 +482,8 @@ Module Module1
                         Try
                             Dim byteArray As Byte() = TryCast(lnb.DataReader("img"), Byte())
                             If byteArray IsNot Nothing Then
-                                Using stream = New MemoryStream(byteArray)
-                                    i.img = Image.FromStream(stream)
-                                End Using
+                                Dim stream = New MemoryStream(byteArray)
+                                i.img = Image.FromStream(stream)
                             End If
                         Catch ex As Exception
                         End Try
@@ -551,9 +550,8 @@ Module Module1
                     Page.linecolor = System.Drawing.Color.FromArgb(CType(lnb.DataReader("linecolor"), Integer))
                     Dim byteArray As Byte() = TryCast(lnb.DataReader("im"), Byte())
                     If byteArray IsNot Nothing Then
-                        Using stream = New MemoryStream(byteArray)
-                            Page.im = Image.FromStream(stream)
-                        End Using
+                        Dim stream = New MemoryStream(byteArray)
+                        Page.im = Image.FromStream(stream)
                     Else
                         Page.im = New Bitmap(100, 100)
                     End If
@@ -636,6 +634,8 @@ Module Module1
         Dim pth As Drawing2D.GraphicsPath = DBmodule.GetRoundedRectPath(rcA, rad.Left, rad.Top, rad.Right, rad.Bottom)
         g.SetClip(pth, CombineMode.Replace)
         g.DrawImage(img, rcA)
+        g.Dispose()
+        pth.Dispose()
         Return roundedImage
     End Function
     ''' <summary>
