@@ -354,6 +354,7 @@ Public Module Module1Online
             SetError("Export was not successful")
         End If
 
+        OnlineDBuploading = False
         OnlineStatus.Item("uploadDB") = ""
     End Sub
 
@@ -591,7 +592,7 @@ Public Module Module1Online
                                     ' to ServerID ignoring case is also accepted. Any other value
                                     ' marks the connection down and skips the rest of the summary.
                                     Select Case i1.ToUpper
-                                        Case "", "null"
+                                        Case "", "NULL"
                                         Case ServerID.ToUpper
                                         Case Else
                                             WebConnected = False
@@ -619,7 +620,7 @@ Public Module Module1Online
 
                                     response = o("school")("schoolname").ToString
 
-                                    If o("school")("backup_time") IsNot Nothing Then
+                                    If o("school")("backup_time") IsNot Nothing AndAlso o("school")("backup_time").ToString <> "null" Then
                                         LastOnlineBackup = Date.Parse(o("school")("backup_time").ToString)
 
                                     End If
@@ -1149,7 +1150,7 @@ Skip:
                                 gend = ""
                                 ' gender_id is set only when sex is present and passes the "12"
                                 ' check; otherwise the stored gender is kept.
-                                If hb.ContainsKey("sex") AndAlso hb.Item("sex") IsNot Nothing AndAlso "12".Contains(hb.Item("sex")) Then
+                                If hb.ContainsKey("sex") AndAlso hb.Item("sex") IsNot Nothing AndAlso hb.Item("sex").ToString <> "" AndAlso "12".Contains(hb.Item("sex")) Then
                                     gend = ", gender_id=" & hb.Item("sex")
                                 End If
 
@@ -1540,6 +1541,7 @@ Skip:
                     success = True
                 Catch ex As Exception
                     CO.RollbackTransaction()
+                    SetError("Error applying Syllabus Coverage: " + ex.Message)
                 End Try
                 If success Then
                     If recspl.Count > 0 Then
