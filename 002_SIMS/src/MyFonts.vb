@@ -117,7 +117,9 @@ Public Module MyFonts
         gr.FillRectangle(Brushes.White, 0, 0, imageWidth, imageHeight)
         Dim bb3 As New SolidBrush(Color.Black)
         ' Bars span y = 10 to 110, so the text starts directly below them.
-        gr.DrawString(Code, New Font("Courier New", 12), bb3, 100, 110)
+        Using codeFont As New Font("Courier New", 12)
+            gr.DrawString(Code, codeFont, bb3, 100, 110)
+        End Using
         ss = String.Format("{0}{1}{0}", "*", Code)
         x = 10
         y = 10
@@ -145,10 +147,12 @@ Public Module MyFonts
             ' This wipes the partial bars and the caption drawn earlier before the warning is
             ' written.
             gr.FillRectangle(Brushes.White, 0, 0, imageWidth, imageHeight)
-            gr.DrawString("Invalid characters found,", New Font("Courier New", 8), bb3, 0, 0)
-            gr.DrawString("no barcode generated", New Font("Courier New", 8), bb3, 0, 10)
-            gr.DrawString("Input was: ", New Font("Courier New", 8), bb3, 0, 30)
-            gr.DrawString(Code, New Font("Courier New", 8), bb3, 0, 40)
+            Using warnFont As New Font("Courier New", 8)
+                gr.DrawString("Invalid characters found,", warnFont, bb3, 0, 0)
+                gr.DrawString("no barcode generated", warnFont, bb3, 0, 10)
+                gr.DrawString("Input was: ", warnFont, bb3, 0, 30)
+                gr.DrawString(Code, warnFont, bb3, 0, 40)
+            End Using
         End If
 
         Dim retStream As New MemoryStream()
@@ -158,6 +162,7 @@ Public Module MyFonts
         ' The stream is left positioned at its end, so callers must rewind it before reading.
         bmp.Save(retStream, ici, iQuality)
         gr.Dispose()
+        bb3.Dispose()
         bmp.Dispose()
         Return retStream
     End Function
