@@ -42,10 +42,13 @@ Public Module NetworkPictures
 				Dim csEx = New ClientHandler()
 				csEx.startClient(clientSocket, Convert.ToString(counter))
 			Loop
+		Catch ex As SocketException When ex.SocketErrorCode <> SocketError.Interrupted
+			' Interrupted is AbortReceivingPhotos stopping the listener.
+			MessageBox.Show(ex.Message, "Error Receiving Photos")
 		Catch ex As Exception
 	
 		Finally
-
+			ServerSocket.Stop()
 		End Try
 	End Sub
 	
