@@ -198,9 +198,9 @@ Public Class NewTimeTable
                         If IsJoinedSubject(className, block.SubjectID, dayID, dayPeriods(dayID)(blockIndex)) Then
                             ' A partner class has already placed this joined block for every
                             ' member, so this class stops looking. Members are marked right after
-                            ' the first joined placement, so a joined subject lands on one day
-                            ' only.
-                            If IsJoinedSubjectAlreadyScheduled(className, block.SubjectID) Then
+                            ' the first joined placement, and the placing class goes on to its
+                            ' later days.
+                            If daysAllocated = 0 AndAlso IsJoinedSubjectAlreadyScheduled(className, block.SubjectID) Then
                                 scheduled = True
                                 Exit For
                             End If
