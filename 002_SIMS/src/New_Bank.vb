@@ -36,7 +36,7 @@ Public Class New_Bank
                 MyDB.AddParameter("@1", MySqlDbType.VarChar, 50, textBox1.Text)
                 MyDB.AddParameter("@2", MySqlDbType.VarChar, 50, textBox2.Text)
                 If edit = True Then
-                    MyDB.AddParameter("@3", MySqlDbType.Int16, 50, ID)
+                    MyDB.AddParameter("@3", MySqlDbType.Int32, 50, ID)
                 End If
                 ' Perform the query
                 MyDB.OpenConnection()
