@@ -106,7 +106,7 @@ Public Class OnlineReport
             End If
             ' Dynamic drawings are stored as objects keyed N{n}, carrying both text and image
             ' data.
-            data(pageID).Append("{""key"": ""N" & n & """, ""text"":""" & txt & """, ""img"":""" & imChartData & """}")
+            data(pageID).Append("""N" & n & """: {""text"":""" & txt & """, ""img"":""" & imChartData & """}")
             dn = dn + 1
         End If
         ' The template is written only while the first page is being added.
@@ -511,7 +511,7 @@ Public Class OnlineReport
             For x = 0 To data.Count - 1
                 If x > 0 Then jsonFile.Append(",")
                 jsonFile.AppendLine(data(x).ToString)
-                jsonFile.AppendLine("]}")
+                jsonFile.AppendLine("}}")
             Next
             jsonFile.AppendLine("]")
             jsonFile.AppendLine("}}")
