@@ -115,7 +115,7 @@ Public Partial Class PaymentItem
 	
 	Sub TextBox1KeyPress(sender As Object, e As KeyPressEventArgs)
 		If e.KeyChar = Convert.ToChar(13) Then
-			Button1Click(Nothing, Nothing)
+			If button1.Enabled Then Button1Click(Nothing, Nothing)
 			Dim frm As Object = Me.FindForm()
 			' This is a late-bound call, so the host form must expose NextItem taking the fee ID.
 			frm.NextItem(feeID)
