@@ -37,6 +37,7 @@ Public Class ImgPrintDocument
             args.HasMorePages = False
 
             RaiseEvent PrintPage(Nothing, args)
+            g.Dispose()
             imList.Add(im)
         Loop While args.HasMorePages
         RaiseEvent EndPrint(Nothing, mArgs)
@@ -86,6 +87,8 @@ Public Class pdfPrintDocument
 
                 doc.Add(imgPage)
                 doc.NewPage()
+                g.Dispose()
+                im.Dispose()
 
             Loop While args.HasMorePages
 
