@@ -76,9 +76,9 @@ Public Class PrintMarkSheet : Implements IDisposable
         Dim pc() As String = d.Split("-"c)
         If pc.Length > 2 Then
 
-            ' Subjects and students are reloaded only when the class changes, so continuation
-            ' pages reuse the loaded tables.
-            If Not (cls = pc(0) And ser = pc(1) And strm = pc(2)) Then
+            ' Subjects and students are reloaded on the first page of each entry or when the class
+            ' changes, so continuation pages reuse the loaded tables.
+            If ind = 0 Or Not (cls = pc(0) And ser = pc(1) And strm = pc(2)) Then
                 cls = CInt(pc(0))
                 ser = CInt(pc(1))
                 strm = CInt(pc(2))
@@ -171,15 +171,16 @@ Public Class PrintMarkSheet : Implements IDisposable
         Next
         top += 150
         ' The header is redrawn on every page, and the rows resume at ind.
+        Using rowPen As New Pen(Color.Black, 1), rowFont As New Font("Arial", 11)
         For x As Integer = ind To StudentDT.Rows.Count - 1
             LF = mg
             For y As Integer = 0 To aw.Count - 1
                 Dim rc As New Rectangle(LF, top, aw(y), 25)
-                gfx.DrawRectangle(New Pen(Color.Black, 1), rc)
+                gfx.DrawRectangle(rowPen, rc)
                 If y = 0 Then
-                    gfx.DrawString(x + 1, New Font("Arial", 11), Brushes.Black, rc, A_cc)
+                    gfx.DrawString(x + 1, rowFont, Brushes.Black, rc, A_cc)
                 ElseIf y = 1 Then
-                    FitText(gfx, " " & StudentDT.Rows(x)("sname"), New Font("Arial", 11), Brushes.Black, rc, A_lc)
+                    FitText(gfx, " " & StudentDT.Rows(x)("sname"), rowFont, Brushes.Black, rc, A_lc)
                 End If
                 LF += aw(y)
             Next
@@ -192,6 +193,7 @@ Public Class PrintMarkSheet : Implements IDisposable
                 Exit Sub
             End If
         Next
+        End Using
         ' The next class always starts on a new page. After the last class, cc wraps to 0 so a
         ' second render, such as printing from the preview, starts again from the first class.
         ind = 0
@@ -207,9 +209,14 @@ Public Class PrintMarkSheet : Implements IDisposable
 
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
-        ' Only the PrintPage handler is detached, and later calls do nothing.
+        ' The PrintPage handler is detached and the print components are disposed, and later calls do nothing.
         If Not Me.disposedValue Then
             RemoveHandler printDocument1.PrintPage, AddressOf PrintReport
+            If disposing Then
+                printPreviewDialog1.Dispose()
+                PrintDialog1.Dispose()
+                printDocument1.Dispose()
+            End If
         End If
         Me.disposedValue = True
     End Sub
