@@ -117,6 +117,8 @@ Public Class PrintReportCard
         Dim g As Graphics = Graphics.FromImage(ni)
         Dim brushWhite As New SolidBrush(Color.FromArgb(255 - RP.backImgWash, 255, 255, 255))
         g.FillRectangle(brushWhite, New Rectangle(0, 0, RP.Pw, RP.Pw))
+        brushWhite.Dispose()
+        g.Dispose()
         Return ni
     End Function
     ''' <summary>
@@ -251,7 +253,7 @@ Public Class PrintReportCard
                         ' used; with no match nothing is changed.
                         For i = 0 To Document.DefaultPageSettings.PrinterSettings.PaperSizes.Count - 1
                             If Document.DefaultPageSettings.PrinterSettings.PaperSizes(i).PaperName = Rp.Paper Then
-                                Document.PrinterSettings.DefaultPageSettings.PaperSize = Document.DefaultPageSettings.PrinterSettings.PaperSizes(i)
+                                Document.DefaultPageSettings.PaperSize = Document.DefaultPageSettings.PrinterSettings.PaperSizes(i)
                                 Exit For
                             End If
                         Next
@@ -284,7 +286,7 @@ Public Class PrintReportCard
                 ImDoc.DefaultPageSettings.Landscape = Landscape
                 For i = 0 To ImDoc.DefaultPageSettings.PrinterSettings.PaperSizes.Count - 1
                     If ImDoc.DefaultPageSettings.PrinterSettings.PaperSizes(i).PaperName = Rp.Paper Then
-                        ImDoc.PrinterSettings.DefaultPageSettings.PaperSize = ImDoc.DefaultPageSettings.PrinterSettings.PaperSizes(i)
+                        ImDoc.DefaultPageSettings.PaperSize = ImDoc.DefaultPageSettings.PrinterSettings.PaperSizes(i)
                         Exit For
                     End If
                 Next
@@ -396,7 +398,9 @@ Public Class PrintReportCard
                             nh = r.Width / Img.Width
                         End If
                         r = New Rectangle(r.X + (r.Width - Img.Width * nh) / 2, r.Y + (r.Height - Img.Height * nh) / 2, Img.Width * nh, Img.Height * nh)
-                        g.DrawImage(New Bitmap(Img), r)
+                        Using imgCopy As New Bitmap(Img)
+                            g.DrawImage(imgCopy, r)
+                        End Using
                         ' White with alpha 255 - backImgWash over the drawn image. A wash of 255
                         ' leaves it untouched and 0 hides it.
                         Dim brushWhite As New SolidBrush(Color.FromArgb(255 - Report.backImgWash, 255, 255, 255))
@@ -464,7 +468,7 @@ Public Class PrintReportCard
                         ' shapes. Returning here keeps CurrentStudent unchanged, so the next sheet
                         ' continues the same student. Cells after this one on the sheet stay
                         ' empty.
-                        If (rowNumber < Students(CurrentStudent).Data.Rows.Count - 1) Or (b > (.PaperMargins.Top + .HeaderHeight + .BodyHeight - 20)) Then
+                        If (rowNumber < Students(CurrentStudent).Data.Rows.Count) Or (b > (.PaperMargins.Top + .HeaderHeight + .BodyHeight - 20)) Then
                             If Not forceOnePage Then
                                 e.HasMorePages = True
                                 Return
@@ -1367,8 +1371,8 @@ Public Class PrintReportCard
                                         Next
                                         Dim tmpY As Integer = curY
                                         For row3 = 0 To dt3.Rows.Count - 1
-                                            If (row3 = dt3.Rows.Count - 1) AndAlso (tmpY + tableRowHeights(row3) < MaxRow) Then
-                                                tableRowHeights(row3) = MaxRow - tmpY
+                                            If (row3 = dt3.Rows.Count - 1) AndAlso (tmpY - curY + tableRowHeights(row3) < MaxRow) Then
+                                                tableRowHeights(row3) = MaxRow - (tmpY - curY)
                                             End If
                                             tmpY += tableRowHeights(row3)
                                         Next
