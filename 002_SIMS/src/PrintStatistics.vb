@@ -178,12 +178,12 @@ Partial Public Class PrintStatistics
                 If Consolidated Then
                     ' In consolidated mode, enrolment is counted per level across all classes at
                     ' that level.
-                    P = DBmodule.Dcount("registration INNER JOIN classes ON (class_series_classes_id=id)", "level=" & Classes.Rows(i)(0) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
+                    P = DBmodule.Dcount("registration INNER JOIN students ON (snum=students_snum) INNER JOIN classes ON (class_series_classes_id=id)", "del=0 and level=" & Classes.Rows(i)(0) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
                     Classes.Rows(i)(5) = P
-                    P = DBmodule.Dcount("registration INNER JOIN students ON (snum=students_snum) INNER JOIN classes ON (class_series_classes_id=id)", "gender_id=1 and level=" & Classes.Rows(i)(0) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
+                    P = DBmodule.Dcount("registration INNER JOIN students ON (snum=students_snum) INNER JOIN classes ON (class_series_classes_id=id)", "del=0 and gender_id=1 and level=" & Classes.Rows(i)(0) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
                     Classes.Rows(i)(3) = P
                 Else
-                    P = DBmodule.Dcount("registration", "class_series_classes_id=" & Classes.Rows(i)(0) & " and class_series_series_id=" & Classes.Rows(i)(1) & " and class_series_streams_id=" & Classes.Rows(i)(2) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
+                    P = DBmodule.Dcount("registration, students", "del=0 AND snum=students_snum and class_series_classes_id=" & Classes.Rows(i)(0) & " and class_series_series_id=" & Classes.Rows(i)(1) & " and class_series_streams_id=" & Classes.Rows(i)(2) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
                     Classes.Rows(i)(5) = P
                     P = DBmodule.Dcount("registration, students", "del=0 AND snum=students_snum and gender_id=1 and class_series_classes_id=" & Classes.Rows(i)(0) & " and class_series_series_id=" & Classes.Rows(i)(1) & " and class_series_streams_id=" & Classes.Rows(i)(2) & " and acadyears_id=" & DBmodule.CurrentAcadYear, "*", False, True)
                     Classes.Rows(i)(3) = P
