@@ -78,6 +78,9 @@ Public Class PrintSummary : Implements IDisposable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Statistics print error")
         End Try
+        RemoveHandler document.PrintPage, AddressOf Summary
+        document.Dispose()
+        dlg.Dispose()
     End Sub
     ''' <summary>
     ''' PrintPage handler called once per page. The only state carried between pages is cRec, the
@@ -299,13 +302,13 @@ Public Class PrintSummary : Implements IDisposable
                     printable.DrawString("Pourcentage de réussite ", MyLabel, System.Drawing.Brushes.Black, 60, Y)
                 End If
                 Dim Average As Double
-                Average = ((passed_male / sat_male) * 100)
+                Average = If(sat_male > 0, (passed_male / sat_male) * 100, 0.0)
                 ' "0.##" drops trailing zeros, so 2 passes out of 3 prints 66.67% and 1 out of 2
                 ' prints 50%.
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370, Y)
-                Average = ((passed_female / sat_female) * 100)
+                Average = If(sat_female > 0, (passed_female / sat_female) * 100, 0.0)
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370 + ypos, Y)
-                Average = ((passed / sat) * 100)
+                Average = If(sat > 0, (passed / sat) * 100, 0.0)
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370 + ypos * 2, Y)
 
                 Y += 25
@@ -318,12 +321,13 @@ Public Class PrintSummary : Implements IDisposable
                 Else
                     printable.DrawString("Pourcentage d'échec ", MyLabel, System.Drawing.Brushes.Black, 60, Y)
                 End If
-                Average = (((sat_male - passed_male) / sat_male) * 100)
+                Average = If(sat_male > 0, ((sat_male - passed_male) / sat_male) * 100, 0.0)
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370, Y)
-                Average = (((sat_female - passed_female) / sat_female) * 100)
+                Average = If(sat_female > 0, ((sat_female - passed_female) / sat_female) * 100, 0.0)
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370 + ypos, Y)
-                Average = (((sat - passed) / sat) * 100)
+                Average = If(sat > 0, ((sat - passed) / sat) * 100, 0.0)
                 printable.DrawString(Format(Average, "0.##") & "%", MyData, System.Drawing.Brushes.Black, 370 + ypos * 2, Y)
+                myPenb.Dispose()
                 Y += 25
                 If lng = "en" Then
                     printable.DrawString("Highest Average = ", MyLabel, System.Drawing.Brushes.Black, 60, Y)
@@ -361,6 +365,10 @@ Public Class PrintSummary : Implements IDisposable
         Catch ex As Exception
             e.HasMorePages = False
             MessageBox.Show(ex.Message, "Error Rendering Statistics")
+        Finally
+            myPen.Dispose()
+            MyLabel2.Dispose()
+            centerFormat.Dispose()
         End Try
     End Sub
     Private Sub ReadClasses()
@@ -459,6 +467,7 @@ Public Class PrintSummary : Implements IDisposable
                                 avg = Convert.ToDouble(xVal(AvgStr))
                             Catch ex As Exception
                                 MsgBox(ex.Message)
+                                avg = 0 : AvgStr = ""
                             End Try
                             t += avg
                             If avg < lav Then lav = avg
@@ -498,6 +507,7 @@ Public Class PrintSummary : Implements IDisposable
                     End If
                 Else
                     Enrolment = 0 : Me.passed = 0 : sat = 0
+                    lav = 0.0
                 End If
                 cnt.DataReader.Close()
                 cnt.CloseConnection()
