@@ -70,6 +70,7 @@ Partial Public Class PrintSyllabusCoverage
         ' PaperSize takes hundredths of an inch, so 830 x 1150 is 8.3 x 11.5 inches, roughly A4.
         printDocument1.DefaultPageSettings.PaperSize = New PaperSize("A4", 830, 1150)
         printDocument1.DefaultPageSettings.Landscape = True
+        RemoveHandler printDocument1.PrintPage, AddressOf StatisticPage
         AddHandler printDocument1.PrintPage, AddressOf StatisticPage
 
         printDocument1.DocumentName = "Syllabus Coverage"
@@ -144,7 +145,7 @@ Partial Public Class PrintSyllabusCoverage
                 egirls = ", SUM(if(gender_id=2, 1, 0)) AS egirls"
                 subjinp = "AND subjects_id=" & subj
                 ' An empty subj drops the subject filter and passes 0 to results.
-                If subj = "" Then subjinp = "" : subj = 0
+                If subj = "" Then subjinp = ""
                 where1 = ""
                 If dept <> "" Then
                     ' BySpec filters students registered in series dept. Otherwise dept selects
@@ -178,7 +179,7 @@ Partial Public Class PrintSyllabusCoverage
                  " SUM(if(" & term & " " & failCompare & " AND gender_id=2, 1, 0)) AS fg," &
                  " SUM(if(" & term & " " & PassCompare & " AND gender_id = 1, 1, 0)) AS boys," &
                  " SUM(if(" & term & " " & PassCompare & " , 1, 0)) AS tot" &
-                 " FROM (" & results(CurrentAcadYear, "", 0, 0, 0, subj) & ") X INNER JOIN classes ON (cls=classes.id) INNER JOIN students ON (snum=students_snum) INNER JOIN subjects ON (subj=subjects.id)" & subjclasses &
+                 " FROM (" & results(CurrentAcadYear, "", 0, 0, 0, If(subj = "", "0", subj)) & ") X INNER JOIN classes ON (cls=classes.id) INNER JOIN students ON (snum=students_snum) INNER JOIN subjects ON (subj=subjects.id)" & subjclasses &
                  " WHERE 1=1 " & subjList & subjinp & where1 & where & " AND ay=" & CurrentAcadYear &
                  " GROUP BY subjects_id, cls, ser, strm"
                 ' GroupByClasses keeps a subject's classes together. Otherwise rows are ordered by
