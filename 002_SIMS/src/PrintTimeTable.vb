@@ -74,8 +74,11 @@ Public Class PrintTimeTable
         Dim sR As StringFormat = New StringFormat
         sR.Alignment = StringAlignment.Far
         sR.LineAlignment = StringAlignment.Center
-        Dim myFont As Font
-        Dim F As Font
+        Dim myFont As Font = Nothing
+        Dim F As Font = Nothing
+        Dim gridPen As New Pen(Color.Black, 1)
+        Dim subjectFont As New Font("Arial", 12, FontStyle.Bold)
+        Dim nameFont As New Font("Arial", 10, FontStyle.Italic)
         Dim t As Integer
         Dim old As Integer
         Dim R As Rectangle
@@ -112,6 +115,7 @@ Public Class PrintTimeTable
             DT = dv.ToTable
 
             CName = Schoolnames(0)
+            F.Dispose()
             F = New Font("Arial", 15, FontStyle.Bold)
             ' PR.Height is used as the horizontal extent throughout, with PrintableArea taken as
             ' unrotated for landscape.
@@ -119,6 +123,7 @@ Public Class PrintTimeTable
             pe.DrawString(CName, F, Brushes.Black, New Rectangle(lefOffset, topoffset, PR.Height - 2 * lefOffset, lnghth), sf)
             topoffset += lnghth + 3
 
+            F.Dispose()
             F = New Font("Arial", 14, FontStyle.Regular)
             ' Three strings share one rectangle, aligned left, centre and right.
             Dim titleRect As Rectangle = New Rectangle(lefOffset, topoffset, PR.Height - 2 * lefOffset, lnghth)
@@ -139,14 +144,14 @@ Public Class PrintTimeTable
             ' to 78.
             m = CInt((PR.Width - (lefOffset + topoffset + cellhight)) / DTimes.Rows.Count)
             R = New Rectangle(lefOffset, topoffset, cellwidth, cellhight)
-            pe.DrawRectangle(New Pen(Color.Black, 1), R)
+            pe.DrawRectangle(gridPen, R)
 
             myFont = New Font("Arial", 12, FontStyle.Bold)
             Dim x As Integer = lefOffset
             Dim y As Integer = topoffset + cellhight
             For t = 0 To DTimes.Rows.Count - 1
                 R = New Rectangle(x, y, cellwidth, m)
-                pe.DrawRectangle(New Pen(Color.Black, 1), R)
+                pe.DrawRectangle(gridPen, R)
                 pe.DrawString(DTimes.Rows(t)("pp"), myFont, Brushes.Black, R, sf)
                 y += m
             Next
@@ -157,7 +162,7 @@ Public Class PrintTimeTable
             y = topoffset
             For t = 0 To WDays.Rows.Count - 1
                 R = New Rectangle(x, y, n, cellhight)
-                pe.DrawRectangle(New Pen(Color.Black, 1), R)
+                pe.DrawRectangle(gridPen, R)
                 pe.DrawString(WDays.Rows(t)("dd"), myFont, Brushes.Black, R, sf)
                 x += n
             Next
@@ -180,6 +185,7 @@ Public Class PrintTimeTable
                             Dim dbrush As System.Drawing.Drawing2D.HatchBrush
                             dbrush = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.LightUpwardDiagonal, System.Drawing.Color.Gray, System.Drawing.Color.White)
                             pe.FillRectangle(dbrush, R)
+                            dbrush.Dispose()
                         End If
 
                     End If
@@ -197,7 +203,7 @@ Public Class PrintTimeTable
                 Dim dtd As DataTable = dv.ToTable
                 For t = 0 To DTimes.Rows.Count - 1
                     R = New Rectangle(x, y, n, m)
-                    pe.DrawRectangle(New Pen(Color.Black, 1), R)
+                    pe.DrawRectangle(gridPen, R)
                     dv = New DataView(GTimes)
                     dv.RowFilter = "pp='" & DTimes.Rows(t)("pp") & "'"
                     Dim dd As DataTable = dv.ToTable
@@ -217,7 +223,7 @@ Public Class PrintTimeTable
                             ' holds the teacher or class. With m = 78 that is 52 and 26.
                             R = New Rectangle(x, y, n, CInt(2 * m / 3))
                             CName = dtp.Rows(0)("SubjectT")
-                            FitText(pe, CName, New Font("Arial", 12, FontStyle.Bold), Brushes.Black, R, sf)
+                            FitText(pe, CName, subjectFont, Brushes.Black, R, sf)
                             R = New Rectangle(x, CInt(y + 2 * m / 3), n, CInt(m / 3))
                             If IsClassTimeTable Then
                                 CName = dtp.Rows(0)("StaffT")
@@ -235,7 +241,7 @@ Public Class PrintTimeTable
                             End If
                             ' Names starting with "#" print blank.
                             If CName.StartsWith("#") Then CName = ""
-                            FitText(pe, CName, New Font("Arial", 10, FontStyle.Italic), Brushes.Black, R, sf)
+                            FitText(pe, CName, nameFont, Brushes.Black, R, sf)
                         End If
                     End If
                     y += m
@@ -245,6 +251,12 @@ Public Class PrintTimeTable
 
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Error printing")
+        Finally
+            gridPen.Dispose()
+            subjectFont.Dispose()
+            nameFont.Dispose()
+            If F IsNot Nothing Then F.Dispose()
+            If myFont IsNot Nothing Then myFont.Dispose()
         End Try
         ' Advances even after an error so pagination always ends. The reset to 0 on the last page
         ' lets printing from preview start again at the first page.
