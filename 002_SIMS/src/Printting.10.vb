@@ -118,8 +118,9 @@ Partial Public Class Printting
                 ' Rows stop 150 units short of the printable height so the totals and net balance
                 ' still fit. If a page breaks here, the same loop resumes at curIncome on the next
                 ' page.
-                If y + 150 > PR.Height Then
+                If y + 150 > PR.Height AndAlso lust < _dt.Rows.Count - 1 Then
                     e.HasMorePages = True
+                    fonts.Dispose() : ln.Dispose()
                     Exit Sub
                 End If
                 y += 22
@@ -154,6 +155,7 @@ Partial Public Class Printting
                 curExp = lust + 1
                 If y + 150 > PR.Height Then
                     e.HasMorePages = True
+                    fonts.Dispose() : ln.Dispose()
                     Exit Sub
                 End If
             Next
@@ -184,6 +186,7 @@ Partial Public Class Printting
             curExp = 0
             page = 0
             e.HasMorePages = False
+            fonts.Dispose() : ln.Dispose()
         End Sub
         Private Sub LoadIncome()
             Dim i As Integer
@@ -416,6 +419,7 @@ Partial Public Class Printting
             sf_right.LineAlignment = StringAlignment.Center
 
             pfc = New Drawing.Text.PrivateFontCollection
+            arfontcont.Dispose()
             arfontcont = New Font("Arial", 12)
 
             ' The logo is drawn three quarters of the page width and scaled to keep its aspect
@@ -486,10 +490,10 @@ Partial Public Class Printting
             rx2 = pg.X
 
             R = New Rectangle(rx2, y, pg.Width, 1)
-            g.DrawRectangle(New Pen(Brushes.Blue, 1), R)
+            g.DrawRectangle(Pens.Blue, R)
 
             R = New Rectangle(rx2, y + h, pg.Width, 1)
-            g.DrawRectangle(New Pen(Brushes.Blue, 1), R)
+            g.DrawRectangle(Pens.Blue, R)
 
             For lust = 0 To fDS.Columns.Count - 1
 
@@ -569,6 +573,7 @@ Partial Public Class Printting
                     ' ci points at the next unprinted row, so the page that follows resumes
                     ' without repeating a row.
                     ci = lust + 1
+                    arfont.Dispose() : TNR.Dispose() : arfontcont.Dispose() : fd.Dispose() : pfc.Dispose() : ln.Dispose()
                     Exit Sub
 
                 End If
@@ -583,6 +588,7 @@ Partial Public Class Printting
                 e.HasMorePages = True
 
                 ci = lust + 1
+                arfont.Dispose() : TNR.Dispose() : arfontcont.Dispose() : fd.Dispose() : pfc.Dispose() : ln.Dispose()
                 Exit Sub
 
             End If
@@ -601,6 +607,7 @@ Partial Public Class Printting
             ' with a zero total.
             ci = 0
             total = 0
+            arfont.Dispose() : TNR.Dispose() : arfontcont.Dispose() : fd.Dispose() : pfc.Dispose() : ln.Dispose()
         End Sub
         Private Sub LoadHdata()
 
