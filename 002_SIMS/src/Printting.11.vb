@@ -237,18 +237,18 @@ Partial Public Class Printting
                     End If
                 Next
                 y += hh
-                ' The row that crossed the bottom is already drawn, so the next page starts with
-                ' the row after it.
-                If y > PP.Height Then
+                ' The page breaks once another row would reach the footer, so the next page starts
+                ' with the row after it.
+                If y > PP.Height - (2 * hh) - 5 Then
                     e.HasMorePages = True
                     ci = i + 1
                     Exit Sub
                 End If
             Next
 
-            ' The totals need about three lines plus the rule. If the last row left less room than
-            ' that, the whole block moves to a new page.
-            If y > PP.Height - (3 * hh) - 5 Then  ' spool to next page
+            ' The totals need the rule plus one line, or four lines when AnnBudget is off, above the
+            ' footer. If the last row left less room than that, the whole block moves to a new page.
+            If y > PP.Height - If(AnnBudget, (3 * hh) + 5, (5 * hh) + 30) Then  ' spool to next page
                 e.HasMorePages = True
                 ' After the loop ends, i equals fDS.Rows.Count, so ci goes past the last row. The
                 ' next page then prints no rows, only the headings and the totals block, and shows
@@ -509,16 +509,16 @@ Partial Public Class Printting
             ' sb0 is the SELECT list alone, reused for the UNION part below.
             sb0 = sb.ToString
             sb.Append(" FROM (SELECT COALESCE(SUM(amt),0) as amt, students_snum as fsnum, fid, yr FROM payment{0} GROUP BY fsnum, fid) X")
-            ' The section id is formatted in here, so the {0} left in the payment subquery above
+            ' The section id is formatted in here, so the {0} left in the payment subqueries
             ' is the only placeholder that reaches the final String.Format, which fills it with
             ' the date filter. Any literal brace added to this SQL would break that call.
             sb.Append(String.Format(" INNER JOIN (registration INNER JOIN classes ON (registration.class_series_classes_id = classes.id)) ON (registration.students_snum=fsnum AND yr=acadyears_id AND classes.sections_id={0})", sections.Rows(curSec).Item(0)))
             sb.Append(String.Format(" WHERE registration.acadyears_id={0} GROUP BY class_series_classes_id", CurrentAcadYear))
             ' For section 1 only, payments in the year by students not registered that year are
-            ' added with class 0, by replacing the class column with 0. This part has no {0}, so
-            ' it takes no date filter.
+            ' added with class 0, by replacing the class column with 0. This part reads payment
+            ' through a subquery with {0}, so it takes the same date filter.
             If sections.Rows(curSec).Item(0) = 1 Then
-                sb.Append(" UNION " & sb0.Replace("class_series_classes_id", 0) & " FROM payment WHERE yr = " & CurrentAcadYear & " AND students_snum NOT IN (SELECT students_snum FROM registration WHERE acadyears_id=" & CurrentAcadYear & ") GROUP BY fid")
+                sb.Append(" UNION " & sb0.Replace("class_series_classes_id", 0) & " FROM (SELECT * FROM payment{0}) P WHERE yr = " & CurrentAcadYear & " AND students_snum NOT IN (SELECT students_snum FROM registration WHERE acadyears_id=" & CurrentAcadYear & ") GROUP BY fid")
             End If
             ' ORDER BY applies to the whole UNION.
             sb.Append(" ORDER BY cls")
