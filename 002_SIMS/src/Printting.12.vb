@@ -59,6 +59,8 @@ Partial Public Class StudentAccountDetail
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Paid List Print error")
+        Finally
+            preview.Dispose()
         End Try
     End Sub
     Public Sub Receipt(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
@@ -184,6 +186,17 @@ Partial Public Class StudentAccountDetail
                             spent = paid
                         End If
                         balt = paid - spent
+                        If n >= Me.ci AndAlso Not e.HasMorePages AndAlso offsetY > R2.Height - 3 * rowh Then
+                            e.HasMorePages = True
+                            Me.ci = n
+                        End If
+                        If n < Me.ci OrElse e.HasMorePages Then
+                            paidexpense += paid
+                            totalsch += spent
+                            totalpaid += balt
+                            n += 1
+                            Continue Do
+                        End If
                         X = m
                         For j = 0 To maxcol
                             colwidth = cw(j)
@@ -220,21 +233,23 @@ Partial Public Class StudentAccountDetail
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Load Detail Acc. List")
+                e.Cancel = True
+                e.HasMorePages = False
+                Me.ci = 0
+                Exit Sub
             End Try
         End Using
 
+
+        If e.HasMorePages Then
+            Exit Sub
+        End If
 
         X = m
         targetRect = New Rectangle(X, offsetY, R2.Width, CInt(3 * rowh / 2))
 
         g.DrawString("TOTAL BALANCE  =  " + Money(totalpaid), f12, Brushes.Black, targetRect, sf_right)
         g.DrawRectangle(pn, targetRect)
-
-        If offsetY > R2.Height - 3 * rowh Then
-            e.HasMorePages = True
-            Me.ci = i + 1
-            Exit Sub
-        End If
 
         rowh = rowh + 5
 
@@ -532,16 +547,18 @@ Public Class UserPasswords
             Dim XX As Integer = m + targetRect0.Width * j
             Dim YY As Integer = m + targetRect0.Height * i
             targetRect0.Location = New Point(XX, YY)
-            g.DrawRectangle(New Pen(Brushes.Black, 2), targetRect0)
+            Using cardPen As New Pen(Brushes.Black, 2), f14 As New Font("arial", 14), f12 As New Font("arial", 12)
+            g.DrawRectangle(cardPen, targetRect0)
             Dim R As DataRow = DT.Rows(CurID)
-            g.DrawString(R.Item(1), New Font("arial", 14), Brushes.Black, New Rectangle(XX + 13, YY + 13, targetRect0.Width - 6, (targetRect0.Height - 6) / 3))
+            g.DrawString(R.Item(1), f14, Brushes.Black, New Rectangle(XX + 13, YY + 13, targetRect0.Width - 6, (targetRect0.Height - 6) / 3))
 
-            g.DrawString("Username:", New Font("arial", 12), Brushes.Black, XX + 13, YY + (targetRect0.Height - 6) / 3)
-            g.DrawString(R.Item(2), New Font("arial", 14), Brushes.Black, XX + 13 + 110, YY + (targetRect0.Height - 6) / 3)
-            g.DrawString("Password:", New Font("arial", 12), Brushes.Black, XX + 13, YY + 10 + (targetRect0.Height - 6) / 2)
-            g.DrawString(R.Item(3), New Font("arial", 14), Brushes.Black, XX + 13 + 110, YY + 10 + (targetRect0.Height - 6) / 2)
+            g.DrawString("Username:", f12, Brushes.Black, XX + 13, YY + (targetRect0.Height - 6) / 3)
+            g.DrawString(R.Item(2), f14, Brushes.Black, XX + 13 + 110, YY + (targetRect0.Height - 6) / 3)
+            g.DrawString("Password:", f12, Brushes.Black, XX + 13, YY + 10 + (targetRect0.Height - 6) / 2)
+            g.DrawString(R.Item(3), f14, Brushes.Black, XX + 13 + 110, YY + 10 + (targetRect0.Height - 6) / 2)
 
             R = Nothing
+            End Using
             'TRACE THE X,Y COORDINATES
             j += 1
             If j > Me.Columns - 1 Then j = 0 : i += 1
