@@ -194,6 +194,7 @@ Partial Public Class Printting
                 ReadClasses()
             Else
                 ' single class
+                CT.Reset()
                 For i As Integer = 0 To 9
                     ' Ten columns mirror the ten fields ReadClasses selects, so Summary reads
                     ' class, series and stream from items 3 to 5 on either path.
@@ -372,7 +373,7 @@ Partial Public Class Printting
 
                         ' Past y 1000 the page number goes at y 1075 and cSRec records the next
                         ' subject. The following PrintPage call resumes the same class there.
-                        If y > 1000 And cSRec < DT.Rows.Count - 1 Then
+                        If y > 1000 And i < DT.Rows.Count - 1 Then
                             g.DrawString("Page " & CurrentPage, MyData, Brushes.Black, 400, 1075)
                             ' Print next classes
                             e.HasMorePages = True
@@ -480,6 +481,7 @@ Partial Public Class Printting
             Dim printDialog1 As New System.Windows.Forms.PrintDialog
             printDialog1.UseEXDialog = True
             printDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("A4", 830, 1150)
+            RemoveHandler printDocument1.PrintPage, AddressOf SID
             AddHandler printDocument1.PrintPage, AddressOf SID
             printDocument1.DocumentName = "Student ID"
 
@@ -525,19 +527,28 @@ Partial Public Class Printting
                 RC = New Rectangle(300, 95, 250, 250)
                 imagefile = Image.FromFile(Bckfile & "\logo.jpg")
                 g.DrawImage(imagefile, RC)
+                imagefile.Dispose()
                 ' Drawing order matters. The logo is faded by a white fill with alpha 190,
                 ' back.png is drawn over the whole 580 by 366 card, and then the photo goes down
                 ' with its mask, which is 4 units larger on each side, framing it.
                 g.FillRectangle(SB, RC)
                 RC = New Rectangle(0, 0, 580, 366)
-                g.DrawImage(Image.FromFile(Bckfile & "\back.png"), RC)
+                Using im As Image = Image.FromFile(Bckfile & "\back.png")
+                    g.DrawImage(im, RC)
+                End Using
 
                 RC = New Rectangle(24, 89, 222, 222)
-                g.DrawImage(Image.FromFile(Bckfile & "\photo.jpg"), RC)
+                Using im As Image = Image.FromFile(Bckfile & "\photo.jpg")
+                    g.DrawImage(im, RC)
+                End Using
                 RC = New Rectangle(20, 85, 230, 230)
-                g.DrawImage(Image.FromFile(Bckfile & "\mask.png"), RC)
+                Using im As Image = Image.FromFile(Bckfile & "\mask.png")
+                    g.DrawImage(im, RC)
+                End Using
                 RC = New Rectangle(0, 346, 580, 20)
-                g.DrawImage(Image.FromFile(Bckfile & "\bj3.gif"), RC)
+                Using im As Image = Image.FromFile(Bckfile & "\bj3.gif")
+                    g.DrawImage(im, RC)
+                End Using
 
                 'Reduce Font to size that fits
                 tx = "Student Identity ygkjgkhg iutg hgkh "
@@ -677,8 +688,9 @@ Partial Public Class Printting
 
             printDialog1.UseEXDialog = True
             printDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("A4", 830, 1150)
-            ' The handler is added on every call and removed only in Dispose, so a second call on
-            ' one instance attaches MasterSheet twice.
+            ' The handler is removed before it is added, so repeated calls on one instance attach
+            ' MasterSheet only once.
+            RemoveHandler printDocument1.PrintPage, AddressOf MasterSheet
             AddHandler printDocument1.PrintPage, AddressOf MasterSheet
             printDocument1.DocumentName = "Master Sheet"
 
