@@ -94,7 +94,7 @@ Partial Public Class Printting
                 If ann Then
                     iString = "CAHIER DES NOTES ANNUEL POUR " & UCase(cname) & "    " & Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
                 Else
-                    iString = "CAHIER DES NOTES TRIMESTRIEL POUR " & UCase(cname) & "    " & UCase(Termname(CurrentTerm)) & "    " & Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
+                    iString = IIf(seq, "CAHIER DES NOTES SÉQUENTIEL", "CAHIER DES NOTES TRIMESTRIEL") & " POUR " & UCase(cname) & "    " & UCase(IIf(seq, Sequencename(CurrentSeq), Termname(CurrentTerm))) & "    " & Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
                 End If
             End If
             ' A non-empty DocLabel replaces the generated title in either language.
@@ -253,6 +253,7 @@ Partial Public Class Printting
                     e.HasMorePages = True
                     ' The next call resumes at the following row with the same column range.
                     YData = iy + 1
+                    FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
                     Exit Sub
                 End If
             Next
@@ -263,6 +264,7 @@ Partial Public Class Printting
             If XDataLim < SubNum Then
                 XData = XDataLim + 1
                 e.HasMorePages = True
+                FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
                 Exit Sub
             End If
             e.HasMorePages = False
@@ -270,6 +272,12 @@ Partial Public Class Printting
             ' column.
             XDataLim = 2
             XData = 2
+            FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
+        End Sub
+        Private Shared Sub FreeAll(ByVal ParamArray items() As IDisposable)
+            For Each item As IDisposable In items
+                If item IsNot Nothing Then item.Dispose()
+            Next
         End Sub
         Public Sub ReadData()
             ' Columns must exist before marks are read into them.
