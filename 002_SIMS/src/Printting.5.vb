@@ -41,11 +41,11 @@ Partial Public Class Printting
                                 'read the exams
                                 Select Case tm
                                     Case 1
-                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ")"
+                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ") as exmav" & tm
                                     Case 2
-                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ")"
+                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ") as exmav" & tm
                                     Case 3
-                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ")"
+                                        If exams(tm) > 0 Then sq &= ", (select ROUND(sum(exam" & tm & "*coef)/sum((1 - COALESCE(exam" & tm & " - exam" & tm & ", 1))*coef), 2) As exmav" & tm & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ") as exmav" & tm
                                 End Select
                             Next 'tm
                         Else
@@ -59,7 +59,7 @@ Partial Public Class Printting
                             ' Term mode uses exam_p as the exam weight, while annual mode uses
                             ' each term's weight in exams().
                             If exam_p > 0 Then
-                                sq &= ", (select ROUND(sum(exam" & i1 & "*coef)/sum((1 - COALESCE(exam" & i1 & " - exam" & i1 & ", 1))*coef), 2) As exmav" & i1 & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ")"
+                                sq &= ", (select ROUND(sum(exam" & i1 & "*coef)/sum((1 - COALESCE(exam" & i1 & " - exam" & i1 & ", 1))*coef), 2) As exmav" & i1 & " from results WHERE  registration_students_snum=snum AND registration_acadyears_id=" & CurrentAcadYear & ") as exmav" & i1
                             End If
                         End If
 
@@ -378,8 +378,10 @@ Partial Public Class Printting
                 'Data font
                 MyData = New Font("Arial", 11)
             End Try
+            pfc.Dispose()
 
             ' This replaces the Courier New 12 set in New, so printed data always uses Arial 11.
+            If MyData IsNot Nothing Then MyData.Dispose()
             MyData = New Font("Arial", 11)
             'Printing paper name   8.3"x11.7"
             printDocument1.DefaultPageSettings.PaperSize = New Printing.PaperSize("A4", 830, 1150)
