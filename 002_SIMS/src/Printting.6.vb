@@ -87,11 +87,8 @@ Partial Public Class Printting
                 g.DrawRectangle(p, r)
                 'write the day name
                 'write the day name
-                If (DGV.Rows(j).Cells(0).Value <> curDay And curDay <> "") Or (j = DGV.Rows.Count - 1) Then
+                If DGV.Rows(j).Cells(0).Value <> curDay And curDay <> "" Then
                     hts = nop
-                    ' On the last row the current row belongs to the closing group, so it is
-                    ' counted here rather than by the Else branch.
-                    If j = DGV.Rows.Count - 1 Then hts = nop + 1
                     ' j - nop + 1 is the grid index of the group's first row plus one for the
                     ' header row. For example, j = 3 and nop = 3 give y = 100 + 1 * ht.
                     r = New Rectangle(100, 100 + (j - nop + 1) * ht, length(0), ht * hts)
@@ -113,6 +110,13 @@ Partial Public Class Printting
                     ' nop is 1 here only for the very first row, so this sets the top of the first
                     ' day group.
                     If nop = 1 Then topy = 100 + (j + 1) * ht
+                End If
+                If j = DGV.Rows.Count - 1 Then
+                    r = New Rectangle(100, 100 + (j - nop + 2) * ht, length(0), ht * nop)
+                    g.DrawRectangle(p, r)
+                    ts = g.MeasureString(curDay, labfont)
+                    wid = ts.Width
+                    g.DrawString(curDay, labfont, Brushes.Black, 100 + ((length(0) - wid) / 2), topy + ht * (nop - 1) / 2)
                 End If
             Next
 
@@ -278,9 +282,8 @@ Partial Public Class Printting
                 g.DrawRectangle(p, r)
                 'write the day name
                 'write the day name
-                If (dgv.Rows(j).Cells(0).Value <> curDay And curDay <> "") Or (j = dgv.Rows.Count - 1) Then
+                If dgv.Rows(j).Cells(0).Value <> curDay And curDay <> "" Then
                     hts = nop
-                    If j = dgv.Rows.Count - 1 Then hts = nop + 1
                     r = New Rectangle(100, 100 + (j - nop + 1) * ht, length(0), ht * hts)
                     g.DrawRectangle(p, r)
                     ts = g.MeasureString(curDay, labfont)
@@ -296,6 +299,13 @@ Partial Public Class Printting
                     nop += 1
                     If nop = 1 Then topy = 100 + (j + 1) * ht
                 End If
+                If j = dgv.Rows.Count - 1 Then
+                    r = New Rectangle(100, 100 + (j - nop + 2) * ht, length(0), ht * nop)
+                    g.DrawRectangle(p, r)
+                    ts = g.MeasureString(curDay, labfont)
+                    wid = ts.Width
+                    g.DrawString(curDay, labfont, Brushes.Black, 100 + ((length(0) - wid) / 2), topy + ht * (nop - 1) / 2)
+                End If
 
             Next
 
@@ -306,6 +316,9 @@ Partial Public Class Printting
             If Not Me.disposedValue Then
                 MKS.Dispose()
                 RemoveHandler printDocument1.PrintPage, AddressOf Table
+                printPreviewDialog1.Dispose()
+                printDialog1.Dispose()
+                printDocument1.Dispose()
             End If
             Me.disposedValue = True
         End Sub
@@ -359,6 +372,9 @@ Partial Public Class Printting
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, "Receipt print error")
+            Finally
+                PPD.Dispose()
+                PD.Dispose()
             End Try
         End Sub
         ''' <summary>
