@@ -47,6 +47,7 @@ Partial Public Class Printting
                     Dim y As Integer = PR.Y - margin
                     ' The cut line runs past the right page edge so that it spans the whole sheet.
                     g.DrawLine(pen0, New Point(0, y), New Point(PR.Width + 200, y))
+                    pen0.Dispose()
                 End If
 
                 'add borders
@@ -139,6 +140,7 @@ Partial Public Class Printting
                             X = New Rectangle(R.X, R12y, R.Width, ht)
 
                             str = "FEE PAYMENT RECEIPT"
+                            Fb.Dispose()
                             Fb = MyFonts.myfont("fonts/data3.font", 15, FontStyle.Regular)
                             ht = Fb.GetHeight(g)
                             X = New Rectangle(R.X, R12y, R.Width, ht)
@@ -146,8 +148,10 @@ Partial Public Class Printting
                             R12y = R12y + (2 + ht)
 
                             str = "[CREDIT VOUCHER]"
+                            Fb.Dispose()
                             Fb = New Font("arial", 15)
                             ht = Fb.GetHeight(g)
+                            Fb.Dispose()
                             X = New Rectangle(R.X, R12y, R.Width, ht)
 
                             ' The receipt number, the reference and the date share one line: left,
@@ -180,7 +184,7 @@ Partial Public Class Printting
 
                             ' draw line
                             X = New Rectangle(R.X, R12y, R.Width, 1)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             R12y = R12y + 3
 
@@ -223,7 +227,7 @@ Partial Public Class Printting
 
                             ' draw line
                             X = New Rectangle(R.X, R12y, R.Width, 1)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             ' draw list of fees paid here
                             Dim col_w As Integer = 100
@@ -256,22 +260,24 @@ Partial Public Class Printting
                             R12y = R12y + 4
                             ht = Lab.GetHeight(g)
 
+                            Dim hdFont As New Font("arial", 8, FontStyle.Bold)
                             For kx = 0 To 6
                                 X = New Rectangle(X1, R12y, cols_wd(kx), ht)
                                 If kx > 1 Then
-                                    g.DrawString(cols_hd(kx), New Font("arial", 8, FontStyle.Bold), Brushes.Black, X, sf_right)
+                                    g.DrawString(cols_hd(kx), hdFont, Brushes.Black, X, sf_right)
                                 Else
-                                    g.DrawString(cols_hd(kx), New Font("arial", 8, FontStyle.Bold), Brushes.Black, X, sf_center)
+                                    g.DrawString(cols_hd(kx), hdFont, Brushes.Black, X, sf_center)
                                 End If
                                 X1 += cols_wd(kx)
                             Next
+                            hdFont.Dispose()
                             ' The 10-unit gap leaves room for the rule drawn 7 units above the new
                             ' cursor.
                             R12y = R12y + (10 + ht)
 
                             ' draw line
                             X = New Rectangle(R.X, R12y - 7, R.Width, 1)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             Dim dt1 As New DataTable
                             Dim strsql = ""
@@ -367,7 +373,7 @@ Partial Public Class Printting
                             R12y = R.Bottom - 245 + hh + 50
 
                             X = New Rectangle(R.X, R12y, R.Width, 1)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             str = Format(feeA(5), "# ##0") & " XAF"
                             X = New Rectangle(R.X, R12y + 2, R.Width, ht)
@@ -404,35 +410,35 @@ Partial Public Class Printting
                             X = New Rectangle(R.X, R12y, cw, ht)
                             g.DrawString(str, Lab, Brushes.Black, X, sf_center)
 
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
                             str = Money(feeA(2)) & " XAF"
                             X = New Rectangle(R.X, R12y + ht, cw, ht)
                             g.DrawString(str, fd, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             str = "TOTAL SCHOLARSHIP"
                             X = New Rectangle(R.X + cw, R12y, cw, ht)
                             g.DrawString(str, Lab, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
                             str = Money(feeA(3)) & " XAF"
                             X = New Rectangle(R.X + cw, R12y + ht, cw, ht)
                             g.DrawString(str, fd, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
 
                             str = "TOTAL PAYMENT"
                             X = New Rectangle(R.X + 2 * cw, R12y, cw, ht)
                             g.DrawString(str, Lab, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
                             str = Money(pa) & " XAF"
                             X = New Rectangle(R.X + 2 * cw, R12y + ht, cw, ht)
                             g.DrawString(str, fd, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             str = "TOTAL BALANCE"
                             X = New Rectangle(R.X + 3 * cw, R12y, R.Width - 3 * cw, ht)
                             g.DrawString(str, Lab, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             ' TOTAL BALANCE equals TOTAL FEES - TOTAL SCHOLARSHIP - TOTAL PAYMENT,
                             ' because each row's balance is the amount less the scholarship less
@@ -440,7 +446,7 @@ Partial Public Class Printting
                             str = Money(feeA(6)) & " XAF"
                             X = New Rectangle(R.X + 3 * cw, R12y + ht, R.Width - 3 * cw, ht)
                             g.DrawString(str, fd, Brushes.Black, X, sf_center)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             R12y = R12y + (2 * ht + 10)
 
@@ -477,6 +483,7 @@ Partial Public Class Printting
                             str = "Receiver's Signature"
                             X = New Rectangle(R.X - 20, R12y, R.Width, ht)
                             g.DrawString(str, smalfont, Brushes.Black, X, sf_right)
+                            smalfont.Dispose()
 
                             ' The closing rule and the two notice lines are anchored at two line
                             ' heights above the border bottom.
@@ -484,7 +491,7 @@ Partial Public Class Printting
                             ' draw line
                             X = New Rectangle(R.X, R12y, R.Width, ht)
                             X = New Rectangle(R.X, R12y, R.Width, 1)
-                            g.DrawRectangle(New Pen(Brushes.Black, 1), X)
+                            g.DrawRectangle(Pen1, X)
 
                             R12y = R12y + 2
                             str = "FEES ONCE PAID ARE NOT REFUNDABLE"
@@ -510,8 +517,11 @@ Partial Public Class Printting
 
                 End Try
                 End Using
+                Pen1.Dispose()
 
             Next
+            ft.Dispose()
+            Pf.Dispose()
 
         End Sub
 
