@@ -106,6 +106,7 @@ Partial Public Class Printting
             Dim PrintD As New PrintDialog
             PrintD.UseEXDialog = True
             ' Dispose removes this handler again.
+            RemoveHandler printDocument1.PrintPage, AddressOf Receipt
             AddHandler printDocument1.PrintPage, AddressOf Receipt
             printDocument1.DocumentName = "Fee History"
             Try
@@ -129,6 +130,9 @@ Partial Public Class Printting
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, "Fee History print error")
+            Finally
+                preV.Dispose()
+                PrintD.Dispose()
             End Try
         End Sub
         Public Sub Receipt(ByVal sender As Object, ByVal e As PrintPageEventArgs)
@@ -225,9 +229,9 @@ Partial Public Class Printting
                     End If
 
                 End If
+                If ci > 0 And P_of = "" And txt <> "" Then txt &= "           [cont.......]"
                 rect = New Rectangle(x0, y, P.Width, h)
                 g.DrawString(txt, f8, Brushes.Black, rect, sf_center)
-                If ci > 0 And P_of = "" And txt <> "" Then txt &= "           [cont.......]"
             End If
 
             y += 3 + h
@@ -331,7 +335,6 @@ Partial Public Class Printting
             ' the preview, starts again at the first row.
             e.HasMorePages = False
             ci = 0
-            total = 0
 
         End Sub
 
@@ -431,6 +434,7 @@ Partial Public Class Printting
             Dim preV As New PrintPreviewDialog
             Dim PrintD As New PrintDialog
             PrintD.UseEXDialog = True
+            RemoveHandler printDocument1.PrintPage, AddressOf Receipt
             AddHandler printDocument1.PrintPage, AddressOf Receipt
             printDocument1.DocumentName = "Payment List"
             Try
@@ -451,6 +455,9 @@ Partial Public Class Printting
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, "Paid List Print error")
+            Finally
+                preV.Dispose()
+                PrintD.Dispose()
             End Try
 
         End Sub
@@ -544,11 +551,11 @@ Partial Public Class Printting
             If classStr <> "" Then txt &= UCase(" for " & classStr)
             If filter <> "" Then txt &= UCase(filter)
             ' pages is only assigned when the last page is finished. It therefore holds the count
-            ' from the previous completed run, which is 0 for the first run.
+            ' from the previous completed run, which is 0 for the first run: that run shows no total.
             If ci > 0 Then
-                txt &= "      [cont......... Page " & page & " of " & pages & "]"
+                txt &= "      [cont......... Page " & page & If(pages > 0, " of " & pages, "") & "]"
             Else
-                txt &= "      [ Page " & page & " of " & pages & "]"
+                txt &= "      [ Page " & page & If(pages > 0, " of " & pages, "") & "]"
             End If
             rect = New Rectangle(x0, y, P.Width, h)
             g.DrawString(txt, f8, Brushes.Black, rect, sf_center)
