@@ -522,7 +522,7 @@ Partial Public Class Printting
                         sx = Money(ds.Rows(row)(col)) + "  "
                         tot(col) += ds.Rows(row)(col)
                     End If
-                    g.DrawString(sx, New Font("Arial", 11, FontStyle.Regular), Brushes.Black, rect, sfs)
+                    g.DrawString(sx, ft, Brushes.Black, rect, sfs)
                     x += cw1(col)
 
                 Next
@@ -552,10 +552,10 @@ Partial Public Class Printting
             Dim tbl, bf, sol, pt As DataTable
 
             ' Amount still owed from the previous academic year. A null amt_paid counts as 0.
-            bf = getdatatable($"SELECT SUM(amount - COALESCE(amt_paid, 0)) as bal FROM fees WHERE registration_acadyears_id={PreviousAcadYear}", "", True, 0)
+            bf = getdatatable($"SELECT COALESCE(SUM(amount - COALESCE(amt_paid, 0)), 0) as bal FROM fees WHERE registration_acadyears_id={PreviousAcadYear}", "", True, 0)
             ' Payments made this year against fid 0 are treated as paying off the carried-forward
             ' amount.
-            pt = getdatatable($"SELECT SUM(amt) as bal FROM payment WHERE yr={CurrentAcadYear} AND fid=0", "", True, 0)
+            pt = getdatatable($"SELECT COALESCE(SUM(amt), 0) as bal FROM payment WHERE yr={CurrentAcadYear} AND fid=0", "", True, 0)
             ' Item 0 is excluded here because it is reported on the carried-forward line.
             sol = getdatatable($"SELECT fee_items_i_id, description, SUM(amount) as total, SUM(COALESCE(amt_paid, 0)) as paid FROM fees WHERE fee_items_i_id>0 and registration_acadyears_id={CurrentAcadYear} GROUP BY fee_items_i_id", "", True, 0)
             tbl = New DataTable
