@@ -100,6 +100,11 @@ Partial Public Class Printting
 
                     ' Portrait is forced because every x position is laid out for the 830 width.
                     printDocument1.DefaultPageSettings.Landscape = False
+                    ' A first pass without output counts the pages for the footer total.
+                    Dim outputController As PrintController = printDocument1.PrintController
+                    printDocument1.PrintController = New PreviewPrintController
+                    printDocument1.Print()
+                    printDocument1.PrintController = outputController
                     If preview Then
                         printpreviewdialog1.Document = printDocument1
                         printpreviewdialog1.Icon = myicon
@@ -113,6 +118,9 @@ Partial Public Class Printting
             Catch ex As Exception
                 MsgBox(ex.Message, vbInformation, "Result sheet print error")
             End Try
+            RemoveHandler printDocument1.PrintPage, AddressOf ResultSheet
+            printpreviewdialog1.Dispose()
+            printDocument1.Dispose()
         End Sub
 
         ''' <summary>
@@ -267,11 +275,12 @@ Partial Public Class Printting
 
                 End If
             End While
-            ' currentRow is reset so the same document can be rendered again, as when printing
-            ' from the preview.
+            ' currentRow and CurrentPage are reset so the same document can be rendered again, as
+            ' when printing from the preview.
             e.HasMorePages = False
             currentRow = 0
             Pages = CurrentPage
+            CurrentPage = 1
 
         End Sub
         ''' <summary>
@@ -550,7 +559,7 @@ Partial Public Class Printting
             Using SS As New TalneVel()
 
                 Try
-                    SS.SQL = "SELECT snum, repeater, sname, gender_" & lng & " FROM " &
+                    SS.SQL = "SELECT snum, repeater, sname, gender_" & lng & ", gender_en FROM " &
                     "(gender INNER JOIN students ON gender.id = students.gender_id) INNER JOIN" &
                     " registration ON students.snum = registration.students_snum WHERE " &
                     "registration.acadyears_id = @YearID AND registration.class_series_classes_id = @Cls AND " &
@@ -574,9 +583,9 @@ Partial Public Class Printting
                             MKS.Rows(r)(0) = DirectCast(SS.DataReader("snum"), Object).ToString
                             ' Names are cut to 28 characters.
                             MKS.Rows(r)(1) = Left(DirectCast(SS.DataReader("sname"), Object).ToString, 28)
-                            ' Only the exact text "Male" prints M. Any other value, including a
-                            ' translated one, prints F.
-                            MKS.Rows(r)(2) = IIf(DirectCast(SS.DataReader("gender_" & lng), Object).ToString() = "Male", "M", "F")
+                            ' Only the exact English text "Male" prints M, whatever the application
+                            ' language. Any other value prints F.
+                            MKS.Rows(r)(2) = IIf(DirectCast(SS.DataReader("gender_en"), Object).ToString() = "Male", "M", "F")
                             MKS.Rows(r)(3) = IIf(Conv2bool(DirectCast(SS.DataReader("repeater"), Object).ToString), "YES", "NO")
                             r += 1
                         End While
