@@ -324,7 +324,9 @@ Public Class RCStructure
             SB.Append(";16:")
         Else
             ' The image is stored as PNG Base64. An absent image is written as an empty value.
-            SB.Append(";16:" & Module1.ImageToBase64(New Bitmap(backImg), Imaging.ImageFormat.Png))
+            Using bmp As New Bitmap(backImg)
+                SB.Append(";16:" & Module1.ImageToBase64(bmp, Imaging.ImageFormat.Png))
+            End Using
         End If
         SB.Append(";17:" & PadCov.ConvertToString(backImgPadding))
         SB.Append(";18:" & backImgWash)
@@ -441,7 +443,9 @@ Public Class RCStructure
                 If .Img Is Nothing Then
                     SB.Append(";13:")
                 Else
-                    SB.Append(";13:" & Module1.ImageToBase64(New Bitmap(.Img), Imaging.ImageFormat.Png))
+                    Using bmp As New Bitmap(.Img)
+                        SB.Append(";13:" & Module1.ImageToBase64(bmp, Imaging.ImageFormat.Png))
+                    End Using
                 End If
                 SB.Append(";14:" & Module1.String2Base64(.DatFormat))
                 SB.Append(";15:" & CInt(.datType))
@@ -577,6 +581,7 @@ Public Class RCStructure
                             ' From here on, property changes repaint the designer again.
                             AllowUiUpdate = True
                         Catch ex As Exception
+                            AllowUiUpdate = True
                             parambool = True
                         End Try
                     Case "@Detail"
@@ -817,15 +822,18 @@ Public Class RCStructure
     End Function
 
     Sub createfile(fn As String, str As String)
-        ' The old file is deleted before writing, so a failure while writing leaves no file at fn.
-        If File.Exists(fn) Then
-            File.Delete(fn)
-        End If
-
-        Using sw As StreamWriter = File.CreateText(fn)
+        ' The text is written to a temporary file first, and the old file is deleted only after
+        ' writing succeeds.
+        Dim tmp As String = fn & ".tmp"
+        Using sw As StreamWriter = File.CreateText(tmp)
             sw.Write(str)
             sw.Close()
         End Using
+
+        If File.Exists(fn) Then
+            File.Delete(fn)
+        End If
+        File.Move(tmp, fn)
 
     End Sub
 
