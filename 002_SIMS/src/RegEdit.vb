@@ -181,7 +181,7 @@ Public Partial Class RegEdit
 						SQL.ExecuteTransaction(StrSql.ToString)
 					Next
 
-					searchStr = "UPDATE registration SET fees=" & fe & " WHERE acadyears_id=" & _
+					searchStr = "UPDATE registration SET fees=" & fe.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE acadyears_id=" & _
 													CurrentAcadYear & " And students_snum='" & snumText & "';"
 					SQL.ExecuteTransaction(searchStr)
 					' The balance is all registration fees minus all payments. For example, fees
