@@ -350,7 +350,7 @@ Partial Class Register
         Me.comboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.comboBox3.Font = New System.Drawing.Font("Calibri", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.comboBox3.FormattingEnabled = True
-        Me.comboBox3.Items.AddRange(New Object() {"From Previous Class", "From Previous Class"})
+        Me.comboBox3.Items.AddRange(New Object() {"From Admission List", "From Previous Class"})
         Me.comboBox3.Location = New System.Drawing.Point(9, 21)
         Me.comboBox3.Name = "comboBox3"
         Me.comboBox3.Size = New System.Drawing.Size(317, 26)
