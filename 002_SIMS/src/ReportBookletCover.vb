@@ -48,6 +48,9 @@ Public Class ReportBookletCover
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Cover print error")
+        Finally
+            printPreviewDialog1.Dispose()
+            printDialog1.Dispose()
         End Try
     End Sub
     Private pos As Integer = 0
@@ -77,8 +80,9 @@ Public Class ReportBookletCover
         If isA4 = False Then
             Dim aRECT As Rectangle = New Rectangle(2, 2, 823, 1165)
             If backImage IsNot Nothing Then
-                Dim bmp As Bitmap = New Bitmap(backImage)
-                g.DrawImage(bmp, aRECT)
+                Using bmp As Bitmap = New Bitmap(backImage)
+                    g.DrawImage(bmp, aRECT)
+                End Using
             End If
             ' In landscape the left half shows the background image in the same 823 x 1165 frame,
             ' then the origin moves 827 units right so the cover draws on the right half.
@@ -247,6 +251,7 @@ Public Class ReportBookletCover
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error reading data")
+            DT.Clear()
         End Try
     End Sub
     ''' <summary>
@@ -265,12 +270,16 @@ Public Class ReportBookletCover
         ' The box width is the wider of the two texts plus 5. For example, widths of 180 and 210
         ' give 215.
         labelWid += 5
-        g.DrawRectangle(New Pen(Brushes.Black, 2), New Rectangle(R.X, R.Y, labelWid, R.Height))
+        Dim pn As New Pen(Brushes.Black, 2)
+        g.DrawRectangle(pn, New Rectangle(R.X, R.Y, labelWid, R.Height))
         Dim x As Integer = 8
         Dim RC As Rectangle = New Rectangle(R.X + 5, topY - x, labelWid, ItemHt)
         g.DrawString(str1, fieldNameEn, Brushes.Black, RC)
         RC = New Rectangle(R.X + 5, topY + x, labelWid, ItemHt)
         g.DrawString(str2, fieldNameFr, Brushes.Black, RC)
+        pn.Dispose()
+        fieldNameEn.Dispose()
+        fieldNameFr.Dispose()
 
         Return labelWid
     End Function
