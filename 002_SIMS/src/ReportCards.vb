@@ -35,6 +35,7 @@ Partial Public Class ReportCards
         Dim docName As String = _clsname & "__Report Card__Term_" & CurrentTerm & "__" & Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
         printDialog1.UseEXDialog = True
         printDocument1.PrinterSettings = printDialog1.PrinterSettings
+        RemoveHandler printDocument1.PrintPage, AddressOf ReportCard
         AddHandler printDocument1.PrintPage, AddressOf ReportCard
         printDocument1.DocumentName = docName
         Try
@@ -95,7 +96,14 @@ Partial Public Class ReportCards
                                 printDocument1.PrintController = New Printing.StandardPrintController
                                 printDocument1.Print()
                             Else
-                                DirectCast(CObj(printDocument1), pdfPrintDocument).print()
+                                Dim myp As New pdfPrintDocument
+                                AddHandler myp.PrintPage, AddressOf ReportCard
+                                myp.PrinterSettings = printDocument1.PrinterSettings
+                                myp.DefaultPageSettings.Landscape = False
+                                myp.DocumentName = printDocument1.DocumentName
+                                myp.PrinterSettings.PrintFileName = "test.pdf"
+                                PR = myp.DefaultPageSettings.PrintableArea
+                                myp.print()
                             End If
                         End If
                     End If
@@ -281,6 +289,7 @@ Partial Public Class ReportCards
                         If i = 11 Then g.DrawLine(p, x + cw(i) - 25, t, x + cw(i) - 10 - 25, t + h)
                     End If
                     g.DrawRectangle(p3, _m, t, _width - 2 * _m, 1)
+                    totfont.Dispose()
                 ElseIf tot = 2 Then
                     Dim totfont2 As New Font(fd.Name, fd.Size, FontStyle.Bold)
                     If scoef > 0 Then
@@ -718,6 +727,7 @@ Partial Public Class ReportCards
                 Rec = 0
                 Dim stx As Integer = 0
                 tbl = 0
+                DS4R.Tables.Clear()
                 If LNB.DataReader.HasRows Then
                     While LNB.DataReader.Read
                         ' stx starts at 0, so a subject id of 0 would not open a table.
