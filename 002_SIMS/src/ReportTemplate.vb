@@ -14,11 +14,11 @@ Public Partial Class ReportTemplate
 		Me.Close
 	End Sub
 	''' <summary>
-	''' Doubles single quotes so a name containing an apostrophe stays inside the quoted SQL literal
+	''' Doubles backslashes and single quotes so a name containing an apostrophe stays inside the quoted SQL literal
 	''' it is concatenated into.
 	''' </summary>
 	Function escslashes(str As string) AS String
-		return str.Replace("'", "''")
+		return str.Replace("\", "\\").Replace("'", "''")
 	End Function
 	Public Sub Button2Click(sender As Object, e As EventArgs)
 		' Names of zero or one character are rejected.
@@ -34,6 +34,7 @@ Public Partial Class ReportTemplate
 			return
 		end if
         Dim SUCCESS As Boolean = False
+        Dim OldID As Integer = ID
         Dim renaming As Boolean = ID > 0
         Using Base As New TalneVel
 
@@ -71,6 +72,7 @@ Public Partial Class ReportTemplate
                 SUCCESS = True
             Catch ex As Exception
                 Base.RollbackTransaction()
+                ID = OldID
                 MessageBox.Show(ex.Message, _
                 "Error Saving data")
             End Try
