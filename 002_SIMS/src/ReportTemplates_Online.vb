@@ -33,7 +33,10 @@ Partial Public Class ReportTemplates_Online
 		Dim g As Graphics = Graphics.FromImage(b)
 		g.Clear(Color.White)
 		
-		g.DrawString("Loading . . ." , New Font("Arial", 45), Brushes.Red, 270, 525)
+		Using f As New Font("Arial", 45)
+			g.DrawString("Loading . . ." , f, Brushes.Red, 270, 525)
+		End Using
+		g.Dispose()
 		searchingImg = b
 		searchingPB.Height = 50
 		searchingPB.Width = 50
@@ -142,7 +145,10 @@ Partial Public Class ReportTemplates_Online
 			Dim g As Graphics = Graphics.FromImage(b1)
 			g.Clear(Color.White)
 			
-			g.DrawString("Report Error", New Font("Arial", 45), Brushes.Red, 270, 525)
+			Using f As New Font("Arial", 45)
+				g.DrawString("Report Error", f, Brushes.Red, 270, 525)
+			End Using
+			g.Dispose()
 			Return b1
 		End If
 		
