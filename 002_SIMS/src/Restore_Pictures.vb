@@ -77,11 +77,13 @@ Partial Public Class Restore_Pictures
 		' Toggling the checkbox rescans and clears lst, which must not happen while Restore is
 		' iterating it.
 		checkBox1.Enabled = False
+		button3.Enabled = False
 		
 		timer1.Enabled = True
 		
 		Dim t As New System.Threading.Thread( AddressOf Restore)
 		t.IsBackground = True
+		th = t
 		t.Start
 		
 		
@@ -122,7 +124,9 @@ Partial Public Class Restore_Pictures
 						Dim im As System.Drawing.Image
 						
 						im =			System.Drawing.Image.FromFile(lst(j)) 
-						im = CompressImage(im)
+						Dim src As System.Drawing.Image = im
+						im = CompressImage(src)
+						src.Dispose
 						
 						Dim pic As Byte()
 						pic = Image2ByteArray(im) 
@@ -144,6 +148,7 @@ Partial Public Class Restore_Pictures
 				bse.CommitTransaction
 			Catch ex As Exception
 				bse.RollbackTransaction
+				Done = 0
 				MessageBox.Show(ex.Message, "Error Importing Data")
 			End Try
 		End Using
@@ -269,6 +274,7 @@ Partial Public Class Restore_Pictures
 	End Sub
 	
 	Sub Timer1Tick(sender As Object, e As EventArgs)
+		If th IsNot Nothing AndAlso Not th.IsAlive Then button3.Enabled = True
 		If lst.Count > 0 Then
 			Dim pct As Integer = 0
 			' Example: 3 of 8 files gives 37.5, and CInt rounds that to 38. The Count check above
@@ -318,7 +324,9 @@ Partial Public Class Restore_Pictures
 			Dim x As Integer = im.Width
 			Dim y As Integer = im.Height
 			Do
+				Dim prev As Bitmap = bmp
 				bmp = New Bitmap(im, x, y)
+				prev.Dispose
 				Using ms As New System.IO.MemoryStream()
 					bmp.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
 					' Size is in whole kilobytes, rounded, so 51,500 bytes counts as 50 KB and
