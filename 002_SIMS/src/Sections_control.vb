@@ -28,6 +28,7 @@ Public Partial Class Sections_control
 		Using INST2 As New TalneVel
 			' Clearing first keeps the counter ro equal to the index of the row just added.
 			dataGridView1.Rows.Clear()
+			pp = Nothing
 			
 			Try
 				
@@ -60,8 +61,8 @@ Public Partial Class Sections_control
 				' Both add controls are reset first so that a reload can disable them again.
 				button3.Enabled = False
 				addNewToolStripMenuItem.Enabled = False
-				' Adding needs at least one existing section, so an empty table never offers it.
-				If ro > 0 AndAlso Multi_Section("") Then
+				' The first section can always be added; more only when Multi_Section allows it.
+				If ro = 0 OrElse Multi_Section("") Then
 					button3.Enabled = True
 					addNewToolStripMenuItem.Enabled = True
 				End If
@@ -140,6 +141,13 @@ Public Partial Class Sections_control
 		pp = e
 	End Sub
 	Sub ContextMenuStrip1Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+		Dim pt As Point = dataGridView1.PointToClient(Control.MousePosition)
+		Dim hit As DataGridView.HitTestInfo = dataGridView1.HitTest(pt.X, pt.Y)
+		If hit.RowIndex >= 0 Then
+			pp = New DataGridViewCellEventArgs(hit.ColumnIndex, hit.RowIndex)
+		Else
+			pp = Nothing
+		End If
 		If dataGridView1.Rows.Count = 0 Then
 			editToolStripMenuItem.Enabled = False
 			deleteToolStripMenuItem.Enabled = False
