@@ -89,6 +89,9 @@ Public Class SecurityTemplate
         ' Every call clears and recreates all rows, so unsaved ticks are lost. Hiding the panel
         ' meanwhile avoids a repaint per row.
         panel1.Visible = False
+        For c As Integer = sd.Controls.Count - 1 To 0 Step -1
+            sd.Controls(c).Dispose()
+        Next
         sd.Controls.Clear()
         ' y is the next row's top. Each row adds its height plus 3, so 25-pixel rows sit at 10, 38
         ' and 66.
