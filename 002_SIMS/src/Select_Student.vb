@@ -24,7 +24,7 @@ Public Class Select_Student
             Dim qur As String = " AND acadyears_id=" & CurrentAcadYear & " AND class_series_classes_id = " & cls & " AND class_series_series_id = " & ser
 
             If textBox1.Text.Length > 0 Then
-                qur = " AND lcase(sname) LIKE '%" & textBox1.Text.ToLower.Replace("\", "\\").Replace("'", "''") & "%'"
+                qur &= " AND lcase(sname) LIKE '%" & textBox1.Text.ToLower.Replace("\", "\\").Replace("'", "''") & "%'"
             End If
             LoadCombo(listBox1, "students INNER JOIN registration ON (snum=students_snum)", "sname", "snum", -1, "del=FALSE " & qur, "LOWER(sname)", False)
             If SID.Length > 0 Then
@@ -53,6 +53,7 @@ Public Class Select_Student
 	End Sub
 	
 	Sub ListBox1DoubleClick(sender As Object, e As EventArgs)
+		If listBox1.SelectedItems.Count = 0 Then Return
 		SID = listBox1.SelectedValue
 		TN = listBox1.Text
 		selected = True
