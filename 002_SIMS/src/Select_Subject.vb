@@ -188,9 +188,8 @@ Public Partial Class Select_Subject
         dlg.FilterIndex = 4
         ' Nothing is created or saved if the dialog is cancelled.
         If dlg.ShowDialog() = DialogResult.OK Then
-			' An existing file is opened rather than replaced. EPPlus's Worksheets.Add throws if
-			' it already has a "Statistics" sheet.
-			Using pck As ExcelPackage = New ExcelPackage(New System.IO.FileInfo(dlg.FileName))
+			' A new workbook is built and written over any existing file when saved.
+			Using pck As ExcelPackage = New ExcelPackage()
 				Dim sheet1 As ExcelWorksheet = pck.Workbook.Worksheets.Add("Statistics")
                 ' 32 columns: A class, B streams, then ten groups of three (T, B, G) in C to AF.
                 Dim cellHead As ExcelRange = sheet1.Cells("A1:AF1")
@@ -414,7 +413,7 @@ Public Partial Class Select_Subject
 		    							
 							End Select
 		    	Next
-                pck.Save()
+                pck.SaveAs(New System.IO.FileInfo(dlg.FileName))
 			End Using
         End If
 	End Sub
