@@ -63,7 +63,9 @@ Public Partial Class SendingForm
 		        Catch ex As Exception
 		            if MsgBox(ex.Message, MsgBoxStyle.RetryCancel, "Error Sending Multipart") = MsgBoxResult.Retry Then
 		                uplist()
+		                Return
 		            Else	
+	                closefrm()
 	                Return
 	                End If
 		        End Try
