@@ -46,7 +46,7 @@ Public Partial Class Series
 	Sub SubjectsLoad(sender As Object, e As EventArgs)
 		BackColor = clor
 		FormStyle(me,"")
-		If tech = True Then ser = "Specialties"
+		If tech = True Then ser = "Specialties" Else ser = "Series"
 		Text = ser & " - " & section_name
 		dataGridView1.Columns(0).HeaderText = ser
 		Text = ser
