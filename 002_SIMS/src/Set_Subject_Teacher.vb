@@ -49,8 +49,8 @@ Public Partial Class Set_Subject_Teacher
 ''' </summary>
 Dim pp As DataGridViewCellEventArgs
 	Sub DataGridView1CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
-		' A negative row index means the header, so no dialog opens.
-		If pp Is Nothing OrElse pp.RowIndex < 0 Then Exit Sub
+		' A negative row index means the header, so no dialog opens; only the left button opens it.
+		If e.Button <> MouseButtons.Left OrElse pp Is Nothing OrElse pp.RowIndex < 0 Then Exit Sub
 		Dim dlg As Select_Teacher
 		dlg = New Select_Teacher
 		Try
