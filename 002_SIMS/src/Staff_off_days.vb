@@ -236,6 +236,6 @@ Public Partial Class Staff_off_days
 	End Sub
 	
 	Public Sub DataGridView1CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-		rowID = e.RowIndex
+		If e.RowIndex >= 0 Then rowID = e.RowIndex
 	End Sub
 End Class
