@@ -119,6 +119,11 @@ Public Partial Class Streams
             MsgBox("Stream cannot be deleted. Atleast one Stream must exist")
             Exit Sub
         End If
+        ' Ids below 3 are core entries and stay fixed.
+        If dataGridView1.Rows(r).Cells(1).Value < 3 Then
+            MsgBox("Deleting is disabled for this data so as to maintain data integrity")
+            Exit Sub
+        End If
         id = dataGridView1.Rows(r).Cells(1).Value
         If MsgBox("Are you sure you want to delete the Stream?", vbYesNo) = vbYes Then
             Dim f As Connected_Data
