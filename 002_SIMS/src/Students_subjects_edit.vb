@@ -111,7 +111,7 @@ Public Partial Class Students_subjects_edit
            Exit Sub
         End If
         ' A mark of 7.5 is written as 7.50.
-        v = Format (mark, "#0.00") 
+        v = mark.ToString("#0.00", System.Globalization.CultureInfo.InvariantCulture) 
        Else
         MsgBox ("Invalid Number entered")
         Exit Sub
@@ -222,7 +222,7 @@ End Sub
           if dt.Rows(i)(j) IsNot DBNull.Value then            
             Dim the_sql as String = "UPDATE `results` SET " & _
                                dt.Columns(j).ColumnName & " = " & _
-                               dt.Rows(i)(j) & _
+                               Convert.ToString(dt.Rows(i)(j), System.Globalization.CultureInfo.InvariantCulture) & _
                              " WHERE subjects_id = " & dt.Rows(i)(3) & _
                                                                       " AND registration_acadyears_id=" & CStr(CurrentAcadYear) & " AND " & _
                                                                                        "registration_students_snum='" & Replace(DSID, "'", "''") & "'"
