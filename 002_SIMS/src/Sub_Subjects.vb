@@ -10,13 +10,20 @@ Partial Public Class Sub_Subjects
     ''' </summary>
     Public OK                As Boolean = False
     ''' <summary>
-    ''' Holds the cell last entered by the mouse. Edit and delete act on its row, not on the grid's
-    ''' selection.
+    ''' Holds the cell last entered by the mouse. Edit and delete act on the grid's current row, not
+    ''' on its row.
     ''' </summary>
     Private cc               As System.Windows.Forms.DataGridViewCellEventArgs = Nothing
 	
 	Sub New()
 		InitializeComponent()
+		AddHandler Me.dataGridView1.CellMouseDown, AddressOf DataGridView1CellMouseDownRight
+	End Sub
+	
+	Private Sub DataGridView1CellMouseDownRight(sender As Object, e As DataGridViewCellMouseEventArgs)
+		If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
+			Me.dataGridView1.CurrentCell = Me.dataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex)
+		End If
 	End Sub
 	
 	Sub Button2Click(sender As Object, e As EventArgs)
@@ -89,7 +96,7 @@ Partial Public Class Sub_Subjects
         f.cls = Me.cls
         f.ser = Me.ser
         f.subj = Me.subj
-        f.ssid = CStr(Me.dataGridView1.Rows(cc.RowIndex).Cells(0).Value)
+        f.ssid = CStr(Me.dataGridView1.CurrentRow.Cells(0).Value)
         f.ShowDialog(Me)
         If f.OK
             OK = True
@@ -100,7 +107,7 @@ Partial Public Class Sub_Subjects
 	
 	Sub DeleteSubjectToolStripMenuItemClick(sender As Object, e As EventArgs)
         If MsgBox("Are you sure you want to delete the subject?", MsgBoxStyle.YesNo,) = MsgBoxResult.Yes
-            DB_Structure.DBSQL("DELETE FROM sub_subject_offers WHERE ssid=" & Me.dataGridView1.Rows(cc.RowIndex).Cells(0).Value)
+            DB_Structure.DBSQL("DELETE FROM sub_subject_offers WHERE ssid=" & Me.dataGridView1.CurrentRow.Cells(0).Value)
             OK = True
             LoadData
         End If
@@ -108,7 +115,7 @@ Partial Public Class Sub_Subjects
 	
 	Sub DataGridView1CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs)
 		If e.RowIndex < 0 Then Return
-		' Relies on cc having been set when the mouse entered this cell. Header clicks give a row
+		' Relies on the click having made this row the current row. Header clicks give a row
 		' index of -1 and are skipped above.
 		EditSubjectToolStripMenuItemClick(Nothing, Nothing)
 	End Sub
