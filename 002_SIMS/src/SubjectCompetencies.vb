@@ -7,6 +7,16 @@ Public Partial Class SubjectCompetencies
     Public sub new()
         ' The Me.InitializeComponent call is required for Windows Forms designer support.
         Me.InitializeComponent()
+        AddHandler Me.dataGridView1.CellMouseDown, AddressOf DataGridView1CellMouseDown
+    End Sub
+
+    ''' <summary>
+    ''' A right-click on a row makes that row the one the row menu acts on.
+    ''' </summary>
+    Private Sub DataGridView1CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            pp = New DataGridViewCellEventArgs(Math.Max(e.ColumnIndex, 0), e.RowIndex)
+        End If
     End Sub
 
     Private cDT As DataTable
