@@ -48,10 +48,13 @@ Public Partial Class Subject_Merge
         dest = comboBox2.SelectedValue
         Dim t = getdatatable(String.Format("SELECT students_snum as snum FROM registration WHERE acadyears_id={0} AND class_series_classes_id={1} AND class_series_series_id={2}", CurrentAcadYear, cls, ser), "", True, 0)
         Dim scripts As New List(Of String)
+        ' When the source is deleted, a registered student with a source row but none for the
+        ' destination first gets an empty destination row, so the copy below keeps the marks.
+        If del Then scripts.Add(String.Format("INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) SELECT o.subjects_id, acadyears_id, students_snum, o.classes_id, o.coef FROM results R2 INNER JOIN registration ON (acadyears_id=R2.registration_acadyears_id AND students_snum=R2.registration_students_snum) INNER JOIN subject_offers o ON (o.subjects_id={3} AND o.classes_id={1} AND o.series_id={2} AND o.ay_id={0}) WHERE R2.subjects_id={4} AND acadyears_id={0} AND class_series_classes_id={1} AND class_series_series_id={2}", CurrentAcadYear, cls, ser, dest, src))
         For st = 0 To t.Rows.Count - 1
             ' For each registered student, fill only the empty destination marks from the source
             ' row. Marks already in the destination are kept. A student with no destination
-            ' results row gets nothing, since this only updates.
+            ' results row gets one above when the source is deleted, else nothing.
             s = String.Format("UPDATE results R1 JOIN results R2 ON (R2.subjects_id={0} AND R2.registration_acadyears_id={1} AND R2.registration_students_snum='{2}') SET ", src, CurrentAcadYear, t.Rows(st)("snum"))
             ' j = 1, 2, 3 gives seq1/seq2/exam1, seq3/seq4/exam2 and seq5/seq6/exam3.
             For j = 1 To 3
