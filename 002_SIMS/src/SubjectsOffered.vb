@@ -127,7 +127,7 @@ Public Class SubjectsOffered
 	Sub DataGridView1DragDrop(sender As Object, e As DragEventArgs)
 		Dim clientPoint As Point = dataGridView1.PointToClient(New Point(e.X, e.Y))
 		Dim rowIndexOfDragTarget As Integer = dataGridView1.HitTest(clientPoint.X,clientPoint.Y).RowIndex
-		If e.Effect = DragDropEffects.Move Then
+		If e.Effect = DragDropEffects.Move AndAlso rowIndexOfDragTarget >= 0 Then
 			dataGridView1.Rows.RemoveAt(rowIndexFromMouseDown)
 			dataGridView1.Rows.Insert(rowIndexOfDragTarget, rw)
 			dataGridView1.Rows(rowIndexOfDragTarget).Selected = True
