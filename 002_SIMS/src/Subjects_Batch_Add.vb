@@ -56,9 +56,16 @@ Public Partial Class Subjects_Batch_Add
 		If ds.Rows.Count > 0 Then
 			For j = 0 To ds.Columns.Count - 1
 				str.Append(", " & ds.Columns(j).ColumnName)
-				' Values are inserted as quoted text, with commas turned into dots and single
-				' quotes doubled.
-				str2.Append(", '" & ds.Rows(0)(j).ToString.Replace(",", ".").Replace("'", "''") & "'")
+				' Values are inserted as quoted text with single quotes doubled; numbers use the
+				' invariant culture and missing values are inserted as NULL.
+				Dim v As Object = ds.Rows(0)(j)
+				If IsDBNull(v) Then
+					str2.Append(", NULL")
+				ElseIf TypeOf v Is String Then
+					str2.Append(", '" & v.ToString.Replace("'", "''") & "'")
+				Else
+					str2.Append(", '" & Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture).Replace("'", "''") & "'")
+				End If
 				
 			Next j
 		End If
