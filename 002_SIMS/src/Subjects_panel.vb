@@ -115,7 +115,7 @@ Public Class Subjects_panel
                     Me.label2.Visible = True
                     Me.linkLabel1.Visible = True
                     Me.comboBox1.Visible = True
-                    Me.button3.Visible = True
+                    Me.button3.Visible = False
                 End If
                 DBmodule.LoadCombo(Me.comboBox1, "dept", "nm", "id", -1, "shared = true OR section_id=" & DBmodule.sch, "", "<All Departments>")
             End If
@@ -137,6 +137,9 @@ Public Class Subjects_panel
         Dim i As Integer = 0
         ' Old buttons are removed first so a new filter replaces the list instead of appending to
         ' it. When the query returns no rows the panel stays empty.
+        Do While flp.Controls.Count > 0
+            flp.Controls(0).Dispose()
+        Loop
         flp.Controls.Clear()
 
         Using cmd As New TalneVel
@@ -256,6 +259,7 @@ Public Class Subjects_panel
         ' The list is reloaded however the dialog was closed, because departments may have been
         ' changed in it.
         ComboLoad()
+        LoadSubjects()
         dp.Dispose()
     End Sub
 
