@@ -13,6 +13,7 @@ Public Class Supabase
     Private _limit As String = ""
     Private _order As String = ""
     Private _range As String = ""
+    Private _prefer As String = ""
     ''' <summary>
     ''' Filters and joins accumulate for the life of the object, and nothing here clears them.
     ''' </summary>
@@ -61,15 +62,23 @@ Public Class Supabase
 
         Dim stringBuilder As StringBuilder = New StringBuilder()
         Dim c As Char
+        Dim high As String = ""
 
         For Each c In value
             If IsUrlSafeChar(c) Then
                 stringBuilder.Append(c)
             Else
-                stringBuilder.Append("%")
-                ' Other characters become "%" plus their hex code padded to two digits, e.g. a
+                ' Other characters become "%" plus the two-digit hex of each UTF-8 byte, e.g. a
                 ' space gives "%20".
-                stringBuilder.Append(Conversion.Hex(AscW(c)).PadLeft(2, "0"c))
+                If Char.IsHighSurrogate(c) Then
+                    high = c
+                Else
+                    For Each b As Byte In Encoding.UTF8.GetBytes(high & c)
+                        stringBuilder.Append("%")
+                        stringBuilder.Append(Conversion.Hex(b).PadLeft(2, "0"c))
+                    Next
+                    high = ""
+                End If
             End If
         Next
 
@@ -99,7 +108,12 @@ Public Class Supabase
         Return Request("PATCH", jsonStr)
     End Function
     Public Function UPSERT(ByVal jsonStr As String) As String
-        Return Request("POST", jsonStr)
+        _prefer = "resolution=merge-duplicates"
+        Try
+            Return Request("POST", jsonStr)
+        Finally
+            _prefer = ""
+        End Try
     End Function
     Public Function DELETE() As String
         Return Request("DELETE")
@@ -142,7 +156,11 @@ Public Class Supabase
         End If
 
         Using client = New WebClient()
+            client.Encoding = Encoding.UTF8
             client.Headers("Content-Type") = "application/json"
+            If _prefer <> "" Then
+                client.Headers("Prefer") = _prefer
+            End If
             client.Headers("apikey") = _api_key
             ' The same key is sent both as the apikey header and as the bearer token.
             client.Headers("Authorization") = "Bearer " & _api_key
