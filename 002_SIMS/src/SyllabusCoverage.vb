@@ -279,7 +279,7 @@ Public Partial Class SyllabusCoverage
 			NextClassx(CInt(sender.parent.parent.id), CInt(sender.tag))
 			e.Handled = True
 		ElseIf e.KeyChar = Convert.ToChar(Keys.Up) Then
-			NextClassx(CInt(sender.parent.parent.id + 2), CInt(sender.tag))
+			NextClassx(CInt(sender.parent.parent.id - 2), CInt(sender.tag))
 			e.Handled = True
 		End If
 	End Sub
