@@ -64,7 +64,7 @@ Public Partial Class T_Reference
 			q += k.Height + 10
 			For p As Integer = 0 To t.Rows.Count - 1
 				' Cycles with no saved entry keep the default selections.
-				If k.ID = t.Rows(p)(0) Then
+				If Not IsDBNull(t.Rows(p)(0)) AndAlso k.ID = t.Rows(p)(0) Then
 					k.checkBox1.Checked = CBool( t.Rows(p)(1))
 					k.comboBox1.SelectedValue = CInt( t.Rows(p)(2))
 					k.comboBox2.SelectedValue =  CInt( t.Rows(p)(3))
