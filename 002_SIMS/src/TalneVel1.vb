@@ -123,6 +123,7 @@ Public Class TalneVel1 : Implements IDisposable
         Try
             Transaction.Commit()
         Catch ex As Exception
+            Throw New Exception(ex.Message, ex.InnerException)
         End Try
     End Sub
 
