@@ -248,6 +248,9 @@ Public Class TalneVel2
                             End Try
                         End Try
                     End Try
+                    If Command IsNot Nothing Then
+                        Command.Connection = Connection
+                    End If
                     ' Returning here skips the generic Open below, which would throw on an already
                     ' open connection.
                     Return
@@ -379,6 +382,7 @@ Public Class TalneVel2
         Try
             Transaction.Commit()
         Catch ex As Exception
+            Throw New Exception(ex.Message)
         End Try
     End Sub
     'Rollback sql commands
@@ -391,11 +395,19 @@ Public Class TalneVel2
     'End transaction 
     Public Sub EndTransaction()
         Try
-            ' This only closes the connection. Command and Transaction stay assigned until Dispose
-            ' or a fill clears Command.
+            ' This closes the connection. Command and Transaction are then released so that the
+            ' next transaction or fill starts fresh.
             Me.CloseConnection()
         Catch ex As Exception
         End Try
+        If Command IsNot Nothing Then
+            Command.Dispose()
+            Command = Nothing
+        End If
+        If Transaction IsNot Nothing Then
+            Transaction.Dispose()
+            Transaction = Nothing
+        End If
     End Sub
     'Implements iDisposable.dispose
     Private disposedValue As Boolean = False        ' To detect redundant calls
