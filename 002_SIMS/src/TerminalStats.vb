@@ -118,10 +118,8 @@ Public Class TerminalStats
                     dataGridView1.Rows.Add()
                     Dim sc As String = ""
 
-                    sc = cmd.DataReader.Item("classname").ToString()
-                    ' A series named "-" is left out of the label, and so is a stream named "-".
-                    sc = IIf(cmd.DataReader.Item("series_name") = "-", "", cmd.DataReader.Item("series_name") & " - ") & cmd.DataReader.Item("level")
-                    sc = sc & IIf(cmd.DataReader.Item("name") = "-", "", " " & cmd.DataReader.Item("name"))
+                    ' The label is the class's composite name, as Classname builds it everywhere.
+                    sc = Classname(cmd.DataReader.Item("classes_id"), cmd.DataReader.Item("series_id"), cmd.DataReader.Item("streams_id"))
 
                     dataGridView1.Rows(k).Cells(1).Value = sc
                     k = k + 1
