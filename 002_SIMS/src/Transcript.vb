@@ -430,13 +430,15 @@ Public Class Transcript : Implements IDisposable
                     SubjType = CStr(SBJ.Rows(row + 1)(2))
                 End If
                 If GroupEnd Then
-                    If Consider Then
-                        ' The group separator stops one term column short so it does not cross the
-                        ' banner column.
-                        g.DrawLine(New Pen(Brushes.Black, 2), xDestAddr, yDestAddr, XMkStartAddr - MXchars, yDestAddr)
-                    Else
-                        g.DrawLine(New Pen(Brushes.Black, 2), xDestAddr, yDestAddr, XMkStartAddr, yDestAddr)
-                    End If
+                    Using sepPen As New Pen(Brushes.Black, 2)
+                        If Consider Then
+                            ' The group separator stops one term column short so it does not cross the
+                            ' banner column.
+                            g.DrawLine(sepPen, xDestAddr, yDestAddr, XMkStartAddr - MXchars, yDestAddr)
+                        Else
+                            g.DrawLine(sepPen, xDestAddr, yDestAddr, XMkStartAddr, yDestAddr)
+                        End If
+                    End Using
                     yDestAddr = yDestAddr + 1
                     GroupHeight = GroupHeight + 1
                     ' The origin moves to the bottom of the group and the axes turn 270 degrees.
@@ -449,7 +451,9 @@ Public Class Transcript : Implements IDisposable
                     g.FillRectangle(BgBrush, R9)
                     g.DrawRectangle(p, R9)
                     strPrint = CStr(SBJ.Rows(row)(3))
-                    FitText(g, strPrint, New Font("Arial", 9, FontStyle.Bold), Brushes.Black, R9, stringFormat)
+                    Using groupFont As New Font("Arial", 9, FontStyle.Bold)
+                        FitText(g, strPrint, groupFont, Brushes.Black, R9, stringFormat)
+                    End Using
                     g.ResetTransform()
                     TotalHeight = TotalHeight + GroupHeight
                     GroupHeight = 0
@@ -581,6 +585,8 @@ Public Class Transcript : Implements IDisposable
             If listID + 1 < classesList.Count Then
                 listID = listID + 1
                 e.HasMorePages = True
+            Else
+                listID = 0
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Error rendering Transcript")
