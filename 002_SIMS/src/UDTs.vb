@@ -124,7 +124,9 @@ Public Class IDPage
                 SB.Append(";8:")
             Else
                 ' The image is stored as PNG data. The field is left empty when there is no image.
-                SB.Append(";8:" & ImageToBase64(New Bitmap(im), ImageFormat.Png))
+                Using bmp As New Bitmap(im)
+                    SB.Append(";8:" & ImageToBase64(bmp, ImageFormat.Png))
+                End Using
             End If
             SB.AppendLine()
             AR = IAR
@@ -147,7 +149,9 @@ Public Class IDPage
                     If ii.img Is Nothing Then
                         SB.Append(";9:")
                     Else
-                        SB.Append(";9:" & ImageToBase64(New Bitmap(ii.img), ImageFormat.Png))
+                        Using bmp As New Bitmap(ii.img)
+                            SB.Append(";9:" & ImageToBase64(bmp, ImageFormat.Png))
+                        End Using
                     End If
                     SB.Append(";10:" & ii.ItemType)
                     SB.Append(";11:" & ii.linecolor.ToArgb)
@@ -370,9 +374,9 @@ Public Class Iitem
             ' Rec.Width.
             colWidth(k) = crat(k) * s 'page width * ratio of specificcolumn / total width units
         Next
-        ' Needs DT set with at least one row. Example: Height 120 with 4 rows gives rh = 30. The
+        ' Needs DT set with at least one row. Example: Height 120 with 4 rows gives rh = 24. The
         ' header takes the first band, and row i is drawn one band lower, under it.
-        Dim rh As Integer = Rec.Height / DT.Rows.Count 'height of a row
+        Dim rh As Integer = Rec.Height / (DT.Rows.Count + 1) 'height of a row
         Dim x0, y0, i, j As Integer
         y0 = 0
         Dim rScale As New StringFormat
@@ -385,6 +389,8 @@ Public Class Iitem
         cntrScale.Alignment = StringAlignment.Center
         cntrScale.LineAlignment = StringAlignment.Center
         Dim R As New Rectangle(0, 0, 0, 0)
+        Dim pn As New Pen(linecolor, bw)
+        Dim br As New SolidBrush(fcolor)
         For i = 0 To DT.Rows.Count - 1
             x0 = 0
             If i = 0 Then 'we are drawing the table header
@@ -396,17 +402,17 @@ Public Class Iitem
             For j = 0 To DT.Columns.Count - 1
                 If i = 0 Then 'we are drawing the table header
                     R = New Rectangle(x0, y0, colWidth(j), rh)
-                    gr.DrawRectangle(New Pen(linecolor, bw), R)
-                    gr.DrawString(DT.Columns(j).ColumnName, fnt, New SolidBrush(fcolor), R, cntrScale)
+                    gr.DrawRectangle(pn, R)
+                    gr.DrawString(DT.Columns(j).ColumnName, fnt, br, R, cntrScale)
                 End If
                 R = New Rectangle(x0, y0 + rh, colWidth(j), rh)
-                gr.DrawRectangle(New Pen(linecolor, bw), R)
+                gr.DrawRectangle(pn, R)
                 ' The first two columns are left-aligned. The others are right-aligned, and the
                 ' trailing space keeps their text off the right border.
                 If j < 2 Then 'text alignement
-                    gr.DrawString(DT.Rows(i)(j).ToString, fnt, New SolidBrush(fcolor), R, LScale)
+                    gr.DrawString(DT.Rows(i)(j).ToString, fnt, br, R, LScale)
                 Else
-                    gr.DrawString(DT.Rows(i)(j).ToString & " ", fnt, New SolidBrush(fcolor), R, rScale)
+                    gr.DrawString(DT.Rows(i)(j).ToString & " ", fnt, br, R, rScale)
                 End If
                 x0 = x0 + colWidth(j)
             Next
@@ -414,6 +420,8 @@ Public Class Iitem
         Next
         ' The rendered grid replaces any image the item held.
         img = bm
+        pn.Dispose()
+        br.Dispose()
         gr.Dispose()
     End Sub
 End Class
