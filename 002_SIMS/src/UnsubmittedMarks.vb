@@ -153,12 +153,12 @@ Public Partial Class UnsubmittedMarks
     Sub DataGridView1CellClick(sender As Object, e As DataGridViewCellEventArgs)
         ' Only the View column opens the detail; it gets this form's settings and the hidden
         ' teacher id.
-        If dataGridView1.CurrentCell.ColumnIndex = 5 Then
+        If e.ColumnIndex = 5 AndAlso e.RowIndex >= 0 Then
             Dim x As New UnsubmitDetail
             x.Terminal = Terminal
             x.field = field
             x.FromClass = FromClass
-            Dim r As Int32 = dataGridView1.CurrentCell.RowIndex
+            Dim r As Int32 = e.RowIndex
             x.sid = dataGridView1.Rows(r).Cells(0).Value
             ' A form shown with ShowDialog is not disposed on close, hence the explicit Dispose.
             x.ShowDialog(Me)
