@@ -154,7 +154,7 @@ Public Partial Class UploadReportCards
                                                 mdata2("complete") = 0
                                                 File.WriteAllText(mfn, (New JSON3).Encode(mdata2, 3, False))
                                                 MsgBox("Uploaded file is corrupt, please retry")
-                                                completed = True
+                                                completed = False
                                                 Exit Sub
                                             End If
                                         Else
