@@ -6,9 +6,13 @@ Public Partial Class UserControl1
 		Dim g As Graphics = e.Graphics
 		If richTextBox1.Focused Then
 			' Draw rectangle outline. 
-			g.DrawRectangle( New Pen(Color.Red, 3),  New Rectangle(0,0, Me.Width-1,  Me.Height-1))
+			Using pn As New Pen(Color.Red, 3)
+				g.DrawRectangle(pn,  New Rectangle(0,0, Me.Width-1,  Me.Height-1))
+			End Using
 		Else
-			g.DrawRectangle( New Pen(Color.Gray, 1),  New Rectangle(0,0, Me.Width-1,  Me.Height-1))
+			Using pn As New Pen(Color.Gray, 1)
+				g.DrawRectangle(pn,  New Rectangle(0,0, Me.Width-1,  Me.Height-1))
+			End Using
 		End If
 
 		' With p = 4 the text box is inset 8 pixels left and right, so a 308-wide control gives a
