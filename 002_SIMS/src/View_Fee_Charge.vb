@@ -179,6 +179,16 @@ Public Class View_Fee_Charge
                     DBSQL(String.Format(sqlq, CurrentAcadYear, SqlText(sid), datagridview1.Rows(i).Cells(4).Value, datagridview1.Rows(i).Cells(3).Value))
                     ok = True
                     LoadItems()
+                    ' The fees and the balance are brought in line with the rows left, as saving does.
+                    Using db As New TalneVel
+                        db.SQL = "UPDATE registration SET fees=(SELECT COALESCE(SUM(amount), 0) FROM fees WHERE registration_students_snum=@sid AND registration_acadyears_id=@ay) WHERE students_snum=@sid AND acadyears_id=@ay;" & _
+                            " UPDATE students SET bal=((SELECT COALESCE(SUM(fees), 0) FROM registration WHERE students_snum=@sid)-(SELECT COALESCE(SUM(amt), 0) FROM payment WHERE students_snum=@sid)) WHERE snum=@sid;"
+                        db.InitializeCommand()
+                        db.AddParameter("@sid", MySql.Data.MySqlClient.MySqlDbType.VarChar, 25, sid)
+                        db.AddParameter("@ay", MySql.Data.MySqlClient.MySqlDbType.Int32, 11, CurrentAcadYear)
+                        db.OpenConnection()
+                        db.Command.ExecuteNonQuery()
+                    End Using
                 End If
             End If
         Catch ex As Exception
