@@ -221,6 +221,24 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
+    Public Sub ClassSubjectsListHasNoPageWithoutSubjects()
+        ' Subjects are added one at a time, so one count puts the last subject just past the page's end.
+        For n As Integer = 4 To 45
+            TestDb.Exec($"INSERT INTO subjects (id, subject_title, sections_id) VALUES ({n}, 'Subject {n}', 1); INSERT INTO subject_offers (subjects_id, classes_id, ay_id, series_id, subject_type_id, coef) VALUES ({n}, 1, 1, 1, 1, 1)", DbName)
+            If n < 30 Then Continue For
+            Using cs As New Printting.CSubjects With {.all = False, .cls = 1, .ser = 1, .strm = 1}
+                cs.PrintSubjects()
+                Dim pg = Pages(Sub(s, e)
+                                   cs.Summary(s, e)
+                                   ' A page that continues the class resumes at a subject still to print.
+                                   If e.HasMorePages Then Assert.True(CInt(Field(cs, "cSRec")) < CType(Field(cs, "DT"), DataTable).Rows.Count, $"{n} subjects")
+                               End Sub)
+                Assert.InRange(pg.Count, 1, 2)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub GeneralStatisticsPerClass()
         Using ps As New PrintStatistics With {.StatType = "Seq"}
             ps.PrintStat()
