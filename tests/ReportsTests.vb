@@ -221,6 +221,26 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
+    Public Sub ResultSheetPrintedFromItsPreviewNumbersPagesFromOne()
+        TestDb.Exec("INSERT INTO students (snum, sname, gender_id) SELECT CONCAT('R', seq), CONCAT('PUPIL ', seq), 1 FROM seq_1_to_60;" &
+            "INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) SELECT CONCAT('R', seq), 1, 1, 1, 1 FROM seq_1_to_60;" &
+            "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, coef, seq1, seq2) SELECT 1, CONCAT('R', seq), 1, 1, 4, 12, 14 FROM seq_1_to_60", DbName)
+        Using rs As New Printting.ResultSheets With {.cls = 1, .ser = 1, .strm = 1, .subj = 1}
+            rs.PrintResultSheet()
+            Dim count As Integer = Pages(AddressOf rs.ResultSheet).Count   ' the preview
+            Assert.True(count > 1)
+            Dim n As Integer = 0
+            ' Printing from the preview renders the sheet again: its footers read Page 1, 2, ... of the same total.
+            Pages(Sub(s, e)
+                      n += 1
+                      Assert.Equal(n, CInt(Field(rs, "CurrentPage")))
+                      rs.ResultSheet(s, e)
+                  End Sub)
+            Assert.Equal(count, n)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClassSubjectsListHasNoPageWithoutSubjects()
         ' Subjects are added one at a time, so one count puts the last subject just past the page's end.
         For n As Integer = 4 To 45
