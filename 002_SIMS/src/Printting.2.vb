@@ -93,8 +93,7 @@ Partial Public Class Printting
             ' inches.
             printDocument1.DefaultPageSettings.PaperSize = New PaperSize("A4", 830, 1150)
             printDocument1.PrinterSettings = printDialog1.PrinterSettings
-            ' Each call adds another PrintPage handler to the same document, so a second call on
-            ' one instance would draw every page twice.
+            RemoveHandler printDocument1.PrintPage, AddressOf ReportCard
             AddHandler printDocument1.PrintPage, AddressOf ReportCard
             printDocument1.DocumentName = "Sequence - " & DBmodule.CurrentSeq & " Report Card__" & DBmodule.Dlookup("academic_year", "acadyears", "id=" & DBmodule.CurrentAcadYear, False)
             Try
@@ -148,7 +147,11 @@ Partial Public Class Printting
                                     printDocument1.PrintController = New StandardPrintController
                                     printDocument1.Print()
                                 Else
-                                    CType(printDocument1, pdfPrintDocument).print()
+                                    Dim myp As New pdfPrintDocument
+                                    AddHandler myp.PrintPage, AddressOf ReportCard
+                                    myp.PrinterSettings = printDocument1.PrinterSettings
+                                    myp.PrinterSettings.PrintFileName = "test.pdf"
+                                    myp.print()
                                 End If
                             End If
 
