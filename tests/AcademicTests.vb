@@ -339,6 +339,9 @@ Public Class AcademicTests
         Using p As New PrintSyllabusCoverage With {.IsSeq = True, .rat = sc.rats, .labs = sc.labs, .subjList = " AND subjects_id IN (1) "}
             Quietly(Sub() p.PrintStat())
             Assert.Equal(1, CType(p.GetType.GetField("TB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), DataTable).Rows.Count)
+            ' Printing again with no subject picked finds the same rows.
+            Quietly(Sub() p.PrintStat())
+            Assert.Equal(1, CType(p.GetType.GetField("TB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), DataTable).Rows.Count)
         End Using
         ' A department is listed (Mono selects the new row before its cells are filled).
         Exec("INSERT INTO dept (nm, section_id, hod) VALUES ('Sciences', 1, 'T0001')")

@@ -288,6 +288,8 @@ Public Class MarksTests
         Dim f As New StudentResultSummary
         TestDb.WithDialogs(Sub() f.TerminalStatsLoad(Nothing, Nothing))
         Dim g As DataGridView = CType(f.Controls.Find("dataGridView1", True)(0), DataGridView)
+        ' The class's header row names the class.
+        Assert.Equal("Form 1 A", g.Rows(0).Cells(1).FormattedValue.ToString)
         Dim s1 As String = String.Join("|", g.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(1).FormattedValue.ToString = "S1").Cells.Cast(Of DataGridViewCell).Select(Function(c) c.FormattedValue.ToString))
         ' Seq 1: (12x3 + 16x2)/5; Exam 1: (10x3 + 8x2)/5.
         Assert.EndsWith("|13.60|14.00|9.20|11.50", s1)

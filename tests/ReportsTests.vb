@@ -260,10 +260,14 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub GeneralStatisticsPerClass()
+        ' A deleted student counts in no enrolment figure.
+        TestDb.Exec("INSERT INTO students (snum, UID, sname, gender_id, dob, del) VALUES ('S4', 'U4', 'DAN', 1, '2010-07-08', 1);" &
+            "INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES ('S4', 1, 1, 1, 1)", DbName)
         Using ps As New PrintStatistics With {.StatType = "Seq"}
             ps.PrintStat()
             Assert.Single(Pages(AddressOf ps.StatisticPage, True))
             Dim r As DataRow = CType(Field(ps, "Classes"), DataTable).Rows(0)
+            Assert.Equal("2|1|3", String.Join("|", r(3), r(4), r(5)))
             Assert.Equal("3", r(8).ToString())
             Assert.Equal("2", r(14).ToString())
         End Using
