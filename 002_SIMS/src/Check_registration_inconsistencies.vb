@@ -50,7 +50,7 @@ Public Partial Class Check_registration_inconsistencies
                         ' INSERT IGNORE skips rows that collide with an existing key, so rerunning
                         ' Resolve only fills gaps.
                         strSQL = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES ({0}, {1}, '{2}', {3}, {4})"
-                        strSQL = String.Format(strSQL, dt.Rows(i)(0), CurrentAcadYear, dtInsert.Rows(y)(0), dt.Rows(i)(1), dt.Rows(i)(3).ToString)
+                        strSQL = String.Format(strSQL, dt.Rows(i)(0), CurrentAcadYear, dtInsert.Rows(y)(0), dt.Rows(i)(1), dt.Rows(i)(3).ToString.Replace(",", "."))
 
                         db.ExecuteTransaction(strSQL)
                     Next
