@@ -116,6 +116,15 @@ Public Class AcademicTests
         del()
         Assert.Equal(1, Q("SELECT COUNT(*) FROM class_series"))
         Assert.Equal(1, lv.Items.Count)
+        ' With "/*" a class goes with its students' registrations; a hidden class stays unlisted.
+        Register("S2", 2)
+        lv.Items(0).Selected = True
+        typed = "admin/*"
+        Quietly(Sub() mf._classesControl.DeleteClass(Nothing, Nothing))
+        Assert.Equal(0, Q("SELECT COUNT(*) FROM registration"))
+        Exec("INSERT INTO class_series (classes_id, series_id, streams_id, visible) VALUES (1, 1, 2, 0)")
+        mf._classesControl.LoadClasses()
+        Assert.Equal(0, lv.Items.Count)
     End Sub
 
     <Fact>
