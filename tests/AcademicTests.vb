@@ -151,6 +151,17 @@ Public Class AcademicTests
         Assert.Equal(15, Q("SELECT seq1 FROM results WHERE subjects_id=2 AND registration_students_snum='S1'"))
         Assert.Equal(12, Q("SELECT seq1 FROM results WHERE subjects_id=2 AND registration_students_snum='S2'"))
         Assert.Equal(13, Q("SELECT seq2 FROM results WHERE subjects_id=2 AND registration_students_snum='S1'"))
+        ' Copying a subject of coefficient 1.5 to Form 2 also works where the decimal separator is a comma.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        Dim ct As New CopySubjectsTo With {.SubjID = 2, .SubjCoef = 1.5F, .SubjStatus = 1, .SubjType = 1}
+        Try
+            Save(ct, Sub() ct.DataGridView1CellClick(Nothing, New DataGridViewCellEventArgs(0, 1)), "button2")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.True(ct.Ok)
+        Assert.Equal(1.5D, CDec(TestDb.Scalar("SELECT coef FROM subject_offers WHERE classes_id=2 AND subjects_id=2", name)))
     End Sub
 
     <Fact>
