@@ -162,6 +162,17 @@ Public Class AcademicTests
         End Try
         Assert.True(ct.Ok)
         Assert.Equal(1.5D, CDec(TestDb.Scalar("SELECT coef FROM subject_offers WHERE classes_id=2 AND subjects_id=2", name)))
+        ' Moving English into French: a student with no French row keeps English's marks in French.
+        Exec("DELETE FROM results WHERE subjects_id=2 AND registration_students_snum='S2'")
+        Dim mv As New Subject_Merge With {.cls = 1, .ser = 1}
+        Quietly(Sub()
+                    mv.Show()
+                    Ctl(Of ComboBox)(mv, "comboBox1").SelectedValue = 1
+                    Ctl(Of ComboBox)(mv, "comboBox2").SelectedValue = 2
+                    mv.MergeSubjectsAndDeleteSouceSubjectToolStripMenuItemClick(Nothing, Nothing)
+                End Sub)
+        Assert.Equal(0, Q("SELECT COUNT(*) FROM results WHERE subjects_id=1"))
+        Assert.Equal(12, Q("SELECT seq1 FROM results WHERE subjects_id=2 AND registration_students_snum='S2' AND classes_id=1"))
     End Sub
 
     <Fact>
@@ -308,6 +319,11 @@ Public Class AcademicTests
             Assert.InRange(right, 700, 826)
             Assert.InRange(bottom, 1000, 1168)
         End Using
+        ' French joined across both classes, two days a week, takes its two days in each class.
+        Exec("DELETE FROM class_teachers; UPDATE subject_offers SET dpw=2 WHERE subjects_id=2; INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id, ppd, dpw) VALUES (2, 2, 1, 1, 1, 2);" &
+             "INSERT INTO concurrent_subjects (gid, cls, ser, strm, subj) VALUES (1, 1, 1, 1, 2), (1, 2, 1, 1, 2)")
+        Quietly(Sub() tt = New TimeTableControl().Generate(1))
+        Assert.Equal(4, tt.Select("Subject=2").Length)
     End Sub
 
     <Fact>
