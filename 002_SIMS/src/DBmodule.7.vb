@@ -133,8 +133,8 @@ Partial Module DBmodule
             For j = lb To ub
                 ' Each percent is turned into a literal SQL column such as "25 as seq1percent". A
                 ' comma decimal from the current culture is changed to a point so it does not
-                ' split the select list.
-                s.Add(dt.Rows(0)(fl(j)).ToString.Replace(",", ".") + " as " + fl(j))
+                ' split the select list. A NULL percent is selected as NULL.
+                s.Add(If(IsDBNull(dt.Rows(0)(fl(j))), "NULL", dt.Rows(0)(fl(j)).ToString.Replace(",", ".")) + " as " + fl(j))
             Next
             Return Join(s.ToArray, ",")
         Else
