@@ -115,6 +115,7 @@ Public Class OnlineTests
     <Fact>
     Public Sub ActivationRegistersTheSchoolAndUploadsItsProfile()
         SchlnameStr = "en*GHS ONLINE|fr*LYCEE EN LIGNE"
+        AyLock = False  ' the profile's acadyear_lock
         Using hub As New UploadLists
             hub.Show()
             CType(hub.Controls.Find("onlineRegistration1", True)(0), OnlineRegistration).Button2Click(Nothing, Nothing)
@@ -122,6 +123,7 @@ Public Class OnlineTests
         End Using
         Assert.Equal(PortalUrl & "@1001", LicCrypt.Decrypt(Local("SELECT val FROM settings WHERE id = 76"), "abcdefgh"))
         Assert.Equal(SchlnameStr, OnPortal("SELECT schoolname FROM school WHERE school_id = '1001'"))
+        Assert.Equal("0", OnPortal("SELECT aylock FROM school WHERE school_id = '1001'").ToString())
     End Sub
 
     <Fact>

@@ -208,6 +208,7 @@ Public Class ReportsTests
         TestDb.Exec("INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2); UPDATE registration SET class_series_streams_id = 2 WHERE students_snum = 'S3'", DbName)
         Using cl As New ClassLists
             cl.classes = New List(Of String) From {"1-1-1", "1-1-2", "1-1-3"}
+            cl.cls = 1 : cl.ser = 1 : cl.strm = 1   ' the first class of the list, as Print_Class_List sets them
             cl.colRat = New Hashtable From {{"serial", 2}, {"uniqueID", 5}, {"regnum", 4}, {"gender", 2}, {"status", 2}, {"dob", 5}}
             cl.AcadYear = 1
             For j As Integer = 0 To 5
