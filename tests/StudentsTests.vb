@@ -253,6 +253,17 @@ Public Class StudentsTests
         ps.Show()
         C(Of TextBox)(ps, "textBox1").Text = "12"
         Assert.Equal(Money(31500), C(Of DataGridView)(ps, "dataGridView1").Rows(0).Cells(3).Value)
+        ' The added charge deleted from its menu: the fees and the balance follow at once.
+        Dim v As New View_Fee_Charge With {.sid = "S1"}
+        v.Show()
+        RemoveHandler answerer.Tick, AddressOf AnswerDialogs  ' the confirmation is typed before it is answered
+        AddHandler answerer.Tick, Sub() Application.OpenForms.OfType(Of ConfirmDelete).ToList.ForEach(Sub(d) C(Of TextBox)(d, "textBox1").Text = "Ok")
+        AddHandler answerer.Tick, AddressOf AnswerDialogs
+        answers = {"Delete"}
+        v.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, C(Of DataGridView)(v, "datagridview1").Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(4).Value < 1).Index))
+        v.DeleteChargeToolStripMenuItemClick(Nothing, Nothing)
+        Assert.Equal(58000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
+        Assert.Equal(26500D, Q("SELECT bal FROM students WHERE snum='S1'"))
     End Sub
 
     <Fact>
