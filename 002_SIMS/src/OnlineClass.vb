@@ -280,7 +280,7 @@ Public Class OnlineClass
                                     myOnlineExpireDate = result("school")("expire_date").ToString
                                     myOnlineExpired = result("school")("exp").ToString
                                     Dim strr As String = result("school")("schoolname").ToString
-                                    If result("school")("backup_time") IsNot Nothing Then
+                                    If result("school")("backup_time") IsNot Nothing AndAlso result("school")("backup_time").ToString <> "null" Then
                                         myLastOnlineBackup = Date.Parse(result("school")("backup_time").ToString)
                                     End If
                                     ' schoolname is a "|"-separated list of "*"-separated pairs,
@@ -1114,7 +1114,7 @@ Public Class OnlineClass
                                     Dim genderUpd As String = ""
                                     ' gender_id is changed only when the sex value is found within
                                     ' "12". Otherwise the stored gender stays as it is.
-                                    If rec.ContainsKey("sex") AndAlso rec("sex") IsNot Nothing AndAlso "12".Contains(rec("sex")) Then
+                                    If rec.ContainsKey("sex") AndAlso rec("sex") IsNot Nothing AndAlso rec("sex").ToString <> "" AndAlso "12".Contains(rec("sex")) Then
                                         genderUpd = ", gender_id=" & rec("sex")
                                     End If
                                     ' The UID clause and the @5 parameter use the same condition,
