@@ -86,6 +86,10 @@ Public Class SchemaTests
             ' The report card settings hold the year's classes, as "All Years Report Settings" fills them.
             Assert.Equal("10", q("SELECT COUNT(*) FROM classesx INNER JOIN profile ON (ayx = currentyear)"))
             Assert.Equal("3.0.0 3 7 1", q("SELECT CONCAT_WS(' ', version, (SELECT COUNT(*) FROM term), (SELECT COUNT(*) FROM security_question), (SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'subject_offers' AND COLUMN_NAME = 'ex3percent')) FROM profile WHERE id = 1"))
+            ' A photo left in the school database moves to its "_pictures" database, where SIMS now reads it.
+            TestDb.Exec("INSERT INTO students (snum, photo) VALUES ('S1', x'FFD8FF')", Name)
+            DB_Structure.TransferPic()
+            Assert.Equal("1 0", q("SELECT CONCAT_WS(' ', (SELECT COUNT(*) FROM " & Name & "_pictures.students WHERE photo IS NOT NULL), (SELECT COUNT(*) FROM students WHERE photo IS NOT NULL))"))
         Finally
             t.Dispose()
             DropDatabases()
