@@ -38,6 +38,7 @@ Partial Public Class Printting
                     i = 0
                     prevsub = CInt(0)
                     pos = 0
+                    DS4R.Tables.Clear()
                     If L.DataReader.HasRows Then
                         While L.DataReader.Read
                             ' Rows arrive grouped by the ORDER BY subjects_id, so a change of
