@@ -331,7 +331,7 @@ Module DB_Structure
                                     Dim students As DataTable = getdatatable(sqlt, "", True, 0)
                                     For j As Integer = 0 To students.Rows.Count - 1
                                         sqlr = "INSERT IGNORE INTO results (subjects_id, registration_acadyears_id, registration_students_snum, classes_id, coef) VALUES ({0}, {1}, '{2}', {3}, {4})"
-                                        sqlr = String.Format(sqlr, subjects.Rows(i).Item(0), CurrentAcadYear, students.Rows(j).Item(0).ToString.Replace("'", "''"), subjects.Rows(i).Item(1), subjects.Rows(i).Item(3).ToString)
+                                        sqlr = String.Format(sqlr, subjects.Rows(i).Item(0), CurrentAcadYear, students.Rows(j).Item(0).ToString.Replace("'", "''"), subjects.Rows(i).Item(1), subjects.Rows(i).Item(3).ToString.Replace(",", "."))
                                         LNCon.ExecuteTransaction(sqlr)
                                     Next
                                 Next
