@@ -133,9 +133,8 @@ Public Partial Class ID_Designer
                         Try
                             Dim imageBytes() As Byte = TryCast(_db.DataReader("img"), Byte())
                             If imageBytes IsNot Nothing Then
-                                Using stream As Stream = New MemoryStream(imageBytes)
-                                    ob.img = Image.FromStream(stream)
-                                End Using
+                                Dim stream As Stream = New MemoryStream(imageBytes)
+                                ob.img = Image.FromStream(stream)
                             End If
                         Catch ex As Exception
 
