@@ -2160,10 +2160,13 @@ Public Class OnlineClass
                 Using cmd As New MySqlCommand
                     cmd.Connection = cn
                     cn.Open()
-                    ' A failure here also aborts the backup, because this step shares the Try with
-                    ' the export.
+                    ' This needs privilege for a server-wide variable. If it fails, the backup goes
+                    ' on without it.
                     cmd.CommandText = "SET GLOBAL max_allowed_packet=1024*1024*1024*1024*1024"
-                    cmd.ExecuteNonQuery()
+                    Try
+                        cmd.ExecuteNonQuery()
+                    Catch ex As Exception
+                    End Try
                     cn.Close()
                 End Using
             End Using
