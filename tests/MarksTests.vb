@@ -180,6 +180,17 @@ Public Class MarksTests
         CType(sc.Controls.Find("numericUpDown1", True)(0), NumericUpDown).Value = 3
         Assert.True(sc.Controls.Find("button3", True)(0).Enabled) ' a section can be added
         Assert.Equal("1|1|3", MarksDb.Value("SELECT GROUP_CONCAT(val ORDER BY id SEPARATOR '|') FROM settings WHERE id IN (72, 57, 73)"))
+
+        ' The report card's signature titles (47 English‡French; 53 a plain value of older code): the English half changes.
+        TestDb.Exec("REPLACE INTO settings (id, val) VALUES (47, 'PRINCIPAL‡Chef d''établissement'), (53, 'Class master')", MarksDb.Name)
+        Dim ars As New AdvancedReportSettings
+        ars.AdvancedReportSettingsLoad(Nothing, Nothing)
+        CType(MarksDb.Field(ars, "textBox1"), TextBox).Text = "HEADMASTER" : CType(MarksDb.Field(ars, "textBox2"), TextBox).Text = "FORM MASTER"
+        Assert.Empty(TestDb.WithDialogs(Sub() ars.Button4Click(Nothing, Nothing)))
+        Assert.Equal("HEADMASTER|FORM MASTER", HeadTeacher("") & "|" & ClassMasterTitle(""))
+        DBmodule.lng = "fr"
+        Assert.Equal("Chef d'établissement", HeadTeacher(""))
+        DBmodule.lng = "en"
         DBmodule.LoggedIn = False
     End Sub
 
