@@ -630,10 +630,8 @@ Partial Public Class Student
 							Dim img = TryCast(cmd.DataReader("photo"), Byte())
 
 							If img IsNot Nothing Then
-								Using ms = New MemoryStream(img)
-									pictureBox1.Image = Image.FromStream(ms)
-									pictureBox1.Tag = 1
-								End Using
+								pictureBox1.Image = Image.FromStream(New MemoryStream(img))
+								pictureBox1.Tag = 1
 								button4.Enabled = True
 								button5.Enabled = True
 							Else
@@ -675,10 +673,8 @@ Partial Public Class Student
 						Dim img = TryCast(cmd.DataReader("photo"), Byte())
 						
 						If img IsNot Nothing Then
-							Using ms = New MemoryStream(img)
-								pictureBox1.Image = Image.FromStream(ms)
-								pictureBox1.Tag = 1
-							End Using
+							pictureBox1.Image = Image.FromStream(New MemoryStream(img))
+							pictureBox1.Tag = 1
 							button4.Enabled = True
 							button5.Enabled = True
 						Else
