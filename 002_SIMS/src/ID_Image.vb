@@ -663,9 +663,7 @@ Public Module ID_Image
                             Dim ph As Byte() = TryCast(LN.DataReader("photo"), Byte())
 
                             If ph IsNot Nothing Then
-                                Using ms As New MemoryStream(ph)
-                                    im = Image.FromStream(ms)
-                                End Using
+                                im = Image.FromStream(New MemoryStream(ph))
                             Else
                                 im = New Bitmap(100, 100)
                                 ReadPic(sid)
@@ -676,9 +674,7 @@ Public Module ID_Image
                                 Dim ph As Byte() = TryCast(LN.DataReader("photo"), Byte())
 
                                 If ph IsNot Nothing Then
-                                    Using ms As New MemoryStream(ph)
-                                        im = Image.FromStream(ms)
-                                    End Using
+                                    im = Image.FromStream(New MemoryStream(ph))
                                 End If
                             End If
                         End If
@@ -717,10 +713,7 @@ Public Module ID_Image
                     Dim ph As Byte() = TryCast(LN.DataReader("photo"), Byte())
 
                     If ph IsNot Nothing Then
-                        Using ms As New MemoryStream(ph)
-
-                            im = Image.FromStream(ms)
-                        End Using
+                        im = Image.FromStream(New MemoryStream(ph))
                     Else
                         ' A row with no photo gives a blank 100x100 image. With no row at all, im
                         ' is left unchanged.
