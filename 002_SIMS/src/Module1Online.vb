@@ -281,7 +281,10 @@ Public Module Module1Online
                         .Connection = conn
                         conn.Open()
                         cmd.CommandText = "SET GLOBAL max_allowed_packet=1024*1024*1024*1024*1024"
-                        cmd.ExecuteNonQuery()
+                        Try
+                            cmd.ExecuteNonQuery()
+                        Catch ex As Exception
+                        End Try
                         conn.Close()
                     End With
                 End Using
