@@ -363,7 +363,10 @@ Module DB_Structure
                             myCommand.Connection = myconct
                             myconct.Open()
                             myCommand.CommandText = "SET GLOBAL max_allowed_packet=1024*1024*1024*1024*1024"
-                            myCommand.ExecuteNonQuery()
+                            Try
+                                myCommand.ExecuteNonQuery()
+                            Catch ex As Exception
+                            End Try
                             myconct.Close()
                         End Using
                     End Using
