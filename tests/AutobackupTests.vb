@@ -56,6 +56,23 @@ Public Class AutobackupTests
         Assert.Equal("", XModule.ErrorMsg)
         Assert.True(IO.File.Exists(Path.Combine(folder, db, "SIMS Auto backup_1.bkp")))
         Assert.InRange(XModule.LastBackupTime(file), Now.AddMinutes(-2), Now)
+        ' Create Backup in the tray menu forces a full backup of every school database of the next pass, though none is due.
+        Dim db2 As String = School("ab_simsdb_full2", 61)
+        XModule.CreateBackup(db2)
+        SaveSettings.SettingsFile = Path.Combine(folder, "sims.simsettings")
+        IO.File.WriteAllText(SaveSettings.SettingsFile, "<config><Settings><server>127.0.0.1</server><uid>sims</uid><pwd>" & LicCrypt.Encrypt("sims", "abcdefgh") &
+            "</pwd><db>" & db & "</db><bkt>2:30 PM</bkt><bkl>" & folder & "</bkl></Settings></config>")
+        XModule.RunBackup = True
+        XModule.AppOpen = True
+        XModule.RunRoutine()
+        Dim t0 As Date = Now
+        While Not (IO.File.Exists(Path.Combine(folder, db, "SIMS Auto backup_2.bkp")) AndAlso IO.File.Exists(Path.Combine(folder, db2, "SIMS Auto backup_1.bkp"))) AndAlso Now < t0.AddSeconds(90)
+            Threading.Thread.Sleep(200)
+        End While
+        XModule.AppOpen = False
+        Assert.True(XModule.Bth.Join(30000))
+        Assert.True(IO.File.Exists(Path.Combine(folder, db, "SIMS Auto backup_2.bkp")))
+        Assert.True(IO.File.Exists(Path.Combine(folder, db2, "SIMS Auto backup_1.bkp")))
     End Sub
 
     <Fact>
