@@ -166,8 +166,9 @@ Public Class AdminTests
 
     <Fact>
     Public Sub RepairWizardRestoresTheBackupProgramsFullAndHourlyFiles()
-        Dim tables As New Text.StringBuilder("CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, sname VARCHAR(60)); CREATE TABLE simsuser (uhost VARCHAR(60), uname VARCHAR(60), upass VARCHAR(60));")
-        For i As Integer = 1 To 79
+        Dim tables As New Text.StringBuilder("CREATE TABLE students (snum VARCHAR(20) PRIMARY KEY, sname VARCHAR(60)); CREATE TABLE simsuser (uhost VARCHAR(60), uname VARCHAR(60), upass VARCHAR(60));" &
+            "CREATE TABLE acadyears (id INT PRIMARY KEY, academic_year VARCHAR(20)); INSERT INTO acadyears VALUES (1,'2024/2025'); CREATE TABLE profile (id INT PRIMARY KEY, currentyear INT); INSERT INTO profile VALUES (1,1);")
+        For i As Integer = 1 To 77
             tables.Append("CREATE TABLE t" & i & " (id INT);")
         Next
         UseDb("admin_restore_simsdb", tables.ToString & "INSERT INTO students VALUES ('S1','Ann')")
