@@ -161,12 +161,6 @@ Partial Public Class AcadClassesPanel
         End Try
     End Sub
 
-    Private Shared Function LoadImageCopy(ByVal path As String) As Drawing.Image
-        Using img As Drawing.Image = Drawing.Image.FromFile(path)
-            Return New Drawing.Bitmap(img)
-        End Using
-    End Function
-
     Public Sub ComboBox5SelectionChangeCommitted(sender As Object, e As EventArgs)
         DBmodule.ChangeViews(sender, listView3)
     End Sub

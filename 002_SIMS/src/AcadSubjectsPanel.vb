@@ -270,35 +270,30 @@ Public Partial Class AcadSubjectsPanel
 			End If
 		End If
 	End Sub
-	Private Function LoadThemeImage(path As String) As Image
-		Using img As Image = Image.FromFile(path)
-			Return New Bitmap(img)
-		End Using
-	End Function
 	Private Sub SetTheme
 		Try
 			imageList1.Images.Clear
 			imageList2.Images.Clear
-			imageList2.Images.Add(LoadThemeImage(imloc & "user.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "education.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "user.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "education.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "240.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "240.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "013.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "013.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "337.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "337.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "system folder.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "system folder.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "031.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "031.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "um.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "um.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "uf.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "uf.png"))
-			imageList2.Images.Add(LoadThemeImage(imloc & "bursar.png"))
-			imageList1.Images.Add(LoadThemeImage(imloc & "bursar.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "user.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "education.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "user.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "education.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "240.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "240.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "013.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "013.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "337.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "337.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "system folder.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "system folder.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "031.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "031.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "um.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "um.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "uf.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "uf.png"))
+			imageList2.Images.Add(LoadImageCopy(imloc & "bursar.png"))
+			imageList1.Images.Add(LoadImageCopy(imloc & "bursar.png"))
 			
 			listView4.BackColor = DBmodule.clor
 		Catch ex As Exception

@@ -599,6 +599,12 @@ que:
 
         End Using
     End Sub
+    ''' <summary>A copy of the image in the file, so that the file is not left locked.</summary>
+    Public Function LoadImageCopy(ByVal path As String) As Image
+        Using img As Image = Image.FromFile(path)
+            Return New Bitmap(img)
+        End Using
+    End Function
     ''' <summary>
     ''' Staff photos are looked up by uname here, while SaveImage and SaveImageX write them by
     ''' tnum. Returns Nothing when there is no row, when the photo column is DBNull, or after an
