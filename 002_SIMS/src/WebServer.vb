@@ -86,7 +86,10 @@ Public Class WebServer
                 Next
                 If Not exists Then
                     ClientList.Add(New ClientInfo(remoteEndPoint.Address.ToString()))
-                    Dim thisHostEnt As IPHostEntry = Dns.GetHostEntry(remoteEndPoint.Address.ToString())
+                    Try
+                        Dim thisHostEnt As IPHostEntry = Dns.GetHostEntry(remoteEndPoint.Address.ToString())
+                    Catch dnsEx As SocketException
+                    End Try
                 End If
 
                 Dim ReceiveBuffer As Byte() = New Byte(10024) {}
@@ -150,7 +153,7 @@ Public Class WebServer
                     If ht.ContainsKey("database") Then
                         Dim dbn As String = ht("database").ToString()
                         dbn = dbn.Trim()
-                        If dbn.Length > 0 Then
+                        If dbn.Length > 0 AndAlso dbn.IndexOfAny(New Char() {";"c, """"c, "'"c}) < 0 Then
                             dbname = dbn
                         End If
 
@@ -174,7 +177,7 @@ Public Class WebServer
                             dtschools.Columns.Add("schoolname")
 
                             For i As Integer = 0 To tbl.Rows.Count - 1
-                                If Not TableExists("profile", "sch_name", "") Then
+                                If Not TableExists("profile", "sch_name", tbl.Rows(i)(0).ToString()) Then
                                     Continue For
                                 End If
                                 Dim schname As DataTable = getdatatable("SELECT sch_name FROM profile WHERE id = 1;", tbl.Rows(i)(0), False, 0)
@@ -293,7 +296,7 @@ Public Class WebServer
                             msg = DT2JSON(dt1)
                             msg = "{ ""Result"": ""OK"" , ""Rows"": " & msg & " }"
                         Catch ex As Exception
-                            MessageBox.Show(ex.Message & vbNewLine & query, "Get Datatable Error")
+                            System.Diagnostics.Debug.WriteLine(ex.Message & vbNewLine & query)
                             msg = "{ ""Result"": ""error"" , ""Message"": """ & ex.Message & """ }"
                         End Try
                     End Using
@@ -346,6 +349,13 @@ Public Class WebServer
 
                 mySocket.Close()
             Catch ex As Exception
+                Dim errSocket As Socket = TryCast(client, Socket)
+                If errSocket IsNot Nothing Then
+                    Dim errMsg As String = "{ ""Result"": ""error"" , ""Message"": """ & JSON_str(ex.Message) & """ }"
+                    SendHeader("HTTP/1.1", "", errMsg.Length, "200 OK", errSocket)
+                    SendToBrowser(errMsg, errSocket)
+                    errSocket.Close()
+                End If
             End Try
         End Sub
 
@@ -409,6 +419,8 @@ Public Class WebServer
             For i = 0 To str.Length - 1
                 c = AscW(str.Chars(i))
                 Select Case c
+                    Case 34, 92
+                        sb.Append("\" & ChrW(c))
                     Case 32 To 159
                         sb.Append(ChrW(c))
                     Case 0 To 31
