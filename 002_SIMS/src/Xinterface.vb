@@ -24,7 +24,9 @@ Public Module Xinterface
         f.ShowDialog()
         ' The answer is whatever ConfirmDelete stored in its Tag before closing, converted to
         ' String here.
-        Return f.Tag
+        Dim r As Object = f.Tag
+        f.Dispose()
+        Return r
     End Function
 
     ''' <summary>
@@ -41,6 +43,7 @@ Public Module Xinterface
         If title <> "" Then f.Text = title
         ' ShowDialog is modal, so this call returns only once delaybox has closed.
         f.ShowDialog()
+        f.Dispose()
         Return 1
     End Function
 
