@@ -99,6 +99,10 @@ Public Class Barcodes
                 End Try
             Next
 
+            G1.Dispose()
+            CodePen.Dispose()
+            font.Dispose()
+            brush.Dispose()
             Return cimg
         End Function
     End Class
@@ -164,7 +168,7 @@ Public Class Barcodes
             bitsCode.Add("11010001110")
             bitsCode.Add("11000101110")
             bitsCode.Add("11011101000")
-            bitsCode.Add("11011100011")
+            bitsCode.Add("11011100010")
             bitsCode.Add("11011101110")
             bitsCode.Add("11101011000")
             bitsCode.Add("11101000110")
@@ -290,6 +294,10 @@ Public Class Barcodes
                 End Try
             Next
             '
+            G1.Dispose()
+            codePen.Dispose()
+            font.Dispose()
+            brush.Dispose()
             Return cimg
         End Function
     End Class
@@ -330,7 +338,7 @@ Public Class Barcodes
 
 
             ' Add check if code (12) is good
-            If Not ((Code.Length = 12) And IsNumeric(Code.Replace(".", "_").Replace(",", "_"))) Then
+            If Not ((Code.Length = 12) And IsNumeric(Code.Replace(".", "_").Replace(",", "_")) And Code Like "############") Then
                 ' Dots and commas are swapped for "_" so that IsNumeric rejects decimal or grouped
                 ' numbers.
                 Dim bmp As New Bitmap(440, 200)
@@ -342,7 +350,10 @@ Public Class Barcodes
                 center_format.Alignment = StringAlignment.Center
                 center_format.LineAlignment = StringAlignment.Center
 
-                gr.DrawString("Code must be of 12 digits", New Font("Arial", 24), Brushes.Red, New Rectangle(0, 0, 440, 200), center_format)
+                Using errFont As New Font("Arial", 24)
+                    gr.DrawString("Code must be of 12 digits", errFont, Brushes.Red, New Rectangle(0, 0, 440, 200), center_format)
+                End Using
+                gr.Dispose()
                 Return bmp
 
             End If
@@ -404,12 +415,12 @@ Public Class Barcodes
                 ' per bit.
                 If (cpt = 0) Or (cpt = 2) Or (cpt = 46) Or (cpt = 48) Or (cpt = 92) Or (cpt = 94) Then
                     If (bWrite(cpt) = 1) Then
-                        G1.FillRectangle(Brushes.Black, position, 0, 4, 40)
+                        G1.FillRectangle(Brushes.Black, position, 0, 1, 40)
                         position += 1
                     End If
                 Else
                     If (bWrite(cpt) = 1) Then
-                        G1.FillRectangle(Brushes.Black, position, 0, 4, 30)
+                        G1.FillRectangle(Brushes.Black, position, 0, 1, 30)
                         position += 1
                     Else
                         position += 1
@@ -417,6 +428,8 @@ Public Class Barcodes
                 End If
             Next
             G1.Flush()
+            G1.Dispose()
+            font.Dispose()
             '================
             Return cimg
         End Function
