@@ -123,6 +123,7 @@ Public Partial Class buildinFunctions
     ''' its table. The Close button also ends up here.
     ''' </summary>
     Sub BuildinFunctionsFormClosing(sender As Object, e As FormClosingEventArgs)
+        If e.CloseReason <> CloseReason.UserClosing Then Return
         Hide()
         e.Cancel = True
     End Sub
