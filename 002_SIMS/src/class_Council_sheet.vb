@@ -171,6 +171,12 @@ Public Class class_Council_sheet : Implements IDisposable
         Return str
     End Function
 
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each d As IDisposable In items
+            If d IsNot Nothing Then d.Dispose()
+        Next
+    End Sub
+
     ''' <summary>
     ''' PrintPage handler, run once per page. ci is the class being printed and StudSN the first
     ''' student row for this page; both carry over between calls. Every call reloads the class data
@@ -222,11 +228,12 @@ Public Class class_Council_sheet : Implements IDisposable
         e_p(2) = e_avg.Rows(0)("ex2")
         e_p(3) = e_avg.Rows(0)("ex3")
 
-        ' A zero width hides that exam column. cw and label are fields, so the change persists for
-        ' every later page and class.
-        If e_p(1) = 0 Then cw(6) = 0
-        If e_p(2) = 0 Then cw(10) = 0
-        If e_p(3) = 0 Then cw(14) = 0
+        ' A zero width hides that exam column. cw and label are fields, so each page sets them
+        ' again for its class, and the Name width is recomputed below.
+        cw(1) = -1
+        If e_p(1) = 0 Then cw(6) = 0 Else cw(6) = 40 : label(6) = "Exam1"
+        If e_p(2) = 0 Then cw(10) = 0 Else cw(10) = 40 : label(10) = "Exam2"
+        If e_p(3) = 0 Then cw(14) = 0 Else cw(14) = 40 : label(14) = "Exam3"
 
         ReadClassData(CT.Rows(ci)(5), seq, subser)
 
@@ -277,8 +284,8 @@ Public Class class_Council_sheet : Implements IDisposable
 
         ' The width left after the fixed columns and both margins goes to the column marked -1
         ' (Name). Example: with every column shown the fixed widths total 870, so a re.Width of
-        ' 1000 leaves 1000 - 40 - 870 = 90. Once resolved, that width is positive and is kept as
-        ' fixed for later pages.
+        ' 1000 leaves 1000 - 40 - 870 = 90. Each page sets it back to -1 first, so it follows the
+        ' columns shown for that class.
         amt_width = re.Width - (2 * PM) - amt_width
 
         For i As Integer = 0 To cw.Length - 1
@@ -432,6 +439,7 @@ Public Class class_Council_sheet : Implements IDisposable
             If y > re.Height AndAlso StudSN < DT.Rows.Count - 1 Then
                 e.HasMorePages = True
                 StudSN = r + 1
+                DisposeAll(fnt, fnt1, Zap, MyPen, collection, schoolFnt, fnt8, fnt82)
                 Exit Sub
             Else
                 StudSN = r + 1
@@ -443,6 +451,7 @@ Public Class class_Council_sheet : Implements IDisposable
         ' only the summary.
         If y > (re.Height - (8 * (h + 7))) Then
             e.HasMorePages = True
+            DisposeAll(fnt, fnt1, Zap, MyPen, collection, schoolFnt, fnt8, fnt82)
             Exit Sub
         End If
 
@@ -481,13 +490,17 @@ Public Class class_Council_sheet : Implements IDisposable
             Dim tot As Integer = CT.Rows(ci)(4)
             passed(2) = passed(0) + passed(1)
 
-            ' An empty class is divided by 1 instead of 0. Boys' and girls' percentages are both
-            ' taken over the whole class total. Example: 10 boys passed out of 30 students gives
-            ' 100 * 10 / 30 = 33.33.
+            ' An empty group is divided by 1 instead of 0. Boys' and girls' percentages are taken
+            ' over the boy and girl counts. Example: 10 boys passed out of 20 boys gives
+            ' 100 * 10 / 20 = 50.
             If tot = 0 Then tot = 1
+            Dim totB As Integer = CT.Rows(ci)(2)
+            Dim totG As Integer = CT.Rows(ci)(3)
+            If totB = 0 Then totB = 1
+            If totG = 0 Then totG = 1
 
-            g.DrawString(PutMark(100 * passed(0) / tot) & "%", fnt82, Brushes.Black, x + 15 + xl, y + yb)
-            g.DrawString(PutMark(100 * passed(1) / tot) & "%", fnt82, Brushes.Black, x + 15 + (re.Width / 3) + xl, y + yb)
+            g.DrawString(PutMark(100 * passed(0) / totB) & "%", fnt82, Brushes.Black, x + 15 + xl, y + yb)
+            g.DrawString(PutMark(100 * passed(1) / totG) & "%", fnt82, Brushes.Black, x + 15 + (re.Width / 3) + xl, y + yb)
             g.DrawString(PutMark(100 * passed(2) / tot) & "%", fnt82, Brushes.Black, x + 15 + (2 * re.Width / 3) + xl, y + yb)
         End If
 
@@ -568,6 +581,7 @@ Public Class class_Council_sheet : Implements IDisposable
             ci = 0
             StudSN = 0
         End If
+        DisposeAll(fnt, fnt1, Zap, MyPen, collection, schoolFnt, fnt8, fnt82)
     End Sub
 
     ''' <summary>
@@ -600,13 +614,9 @@ Public Class class_Council_sheet : Implements IDisposable
         Dim pe As String
         Dim order_by As String
 
-        ' Selects the weight columns for the current term. For tm = 2 this reads "aos, s3w, s4w,
-        ' e2w". TermSQL reads them by position, so this column order must stay.
-        Dim str As String = (String.Format("aos, " & _
-                                           "s{0}w, " & _
-                                           "s{1}w, " & _
-                                           "e{2}w", _
-                                           (2 * tm) - 1, (2 * tm), tm))
+        ' Selects the weight columns of all three terms, in term order. TermSQL reads them by
+        ' position, so this column order must stay.
+        Dim str As String = "aos, s1w, s2w, e1w, s3w, s4w, e2w, s5w, s6w, e3w"
 
         LoadDatatable2(avg_DT, "SELECT " & str & " FROM acadyears WHERE id = " & CurrentAcadYear)
         seq_stream = ""
@@ -796,9 +806,9 @@ Public Class class_Council_sheet : Implements IDisposable
                         DT.Rows(r)(1) = CmL.DataReader("sname").ToString
                         ' Any gender_id other than "1" prints as F.
                         DT.Rows(r)(2) = IIf(CmL.DataReader("gender_id").ToString = "1", "M", "F")
-                        ' "O" when doe falls in a later calendar year than today, otherwise "N".
+                        ' "O" when doe falls in an earlier calendar year than today, otherwise "N".
                         ' An "R" is appended for repeaters.
-                        DT.Rows(r)(3) = IIf(DateDiff(DateInterval.Year, Date.Today, CmL.DataReader("doe")) > 0, "O", "N")
+                        DT.Rows(r)(3) = IIf(DateDiff(DateInterval.Year, CmL.DataReader("doe"), Date.Today) > 0, "O", "N")
                         DT.Rows(r)(3) &= IIf(Conv2bool(CmL.DataReader("repeater").ToString), "R", "")
 
                         DT.Rows(r)(4) = PutMark(CmL.DataReader("s1"))
@@ -921,20 +931,20 @@ Public Class class_Council_sheet : Implements IDisposable
         ' A subject whose term average is NULL keeps its coef out of the divisor, as in SeqSQL.
         t_avg = "Round(sum(" & str & "*coef)/sum(if(" & str & " is null, 0, coef)), 2)"
 
-        ' avg_DT must already hold the row loaded in ReadClassData. Its weights are those of
-        ' CurrentTerm, and they are used for every tm passed in.
+        ' avg_DT must already hold the row loaded in ReadClassData. It holds the weights of all
+        ' three terms, and each tm uses its own three.
         If avg_DT.Rows(0)("aos") = True Then
             Dim st As String
 
             ' Weighted term average that falls back to the first combination with no NULL part:
             ' all three, then each pair, then a single value. {0}, {1} and {2} are the weights
-            ' from avg_DT columns 1 to 3.
+            ' from avg_DT columns 3*tm-2 to 3*tm.
             st = "COALESCE((s1*{0} + s2*{1} + ex1*{2})/({0}+{1}+{2}), (s1*{0} + s2*{1})/({0}+{1}), (s1*{0} + ex1*{2})/({0}+{2}), (s2*{1} + ex1*{2})/({1}+{2}), s1, s2, ex1)"
 
             t_avg = String.Format(st, _
-                   avg_DT.Rows(0)(1), _
-                   avg_DT.Rows(0)(2), _
-                   avg_DT.Rows(0)(3))
+                   avg_DT.Rows(0)((3 * tm) - 2), _
+                   avg_DT.Rows(0)((3 * tm) - 1), _
+                   avg_DT.Rows(0)(3 * tm))
 
             ' "s1", "s2" and "ex1" are placeholders for the two sequence averages and the exam
             ' average of term tm. For tm = 2 they become seq3, seq4 and exam2. No replacement text
@@ -976,7 +986,7 @@ Public Class class_Council_sheet : Implements IDisposable
         Using CmL As New TalneVel
             Try
                 ' The grouping follows RankLevel. Level 1 gives one row per class, level 2 adds
-                ' streams_id, and level 3 adds series_id and streams_id.
+                ' series_id, and level 3 adds series_id and streams_id.
                 Dim ne As String = "GROUP BY classes.sections_id "
 
                 ne &= ", class_series.classes_id"
@@ -984,7 +994,7 @@ Public Class class_Council_sheet : Implements IDisposable
                     ne &= ", class_series.series_id"
                     ne &= ", class_series.streams_id"
                 ElseIf RankLevel = 2 Then
-                    ne &= ", class_series.streams_id"
+                    ne &= ", class_series.series_id"
                 End If
                 ' filter is inserted right after WHERE, so it must be empty or end with AND.
                 CmL.SQL = "SELECT classname, name, series_name, classes_id, series_id, streams_id, maximum, level FROM classes, class_series, streams, series WHERE" & filter & " classes.sections_id = " & sch & " AND class_series.classes_id = classes.id AND class_series.series_id = series.id AND class_series.streams_id = streams.id " & ne & " ORDER BY class_series.classes_id ASC, class_series.series_id ASC, class_series.streams_id ASC;"
