@@ -166,6 +166,7 @@ Partial Public Class class_council_seq
 	    	
 	    	label3.Visible = False
 		Catch ex As Exception
+			MessageBox.Show(ex.Message)
 		End Try
     	dataGridView1.Visible = True
     End Sub
