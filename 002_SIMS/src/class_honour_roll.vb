@@ -51,6 +51,9 @@ Public Class class_honour_roll : Implements IDisposable
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Honours roll print error")
+        Finally
+            dgP.Dispose()
+            dgPrt.Dispose()
         End Try
     End Sub
     Public Sub HonoursReport(sender As Object, e As Printing.PrintPageEventArgs)
@@ -60,6 +63,7 @@ Public Class class_honour_roll : Implements IDisposable
         If PR.Width <= 0 OrElse PR.Height <= 0 Then PR = g.VisibleClipBounds
         Dim Y, X As Integer
         Dim lines As Integer = 60
+        Dim cellFont As New Font("arial", 13)
         Y = 20
         X = 60
         ' Only the first page carries the school header and title. Later pages start at 60.
@@ -120,24 +124,25 @@ Public Class class_honour_roll : Implements IDisposable
                 If lines + Y > PR.Height - 60 Then
                     stID = j
                     e.HasMorePages = True
+                    cellFont.Dispose()
                     Return
                 End If
                 Dim tmp As Integer = X
                 Dim r As New Rectangle(tmp, lines, 100, Y)
 
-                g.DrawString(sDT.Rows(j)("snum"), New Font("arial", 13), Brushes.Black, r)
-                g.DrawRectangle(New Pen(Brushes.Black, 1), r)
+                g.DrawString(sDT.Rows(j)("snum"), cellFont, Brushes.Black, r)
+                g.DrawRectangle(Pens.Black, r)
                 tmp += r.Width
                 r = New Rectangle(tmp, lines, 500, Y)
-                g.DrawString(sDT.Rows(j)("sname"), New Font("arial", 13), Brushes.Black, r)
-                g.DrawRectangle(New Pen(Brushes.Black, 1), r)
+                g.DrawString(sDT.Rows(j)("sname"), cellFont, Brushes.Black, r)
+                g.DrawRectangle(Pens.Black, r)
                 tmp += r.Width
                 r = New Rectangle(tmp, lines, 75, Y)
                 ' A NULL average leaves the cell empty but still draws its border.
                 If sDT.Rows(j)("ex") IsNot DBNull.Value Then
-                    g.DrawString("  " & Format(sDT.Rows(j)("ex"), "#0.00"), New Font("arial", 13), Brushes.Black, r)
+                    g.DrawString("  " & Format(sDT.Rows(j)("ex"), "#0.00"), cellFont, Brushes.Black, r)
                 End If
-                g.DrawRectangle(New Pen(Brushes.Black, 1), r)
+                g.DrawRectangle(Pens.Black, r)
                 tmp += r.Width
 
                 lines += Y
@@ -151,6 +156,7 @@ Public Class class_honour_roll : Implements IDisposable
         ' starts from the first class and page.
         clID = 0
         page = 0
+        cellFont.Dispose()
     End Sub
     Public Sub ReadClasses()
         Dim q As String = "SELECT classes_id, series_id, streams_id FROM class_series INNER JOIN classes ON (classes.id=classes_id) WHERE sections_id=" & sch
