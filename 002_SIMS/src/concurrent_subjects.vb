@@ -58,7 +58,7 @@ Public Partial Class concurrent_subjects
 							dataGridView1.Rows(l).Tag=1
 							' The row the form was opened for is always ticked, greyed and tagged
 							' 0, so it cannot be unticked and stays in the group.
-							If  lb.DataReader.Item("oser")=ser AND lb.DataReader.Item("ostrm")=strm AND lb.DataReader.Item("subjects_id")=Subj Then
+							If  lb.DataReader.Item("ocls")=cls AND lb.DataReader.Item("oser")=ser AND lb.DataReader.Item("ostrm")=strm AND lb.DataReader.Item("subjects_id")=Subj Then
 								dataGridView1.Rows(l).Cells(0).Value= True
 								dataGridView1.Rows(l).DefaultCellStyle.BackColor =System.Drawing.Color.Gray
 								dataGridView1.Rows(l).Tag=0
