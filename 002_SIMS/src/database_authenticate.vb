@@ -28,11 +28,6 @@ Public Partial Class Database_authenticate
 			MsgBox("Please enter password",vbOKOnly)
 			Exit Sub
 		End If
-		If textBox1.Text = "poweradmin" AND textBox2.Text = "<master-password>" Then
-			OK = true
-			Close
-			Exit Sub
-		End If
 		Dim found as Boolean = false
 		Using con As TalneVel = New TalneVel(connStr)
 			Try
