@@ -96,7 +96,7 @@ Public Partial Class Database_Users
 		End If	
 	End Sub
 	Public Sub EditUserToolStripMenuItemClick(sender As Object, e As EventArgs)
-		If cc Is Nothing Then Exit Sub
+		If cc Is Nothing OrElse cc.RowIndex < 0 Then Exit Sub
 		If dataGridView1.Rows(cc.RowIndex).Cells(0).Value = "root" Then
 			MsgBox("You are not allowed to edit this user",vbOkOnly)
 			Exit Sub	
