@@ -18,7 +18,7 @@ Module idletime
             ' cbSize must hold the structure's size before the call.
             lastUserAction.cbSize = Convert.ToUInt32(System.Runtime.InteropServices.Marshal.SizeOf(lastUserAction))
             GetLastInputInfo(lastUserAction)
-            idle = Convert.ToUInt32(Environment.TickCount) - lastUserAction.dwTime
+            idle = CUInt((CLng(Environment.TickCount) - lastUserAction.dwTime) And &HFFFFFFFFL)
         Catch ex As Exception
             idle = 0
         End Try
