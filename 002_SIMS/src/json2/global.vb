@@ -22,9 +22,9 @@ Public Class jArray
 			End If
 
 		Next
-		' An empty list writes the opening line and then "[]".
+		' An empty list writes the opening line and then "]".
 		If Me.Count = 0 Then
-			l.Append("[]")
+			l.Append("]")
 		Else
 			l.AppendLine("]")
 		End If
@@ -58,7 +58,7 @@ Public Class jObject
 		Next
 
 		If i = 0 Then
-			l.Append("{}")
+			l.Append("}")
 		Else
 			l.AppendLine("}")
 		End If
@@ -117,15 +117,16 @@ Public Class json
 						Case """" : lexStr.Append(JsonStr(i))
 						Case "\" : lexStr.Append("\")
 						Case "/" : lexStr.Append("/")
-						Case "b"
-						Case "f"
+						Case "b" : lexStr.Append(vbBack)
+						Case "f" : lexStr.Append(vbFormFeed)
 						' AppendLine adds Environment.NewLine, not a single line feed.
 						Case "n" : lexStr.AppendLine()
 						Case "r" : lexStr.Append(vbCr)
-						Case "t" ' Horizontal Tab
-						' Only the "u" is consumed here; the four hex digits that follow are
-						' appended as ordinary characters.
+						Case "t" : lexStr.Append(vbTab) ' Horizontal Tab
+						' The four hex digits that follow the "u" are read as one character.
 						Case "u"
+							lexStr.Append(ChrW(Convert.ToInt32(JsonStr.Substring(i + 1, 4), 16)))
+							i += 4
 					End Select
 				ElseIf JsonStr(i) = """" Then
 					' End of the string
@@ -187,6 +188,8 @@ Public Class json
 	Function Decode(str As String) As Object
 		Try
 			JsonStr = str
+			tokens.Clear()
+			i = 0
 
 			Flatten()
 
@@ -264,6 +267,7 @@ Public Class json
 			' Reached when the input ends inside a list: curToken becomes Nothing and reading its
 			' type throws.
 			MessageBox.Show(ex.Message, "Error parsing arralist")
+			Throw
 
 		End Try
 		Return lst
@@ -279,11 +283,13 @@ Public Class json
 
 			Do
 				' On the first pass this skips the "{"; on later passes it skips the ",". For "{}"
-				' the "}" is not a string, so the throw is caught and an empty table is returned
+				' the "}" ends the loop and an empty table is returned
 				' with curToken still on "}".
 				NextToken() ' Skip the {
 				If curToken.type = etoken.value_string Then
 					key = curToken.value
+				ElseIf hsh.Count = 0 AndAlso curToken.type = etoken.value_punc AndAlso curToken.value = "}" Then
+					Exit Try
 				Else
 					' key must be string
 					Throw New Exception("Key expected to be string: '" & 0 & "' supplied.")
@@ -298,8 +304,8 @@ Public Class json
 
 				Select Case curToken.type
 					Case Is = etoken.value_string
-						' Hashtable.Add throws on a duplicate key. The Catch below swallows it and
-						' returns the pairs read so far.
+						' Hashtable.Add throws on a duplicate key. The Catch below passes it on
+						' to the caller.
 						hsh.Add(key, curToken.value)
 					Case Is = etoken.value_value
 						hsh.Add(key, ParseValue(curToken.value))
@@ -325,7 +331,7 @@ Public Class json
 				' throw error.
 			Loop Until curToken.type <> etoken.value_punc OrElse curToken.value <> ","
 		Catch ex As Exception
-
+			Throw
 		End Try
 		Return hsh
 	End Function
@@ -338,7 +344,7 @@ Public Class json
 		' The Double result is converted into the Decimal variable, so numbers come back as
 		' Decimal. Words starting with t, f or n reach this method whole and are matched
 		' case-insensitively.
-		If Double.TryParse(str, dec) Then
+		If Double.TryParse(str, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, dec) Then
 			rtn = dec
 		ElseIf str.ToLower = "null" Then
 			rtn = Nothing
@@ -373,21 +379,23 @@ Public Class json
 
 		' Only exact ArrayList or Hashtable types match; subclasses such as jArray and jObject
 		' fall to the error branch.
-		If obj.GetType Is GetType(Array) Or obj.GetType Is GetType(ArrayList) Then
+		If TypeOf obj Is Array Or obj.GetType Is GetType(ArrayList) Then
 			jsonstr.Append("[")
-			For i = 0 To obj.count - 1
+			For i = 0 To CType(obj, ICollection).Count - 1
 				item = obj(i)
 				' If item is not an object then generate a string.
-				If item.GetType Is GetType(String) Then
+				If item Is Nothing Then
+					jsonstr.Append("null")
+				ElseIf item.GetType Is GetType(String) Then
 					jsonstr.Append("""" & StripStr(CStr(item)) & """")
 				ElseIf IsObject(item) Then
 					' If item is in turn an array or hashtable then process that
 					jsonstr.Append(JsonEncode(item, spaceTabs + 1)) ' move the object over by mult spaces
 				Else
-					jsonstr.Append(item.ToString)
+					jsonstr.Append(If(TypeOf item Is Boolean, LCase(item.ToString), item.ToString))
 				End If
 				' If not last element then add comma to separate items.
-				If i < obj.count - 1 Then
+				If i < CType(obj, ICollection).Count - 1 Then
 					jsonstr.Append(",")
 				End If
 			Next
@@ -410,13 +418,15 @@ Public Class json
 				' after 8 spaces. Lists stay on one line.
 				jsonstr.Append(" "c, mult * spaceTabs)
 				jsonstr.Append("""" & key & """: ")
-				If obj(key).GetType Is GetType(String) Then
+				If obj(key) Is Nothing Then
+					jsonstr.Append("null")
+				ElseIf obj(key).GetType Is GetType(String) Then
 					jsonstr.Append("""" & StripStr(obj(key)) & """")
 				ElseIf IsObject(obj(key)) Then
 					' If item is in turn an array or hashtable then process that
 					jsonstr.Append(JsonEncode(obj(key), spaceTabs + 1)) ' move the object over by mult spaces
 				Else
-					jsonstr.Append(obj(key).ToString)
+					jsonstr.Append(If(TypeOf obj(key) Is Boolean, LCase(obj(key).ToString), obj(key).ToString))
 				End If
 				i += 1
 				' Puts a comma after every pair except the last.
@@ -443,7 +453,7 @@ Public Class json
 	End Function
 	Public Function IsObject(obj As Object) As Boolean
 
-		If obj.GetType Is GetType(Array) Or obj.GetType Is GetType(ArrayList) Or obj.GetType Is GetType(Hashtable) Then
+		If TypeOf obj Is Array Or obj.GetType Is GetType(ArrayList) Or obj.GetType Is GetType(Hashtable) Then
 			Return True
 		Else
 			Return False
