@@ -86,7 +86,7 @@ Public Class mCalculator
         query = "SELECT registration_students_snum as snum, res.subjects_id as SubjectId, subject_title as Title, tname as Teacher, subject_type_id as Type_id, Type_en, Type_fr, res.coef as coeff, countable {0}" &
                 " FROM registration reg" &
                 " INNER JOIN results res ON (registration_students_snum=students_snum AND registration_acadyears_id=acadyears_id)" &
-                " INNER JOIN subject_offers so ON (so.ay_id= " & CurrentAcadYear & " AND so.classes_id=reg.class_series_classes_id AND so.series_id=reg.class_series_series_id AND res.subjects_id=so.subjects_id)" &
+                " INNER JOIN subject_offers so ON (so.ay_id= " & ay & " AND so.classes_id=reg.class_series_classes_id AND so.series_id=reg.class_series_series_id AND res.subjects_id=so.subjects_id)" &
                 " INNER JOIN subjects ON (id=res.subjects_id)" &
                 " LEFT JOIN class_teachers ct ON (reg.acadyears_id=ct.acadyears_id AND res.subjects_id=ct.subjects_id AND reg.class_series_classes_id=ct.class_series_classes_id AND reg.class_series_series_id=ct.class_series_series_id AND reg.class_series_streams_id=ct.class_series_streams_id)" &
                 " LEFT JOIN staff ON (staff_tnum=tnum) LEFT JOIN subject_type st ON (st.id=so.subject_type_id) {1}" &
