@@ -50,6 +50,7 @@ Partial Public Class marks_downloader
                 Try
                     Dim sql As String
                     Dim res As String
+                    Dim doneStart As Integer = done
                     Select Case tables(t - 1)
                         Case "competency"
                             sql = String.Format("SELECT * FROM {0} WHERE school='{1}' AND term={2} LIMIT {3} OFFSET {4}", tables(t - 1), OnlineCode, CurrentTerm, perpage, (pageTotal - 1) * perpage)
@@ -74,6 +75,8 @@ Partial Public Class marks_downloader
                                             transOK = True
                                         Catch ex As Exception
                                             lndb.RollbackTransaction()
+                                            done = doneStart
+                                            exitWhile = True
                                             MessageBox.Show(ex.Message)
                                         End Try
                                     End Using
@@ -83,7 +86,10 @@ Partial Public Class marks_downloader
                                     End If
                                 Else
                                     MessageBox.Show(o("Message"))
+                                    exitWhile = True
                                 End If
+                            Else
+                                exitWhile = True
                             End If
                         Case "result_competency"
                             sql = String.Format("SELECT * FROM {0} WHERE school='{1}' AND c_term={2} LIMIT {3} OFFSET {4}", tables(t - 1), OnlineCode, CurrentTerm, perpage, (pageTotal - 1) * perpage)
@@ -111,6 +117,8 @@ Partial Public Class marks_downloader
                                             transOK = True
                                         Catch ex As Exception
                                             lndb.RollbackTransaction()
+                                            done = doneStart
+                                            exitWhile = True
                                             MessageBox.Show(ex.Message)
                                         End Try
                                     End Using
@@ -120,7 +128,10 @@ Partial Public Class marks_downloader
                                     End If
                                 Else
                                     MessageBox.Show(o("Message"))
+                                    exitWhile = True
                                 End If
+                            Else
+                                exitWhile = True
                             End If
                         Case "student_mark"
                             sql = String.Format("SELECT student_mark.*, class_student.cls, class_subject.coef FROM student_mark INNER JOIN class_student ON (student_mark.school=class_student.school AND student_mark.snum=class_student.snum AND student_mark.subj=class_student.subj) INNER JOIN class_subject ON (class_subject.school=class_student.school AND class_subject.cls=class_student.cls AND class_subject.ser=class_student.ser AND class_subject.strm=class_student.strm AND class_subject.subj=class_student.subj) WHERE student_mark.school='{0}' AND student_mark.ay={1} AND exam LIKE '{2}%' LIMIT {3} OFFSET {4}", OnlineCode, CurrentAcadYear, CurrentTerm, perpage, (pageTotal - 1) * perpage)
@@ -187,6 +198,8 @@ Partial Public Class marks_downloader
                                             transOK = True
                                         Catch ex As Exception
                                             lndb.RollbackTransaction()
+                                            done = doneStart
+                                            exitWhile = True
                                             MessageBox.Show(ex.Message, "Error Executing update command")
                                         End Try
                                     End Using
@@ -196,7 +209,10 @@ Partial Public Class marks_downloader
                                     End If
                                 Else
                                     MessageBox.Show(o("Message"))
+                                    exitWhile = True
                                 End If
+                            Else
+                                exitWhile = True
                             End If
                         Case "syllabus_coverage_plan"
                             sql = String.Format("SELECT * FROM {0} WHERE xschool='{1}' AND xay={2} LIMIT {3} OFFSET {4}", tables(t - 1), OnlineCode, CurrentAcadYear, perpage, (pageTotal - 1) * perpage)
@@ -227,6 +243,8 @@ Partial Public Class marks_downloader
                                             transOK = True
                                         Catch ex As Exception
                                             lndb.RollbackTransaction()
+                                            done = doneStart
+                                            exitWhile = True
                                             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace)
                                         End Try
                                     End Using
@@ -236,7 +254,10 @@ Partial Public Class marks_downloader
                                     End If
                                 Else
                                     MessageBox.Show(o("Message"))
+                                    exitWhile = True
                                 End If
+                            Else
+                                exitWhile = True
                             End If
                         Case "syllabus_coverage"
                             Dim term As String = String.Format("seq LIKE '{2}%' or seq={0} or seq={1}", 2 * CurrentTerm - 1, 2 * CurrentTerm, CurrentTerm)
@@ -268,6 +289,8 @@ Partial Public Class marks_downloader
                                             transOK = True
                                         Catch ex As Exception
                                             lndb.RollbackTransaction()
+                                            done = doneStart
+                                            exitWhile = True
                                             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace)
                                         End Try
                                     End Using
@@ -277,10 +300,14 @@ Partial Public Class marks_downloader
                                     End If
                                 Else
                                     MessageBox.Show(o("Message"))
+                                    exitWhile = True
                                 End If
+                            Else
+                                exitWhile = True
                             End If
                     End Select
                 Catch ex As Exception
+                    exitWhile = True
                     MessageBox.Show(ex.StackTrace)
                 End Try
                 If exitWhile Then
