@@ -189,12 +189,13 @@ Public Class newSyllabusCoverage
                     " INNER JOIN subject_offers ON (ay_id= " & CurrentAcadYear & " AND subject_offers.subjects_id=results.subjects_id AND subject_offers.classes_id=class_series_classes_id AND subject_offers.series_id=class_series_series_id)" &
                     " GROUP BY ycls, yser, ystrm, ysubj"
 
-        Dim covd As String = "SELECT xsubj, xcls, xser, xstrm, xtp, xlp, xdp, tp, tt, lp, lt, dlp, dlt"
+        Dim covd As String = "SELECT xsubj, xcls, xser, xstrm, xtp, xlp, xdp, SUM(tp) as tp, SUM(tt) as tt, SUM(lp) as lp, SUM(lt) as lt, SUM(dlp) as dlp, SUM(dlt) as dlt"
 
         covd &= " FROM syllabus_coverage_plan LEFT JOIN syllabus_coverage ON (xay=ay " + seqWhere + " AND xsubj=subj AND xcls=cls AND xser=ser AND xstrm=strm)"
 
 
         covd &= " WHERE xay = " + acadYear.ToString
+        covd &= " GROUP BY xsubj, xcls, xser, xstrm, xtp, xlp, xdp"
         ss = "SELECT class_series.classes_id As cls, class_series.series_id As ser, class_series.streams_id As strm, subject_offers.subjects_id As subj, subject_title As title, staff_tnum As tnum, classes.sections_id as sectionid, cycle, level, " _
             & rptCls & " as classname" _
             & fields
@@ -215,13 +216,13 @@ Public Class newSyllabusCoverage
             Tnum = headDT.Rows(curGroup)("tnum")
 
             ss &= " INNER JOIN class_teachers ON (subject_offers.classes_id = class_teachers.class_series_classes_id AND subject_offers.series_id = class_teachers.class_series_series_id " _
-                      & " AND class_series.streams_id = class_teachers.class_series_streams_id AND subject_offers.subjects_id = class_teachers.subjects_id AND class_teachers.acadyears_id=" & acadYear _
+                      & " AND class_series.streams_id = class_teachers.class_series_streams_id AND subject_offers.subjects_id = class_teachers.subjects_id AND class_teachers.acadyears_id=" & CurrentAcadYear _
                       & " AND staff_tnum='" & Replace(Tnum, "'", "''") & "'" _
                       & " AND class_teachers.subjects_id=" & headDT.Rows(curGroup)("subj") _
                       & ")"
         Else
             ss &= " LEFT JOIN class_teachers ON (subject_offers.classes_id = class_teachers.class_series_classes_id AND subject_offers.series_id = class_teachers.class_series_series_id " _
-                     & " AND class_series.streams_id = class_teachers.class_series_streams_id AND subject_offers.subjects_id = class_teachers.subjects_id AND class_teachers.acadyears_id=" & acadYear & ")"
+                     & " AND class_series.streams_id = class_teachers.class_series_streams_id AND subject_offers.subjects_id = class_teachers.subjects_id AND class_teachers.acadyears_id=" & CurrentAcadYear & ")"
         End If
 
         ss &= " LEFT JOIN (" & rpt & ") X ON (class_series.classes_id=X.ycls AND class_series.series_id=X.yser AND class_series.streams_id=X.ystrm AND subject_offers.subjects_id=X.ysubj)"
@@ -489,6 +490,7 @@ Public Class newSyllabusCoverage
 
                         End If
                 End Select
+                fonta.Dispose()
 
                 x += RectF.Width
             Next c
@@ -517,6 +519,9 @@ Public Class newSyllabusCoverage
         curRow = 0
         page = 0
         curGroup = 0
+        If departmental > 1 Then
+            ReadData()
+        End If
     End Sub
     ''' <summary>
     ''' t is the base and d the part: t 40, d 13 gives "32.5". Returns "" when either is NULL or t
