@@ -84,8 +84,10 @@ Public Partial Class payment_search
 						d.PrintReceipt(dataGridView1.Rows(c).Cells(0).Value)
 					End Using
 				End If
+				pr.Dispose
 			End If
 		Catch ex As Exception			
+			MessageBox.Show(ex.Message, "Print receipt")
 		End Try
 	End Sub
 	
