@@ -21,10 +21,11 @@ Public Class progressLevel
 
         Dim mainColor2 As Color = Color.Yellow
 
-        Dim fillBrush As New SolidBrush(mainColor2)
+        Using fillBrush As New SolidBrush(mainColor2)
 
-        ' Fill the level
-        g.FillRectangle(fillBrush, fillRect)
+            ' Fill the level
+            g.FillRectangle(fillBrush, fillRect)
+        End Using
 
 
     End Sub
