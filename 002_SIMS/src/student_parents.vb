@@ -44,6 +44,8 @@ Public Partial Class student_parents
             If (num > 0) Then
                 ' For example, 250 matches at 100 per page gives Ceiling(2.5) = 3 pages.
                 Me.pages = CInt(Math.Ceiling(CDbl(num) / CDbl(Me.pageSize)))
+            Else
+                Me.pages = 1
             End If
             Me.comboBox1.Items.Clear()
 
@@ -80,6 +82,7 @@ Public Partial Class student_parents
             Next
             Me.label3.Text = String.Concat("Showing ", CStr(dataTable1.Rows.Count), " of ", CStr(num))
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error Loading Guardians")
 
         End Try
 
