@@ -379,6 +379,14 @@ Public Class AcademicTests
             Quietly(Sub() p.PrintStat())
             Assert.Equal(1, CType(p.GetType.GetField("TB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), DataTable).Rows.Count)
         End Using
+        ' The coverage report of term 2 counts each student once, however many coverage entries the term has.
+        CurrentTerm = 2
+        Exec("INSERT INTO syllabus_coverage (ay, seq, subj, cls, ser, strm, tt) VALUES (1, 3, 1, 1, 1, 1, 2)")
+        Using rpt As New newSyllabusCoverage With {.acadYear = 1, .EvalRange = 1}
+            rpt.ReadData()
+            Dim r As DataRow = CType(rpt.GetType.GetField("DT", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(rpt), DataTable).Rows(0)
+            Assert.Equal("2|9", r("tt").ToString & "|" & r("ytt").ToString)
+        End Using
         ' A department is listed (Mono selects the new row before its cells are filled).
         Exec("INSERT INTO dept (nm, section_id, hod) VALUES ('Sciences', 1, 'T0001')")
         Dim d As New Departments

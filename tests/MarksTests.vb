@@ -365,5 +365,11 @@ Public Class MarksTests
         c.queryData(1, 1, 1)
         Dim s1 As DataRow = c.StudentsDT.Rows.Cast(Of DataRow).First(Function(r) r("snum").ToString = "S1")
         Assert.Equal(11.17D, Math.Round(CDec(s1("term1Avg")), 2))
+        ' The same year's cards reprinted once another year is current: that year's subject offers count.
+        DBmodule.CurrentAcadYear = 2
+        c = New mCalculator(1)
+        c.queryData(1, 1, 1)
+        s1 = c.StudentsDT.Rows.Cast(Of DataRow).First(Function(r) r("snum").ToString = "S1")
+        Assert.Equal(11.17D, Math.Round(CDec(s1("term1Avg")), 2))
     End Sub
 End Class

@@ -213,9 +213,11 @@ Public Class OnlineTests
         Register()
         For Each q In {"INSERT INTO class_student (school, cls, ser, strm, snum, subj) VALUES ('2001', '1', '1', '1', 'S1', '3')",
                          "INSERT INTO class_subject (school, cls, ser, strm, subj, coef) VALUES ('2001', '1', '1', '1', '3', '2')",
-                         "INSERT INTO student_mark (school, ay, snum, subj, exam, mk) VALUES ('2001', '5', 'S1', '3', '23', '11')"}
+                         "INSERT INTO student_mark (school, ay, snum, subj, exam, mk) VALUES ('2001', '5', 'S1', '3', '23', '11')",
+                         "INSERT INTO competency (school, ay, cls, ser, subj, term, corder, description, weight) VALUES ('2001', '5', '1', '1', '3', '2', '1', 'Reads', '1')"}
             TestDb.Exec(q, "online_portal_test")
         Next
+        ' The competencies cannot be saved here (this school has no competency table): that page is given up, not asked for again and again.
         Using d As New marks_downloader
             d.Marks_downloaderLoad(Nothing, Nothing)
             WaitFor(Function() d.Controls.Find("label1", True)(0).Text = "Download completed successfully", 30)
@@ -267,6 +269,10 @@ Public Class OnlineTests
             c.Headers("database") = School
             Dim reply As Hashtable = New JSON3().Decode(c.UploadString("http://127.0.0.1:18766/", "SELECT registration_students_snum AS snum FROM results"))
             Assert.Equal("S1", reply("Rows")(0)("snum"))
+            ' A value holding a double quote comes back whole.
+            c.Headers("database") = School
+            reply = New JSON3().Decode(c.UploadString("http://127.0.0.1:18766/", "SELECT 'say ""hi""' AS q"))
+            Assert.Equal("say ""hi""", reply("Rows")(0)("q"))
         End Using
     End Sub
 End Class

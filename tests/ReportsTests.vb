@@ -260,6 +260,25 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
+    Public Sub ClassCouncilSheetOfAClass()
+        ' Term 2 of a year whose first term weighs its exam double. ANNA entered two years ago, the others this year.
+        ' The class prints by series (rank mode 2), and its series has two streams.
+        TestDb.Exec("UPDATE acadyears SET aos = 1, s1w = 1, s2w = 1, e1w = 2, s3w = 1, s4w = 1, e2w = 1 WHERE id = 1; UPDATE results SET exam1 = 10;" &
+            "UPDATE students SET doe = CURDATE(); UPDATE students SET doe = CURDATE() - INTERVAL 2 YEAR WHERE snum = 'S1';" &
+            "UPDATE classes SET rankmode = 2; INSERT INTO streams (id, name) VALUES (2, 'B'); INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2)", DbName)
+        CurrentTerm = 2
+        Using cs As New class_Council_sheet With {.filter = " classes.id = 1 AND series.id = 1 AND ", .Pcls = 1, .Pser = 1}
+            cs.PrintList()
+            Assert.Equal(1, cs.CT.Rows.Count)
+            Assert.Single(Pages(AddressOf cs.Receipt, True))
+            Dim rows = cs.DT.Rows.Cast(Of DataRow).OrderBy(Function(r) r(1).ToString).ToList()
+            ' ANNA's term 1: sequences 14 and 15.71, exam 10 weighing 2.
+            Assert.Equal("12.43", rows(0)(7).ToString)
+            Assert.Equal({"O", "N", "N"}, rows.Select(Function(r) r(3).ToString).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GeneralStatisticsPerClass()
         ' A deleted student counts in no enrolment figure.
         TestDb.Exec("INSERT INTO students (snum, UID, sname, gender_id, dob, del) VALUES ('S4', 'U4', 'DAN', 1, '2010-07-08', 1);" &
@@ -289,6 +308,15 @@ Public Class ReportsTests
         End Using
         Using front As Image = Image.FromFile(Path.Combine(dir, "resource", "F1", "S1a.jpg"))
             Assert.Equal(New Size(640, 400), front.Size)
+        End Using
+        ' Its barcodes, 4 pixels a module: EAN-13 bars one module wide between the guards, and Code 128 "T" (value 52).
+        Using ean As Bitmap = CType(New Barcodes.EAN13().Generate("400638133393"), Bitmap)
+            Dim x0 As Integer = Enumerable.Range(0, ean.Width).First(Function(x) ean.GetPixel(x, 20).A > 128)
+            Dim bits As String = String.Concat(Enumerable.Range(0, 95).Select(Function(k) If(ean.GetPixel(x0 + 4 * k + 2, 20).A > 128, "1", "0")))
+            Assert.Equal({"101", "01010", "101"}, {bits.Substring(0, 3), bits.Substring(45, 5), bits.Substring(92)})
+        End Using
+        Using c128 As Bitmap = CType(New Barcodes.Code128().Generate("T"), Bitmap)
+            Assert.Equal("11011100010", String.Concat(Enumerable.Range(11, 11).Select(Function(k) If(c128.GetPixel(4 * k, 20).A > 128, "1", "0"))))
         End Using
         Dim ds As New DataSet
         ds.ReadXml(Path.Combine(dir, "IDs_F1.simsids"))
