@@ -324,6 +324,13 @@ Public Class AcademicTests
              "INSERT INTO concurrent_subjects (gid, cls, ser, strm, subj) VALUES (1, 1, 1, 1, 2), (1, 2, 1, 1, 2)")
         Quietly(Sub() tt = New TimeTableControl().Generate(1))
         Assert.Equal(4, tt.Select("Subject=2").Length)
+        ' French's group opened from Form 1 leaves Form 1 bis, at the same level, unticked and out of the group.
+        Exec("INSERT INTO classes (id, classname, level, sections_id) VALUES (3, 'Form 1 bis', 1, 1); INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (3, 1, 1);" &
+             "INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id, ppd, dpw) VALUES (2, 3, 1, 1, 1, 2)")
+        Dim cs As New concurrent_subjects With {.cls = 1, .ser = 1, .strm = 1, .Subj = 2}
+        Quietly(Sub() cs.Show())
+        Dim bis As DataGridViewRow = Ctl(Of DataGridView)(cs, "dataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(1).Value) = 3)
+        Assert.Equal({False, 1}, {bis.Cells(0).Value, bis.Tag})
     End Sub
 
     <Fact>
