@@ -605,6 +605,12 @@ que:
             Return New Bitmap(img)
         End Using
     End Function
+    ''' <summary>Disposes the fonts, pens and other drawing objects a print page made; Nothing is skipped.</summary>
+    Public Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
+    End Sub
     ''' <summary>
     ''' Staff photos are looked up by uname here, while SaveImage and SaveImageX write them by
     ''' tnum. Returns Nothing when there is no row, when the photo column is DBNull, or after an

@@ -253,7 +253,7 @@ Partial Public Class Printting
                     e.HasMorePages = True
                     ' The next call resumes at the following row with the same column range.
                     YData = iy + 1
-                    FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
+                    DisposeAll(f, fSm, pn, bd, bp, rightAlignSF)
                     Exit Sub
                 End If
             Next
@@ -264,7 +264,7 @@ Partial Public Class Printting
             If XDataLim < SubNum Then
                 XData = XDataLim + 1
                 e.HasMorePages = True
-                FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
+                DisposeAll(f, fSm, pn, bd, bp, rightAlignSF)
                 Exit Sub
             End If
             e.HasMorePages = False
@@ -272,12 +272,7 @@ Partial Public Class Printting
             ' column.
             XDataLim = 2
             XData = 2
-            FreeAll(f, fSm, pn, bd, bp, rightAlignSF)
-        End Sub
-        Private Shared Sub FreeAll(ByVal ParamArray items() As IDisposable)
-            For Each item As IDisposable In items
-                If item IsNot Nothing Then item.Dispose()
-            Next
+            DisposeAll(f, fSm, pn, bd, bp, rightAlignSF)
         End Sub
         Public Sub ReadData()
             ' Columns must exist before marks are read into them.

@@ -171,12 +171,6 @@ Public Class class_Council_sheet : Implements IDisposable
         Return str
     End Function
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each d As IDisposable In items
-            If d IsNot Nothing Then d.Dispose()
-        Next
-    End Sub
-
     ''' <summary>
     ''' PrintPage handler, run once per page. ci is the class being printed and StudSN the first
     ''' student row for this page; both carry over between calls. Every call reloads the class data
