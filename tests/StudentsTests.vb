@@ -159,17 +159,17 @@ Public Class StudentsTests
             g.FillRectangle(Brushes.Red, 0, 0, 100, 200) : g.FillRectangle(Brushes.Blue, 0, 0, 300, 40)  ' red left third, blue top
             b.Save(jpg, Imaging.ImageFormat.Jpeg)
         End Using
-        Dim crop As New ImageCrop2 With {.Oim = Image.FromFile(jpg)}  ' as "From file" opens it
+        Dim crop As New ImageCrop2 With {.OriginalImage = Image.FromFile(jpg)}  ' as "From file" opens it
         crop.Show()
         Threading.Thread.Sleep(300)  ' the first crop, in the background
         crop.Docrop()
         Assert.Equal(New Size(200, 200), crop.Original.Size)
         crop.Button3Click(New Button With {.Tag = "2"}, Nothing)  ' horizontal flip: red on the right
-        Assert.True(CType(crop.Oim, Bitmap).GetPixel(280, 100).R > 200)
+        Assert.True(CType(crop.OriginalImage, Bitmap).GetPixel(280, 100).R > 200)
         crop.Button3Click(New Button With {.Tag = "1"}, Nothing)  ' vertical flip: blue at the bottom
-        Assert.True(CType(crop.Oim, Bitmap).GetPixel(150, 190).B > 200)
+        Assert.True(CType(crop.OriginalImage, Bitmap).GetPixel(150, 190).B > 200)
         crop.Button3Click(New Button With {.Tag = "3"}, Nothing)  ' rotate clockwise
-        Assert.Equal(300, crop.Oim.Height)
+        Assert.Equal(300, crop.OriginalImage.Height)
         Dim cam As New WCam
         cam.Show()
         cam.Timer1Tick(Nothing, Nothing)

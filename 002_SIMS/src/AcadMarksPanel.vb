@@ -156,23 +156,23 @@ Public Partial Class AcadMarksPanel
                         End With
                     Else
                         Dim updatestmnt As String = ""
-                        Dim exasn As String 'grid column name
+                        Dim gridCol As String 'grid column name
                         Dim exasnR As String 'database column name
                         For k = 1 To 9
-                            exasn = "as" & k
+                            gridCol = "as" & k
                             exasnR = "seq" & k
                             If k > 6 Then
-                                exasn = "exam" & CurrentTerm
+                                gridCol = "exam" & CurrentTerm
                                 exasnR = "exam" & CurrentTerm
                             End If
-                            If MS2.Columns(exasn).Visible = True And MS2.Columns(exasn).ReadOnly = False Then
-                                Dim uptev As Decimal
+                            If MS2.Columns(gridCol).Visible = True And MS2.Columns(gridCol).ReadOnly = False Then
+                                Dim markValue As Decimal
                                 Dim cbal As String = "NULL"
                                 If defblank Then cbal = "0"
-                                If MS2.Rows(i).Cells(exasn).Value Is DBNull.Value Or MS2.Rows(i).Cells(exasn).Value Is Nothing OrElse Trim(MS2.Rows(i).Cells(exasn).Value.ToString) = "" Then
+                                If MS2.Rows(i).Cells(gridCol).Value Is DBNull.Value Or MS2.Rows(i).Cells(gridCol).Value Is Nothing OrElse Trim(MS2.Rows(i).Cells(gridCol).Value.ToString) = "" Then
 
-                                ElseIf Decimal.TryParse(MS2.Rows(i).Cells(exasn).Value, uptev) AndAlso (0 <= uptev And 20 >= uptev) Then ' lets check and validate the info entered
-                                    cbal = MarkLiteral(MS2.Rows(i).Cells(exasn).Value.ToString)
+                                ElseIf Decimal.TryParse(MS2.Rows(i).Cells(gridCol).Value, markValue) AndAlso (0 <= markValue And 20 >= markValue) Then ' lets check and validate the info entered
+                                    cbal = MarkLiteral(MS2.Rows(i).Cells(gridCol).Value.ToString)
                                 Else
                                     Continue For ' an invalid mark keeps the stored one
                                 End If 'end if is numeric
@@ -999,9 +999,9 @@ Public Partial Class AcadMarksPanel
                         mf.savePending = True
                         affected = True
                     End If
-                    Dim uptev As Decimal
-                    If Decimal.TryParse(cell.Value.ToString, uptev) Then
-                        If (0 <= uptev And 20 >= uptev) Then ' lets check and validate the info entered
+                    Dim markValue As Decimal
+                    If Decimal.TryParse(cell.Value.ToString, markValue) Then
+                        If (0 <= markValue And 20 >= markValue) Then ' lets check and validate the info entered
                             mf.savePending = True
                             affected = True
                         Else

@@ -88,9 +88,9 @@ Partial Public Class FeeInconsistencyRemoval
 					If bdt.Rows(b)("bal") > 0 Then
 						' Current-year payments with fid 0 become the paid amount of the
 						' carried-forward row.
-						Dim pmqdt = DBmodule.getdatatable(String.Format("SELECT COALESCE(SUM(amt), 0) as tp FROM payment WHERE students_snum='{0}' AND yr={1} AND fid=0", bdt.Rows(b)("snum").ToString.Replace("'", "''"), CurrentAcadYear), "", True, 0)
-						Dim pmq As Decimal = pmqdt.Rows(0)("tp")
-						sql.Add(String.Format("INSERT INTO fees (registration_acadyears_id, registration_students_snum, fee_setup_id, fee_items_i_id, description, amount, amt_paid) VALUES ({0}, '{1}', {2}, {3}, '{4}', {5}, {6})", CurrentAcadYear, bdt.Rows(b)("snum").ToString.Replace("'", "''"), 0, 0, "Carried forward balance", bdt.Rows(b)("bal"), pmq))
+						Dim paidDT = DBmodule.getdatatable(String.Format("SELECT COALESCE(SUM(amt), 0) as tp FROM payment WHERE students_snum='{0}' AND yr={1} AND fid=0", bdt.Rows(b)("snum").ToString.Replace("'", "''"), CurrentAcadYear), "", True, 0)
+						Dim paidThisYear As Decimal = paidDT.Rows(0)("tp")
+						sql.Add(String.Format("INSERT INTO fees (registration_acadyears_id, registration_students_snum, fee_setup_id, fee_items_i_id, description, amount, amt_paid) VALUES ({0}, '{1}', {2}, {3}, '{4}', {5}, {6})", CurrentAcadYear, bdt.Rows(b)("snum").ToString.Replace("'", "''"), 0, 0, "Carried forward balance", bdt.Rows(b)("bal"), paidThisYear))
 					End If
 				Next
 			End If

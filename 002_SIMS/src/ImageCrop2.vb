@@ -6,7 +6,7 @@ Public Class ImageCrop2
     Dim selWidth As Integer = 6
     Dim z As Decimal = 1
     Dim MsDown As Boolean = False
-    Public Oim, CroppedImage As Image
+    Public OriginalImage, CroppedImage As Image
     Public done As Boolean = False
     Private ms As Integer = -1
     Dim bm As New Bitmap(100, 100)
@@ -17,15 +17,15 @@ Public Class ImageCrop2
         AddHandler crobPictureBox.MouseMove, AddressOf CrobPictureBoxMouseMove
         AddHandler Me.Load, AddressOf ImageCropLoad
     End Sub
-    ''' <summary>Shows Oim in the box at box size (aspect kept), selects the largest centred square.</summary>
+    ''' <summary>Shows OriginalImage in the box at box size (aspect kept), selects the largest centred square.</summary>
     Public Sub ImageCropLoad(ByVal sender As Object, ByVal e As EventArgs)
-        If Oim Is Nothing Then Exit Sub
+        If OriginalImage Is Nothing Then Exit Sub
         ' On opening, a working copy: libgdiplus crashes rotating an image read from a file once it has been drawn.
-        If sender IsNot Nothing Then Oim = New Bitmap(Oim)
-        z = Math.Max(Oim.Width / panel1.Width, Oim.Height / panel1.Height)
-        Dim w As Integer = Int(Oim.Width / z), h As Integer = Int(Oim.Height / z)
+        If sender IsNot Nothing Then OriginalImage = New Bitmap(OriginalImage)
+        z = Math.Max(OriginalImage.Width / panel1.Width, OriginalImage.Height / panel1.Height)
+        Dim w As Integer = Int(OriginalImage.Width / z), h As Integer = Int(OriginalImage.Height / z)
         crobPictureBox.SetBounds((panel1.Width - w) \ 2, (panel1.Height - h) \ 2, w, h)
-        crobPictureBox.Image = New Bitmap(Oim, w, h)
+        crobPictureBox.Image = New Bitmap(OriginalImage, w, h)
         Dim s As Integer = Math.Min(w, h)
         SelRec = New Rectangle((w - s) \ 2, (h - s) \ 2, s, s)
         crobPictureBox.Invalidate()
@@ -110,9 +110,9 @@ Public Class ImageCrop2
     End Sub
     Public Sub Docrop()
         Try
-            Dim full As New Bitmap(Oim)
+            Dim full As New Bitmap(OriginalImage)
             Dim cropped As Bitmap = Nothing
-            ' z scales the selection from picture box coordinates to Oim pixels, for example z = 2
+            ' z scales the selection from picture box coordinates to OriginalImage pixels, for example z = 2
             ' turns (10, 20, 50, 40) into (20, 40, 100, 80).
             Dim rec As New Rectangle(z * SelRec.X, z * SelRec.Y, z * SelRec.Width, z * SelRec.Height)
             Try
@@ -131,7 +131,7 @@ Public Class ImageCrop2
     Private Sub SetPreview(ByVal img As Image)
         Dim old As Image = PreviewBox.Image
         PreviewBox.Image = img
-        If old IsNot Nothing AndAlso old IsNot Oim AndAlso old IsNot bm AndAlso old IsNot crobPictureBox.Image Then old.Dispose()
+        If old IsNot Nothing AndAlso old IsNot OriginalImage AndAlso old IsNot bm AndAlso old IsNot crobPictureBox.Image Then old.Dispose()
     End Sub
 
 
@@ -151,7 +151,7 @@ Public Class ImageCrop2
     Public Sub CrobPictureBoxMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles crobPictureBox.MouseUp
         Try
             MsDown = False
-            ' Every mouse release recomputes the crop from Oim.
+            ' Every mouse release recomputes the crop from OriginalImage.
             Crop()
         Catch ex As Exception
         End Try
@@ -176,17 +176,17 @@ Public Class ImageCrop2
 
     Public Sub Button3Click(ByVal sender As Object, ByVal e As EventArgs) Handles button3.Click, button4.Click, button5.Click, button6.Click
         ' The Tag values 1 to 4 set on the four buttons choose the flip or rotation, applied to
-        ' Oim in place.
-        Me.Oim = Me.Oim.Clone  ' libgdiplus leaves a drawn bitmap unflipped by RotateFlip; a clone flips
+        ' OriginalImage in place.
+        Me.OriginalImage = Me.OriginalImage.Clone  ' libgdiplus leaves a drawn bitmap unflipped by RotateFlip; a clone flips
         Select Case CInt(sender.tag)
             Case 1
-                Me.Oim.RotateFlip(RotateFlipType.RotateNoneFlipY)
+                Me.OriginalImage.RotateFlip(RotateFlipType.RotateNoneFlipY)
             Case 2
-                Me.Oim.RotateFlip(RotateFlipType.RotateNoneFlipX)
+                Me.OriginalImage.RotateFlip(RotateFlipType.RotateNoneFlipX)
             Case 3
-                Me.Oim.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                Me.OriginalImage.RotateFlip(RotateFlipType.Rotate90FlipNone)
             Case 4
-                Me.Oim.RotateFlip(RotateFlipType.Rotate270FlipNone)
+                Me.OriginalImage.RotateFlip(RotateFlipType.Rotate270FlipNone)
         End Select
 
         ImageCropLoad(Nothing, Nothing)

@@ -1258,9 +1258,9 @@ Public Class MasterSheet
                 i = 0
                 While lgbd.DataReader.Read()
                     DT.Rows.Add()
-                    Dim dvvv = New DataView(StudentDT)
-                    dvvv.RowFilter = "students_snum='" & lgbd.DataReader("snum").ToString & "'"
-                    Dim dt555 As DataTable = dvvv.ToTable
+                    Dim studentView = New DataView(StudentDT)
+                    studentView.RowFilter = "students_snum='" & lgbd.DataReader("snum").ToString & "'"
+                    Dim dt555 As DataTable = studentView.ToTable
                     If dt555.Rows.Count > 0 Then
                         DT4.Rows.Add()
                         DT4.Rows(i).Item(0) = dt555.Rows(0).Item(1)
@@ -1410,9 +1410,9 @@ Public Class MasterSheet
                 i = 0
                 While lgbd.DataReader.Read()
                     DT.Rows.Add()
-                    Dim dvvv = New DataView(StudentDT)
-                    dvvv.RowFilter = "students_snum='" & lgbd.DataReader("snum").ToString & "'"
-                    Dim dt555 As DataTable = dvvv.ToTable
+                    Dim studentView = New DataView(StudentDT)
+                    studentView.RowFilter = "students_snum='" & lgbd.DataReader("snum").ToString & "'"
+                    Dim dt555 As DataTable = studentView.ToTable
                     If dt555.Rows.Count > 0 Then
                         DT4.Rows.Add()
                         DT4.Rows(i).Item(0) = dt555.Rows(0).Item(1)
@@ -1644,13 +1644,13 @@ Public Class MasterSheet
     ''' four slots stay Nothing.
     ''' </summary>
     Public Function Proc2(ByVal i As Integer) As String()
-        Dim telm As Integer, s As Decimal, tc As Double, rz(3) As String
+        Dim totalCoef As Integer, s As Decimal, tc As Double, rz(3) As String
         Dim j, c, tr As Integer
         Dim got As Boolean
         got = False
         s = 0.0
         tc = 0
-        telm = 0
+        totalCoef = 0
         tr = 0
         c = 0
         ' The row's own total-coefficient cell is still empty at this point, so only subject
@@ -1659,8 +1659,8 @@ Public Class MasterSheet
             If DT.Rows(i).Item(j).ToString <> "" Then
                 c = c + 1
                 ' Only subjects with a mark add their coefficient. Example: 12 (coef 2) and 9
-                ' (coef 3) give telm 5, tc 51 and an average of 10.20.
-                telm = telm + coef(j)
+                ' (coef 3) give totalCoef 5, tc 51 and an average of 10.20.
+                totalCoef = totalCoef + coef(j)
                 tc = tc + coef(j) * DT.Rows(i).Item(j)
                 ' On mock sheets the total slot holds the sum of MPoints instead of the
                 ' coefficients.
@@ -1677,12 +1677,12 @@ Public Class MasterSheet
             If mock Then
                 rz(0) = s.ToString
             Else
-                rz(0) = telm.ToString
+                rz(0) = totalCoef.ToString
             End If
 
 
             rz(1) = Format(tc, "0#.00")
-            rz(2) = Format(IIf(telm > 0, tc / telm, 0), "0#.00")
+            rz(2) = Format(IIf(totalCoef > 0, tc / totalCoef, 0), "0#.00")
 
             rz(3) = String.Format("{0}/{1}", tr, c)
 

@@ -392,7 +392,7 @@ Partial Public Class Printting
 
             Dim ImgHt, y, h, pl, col, mgn As Integer
             Dim str, ms As String
-            Dim fdrr As Boolean = True
+            Dim shadeRow As Boolean = True
             Dim pg As Rectangle
             Dim R As Rectangle
             Dim pfc As Drawing.Text.PrivateFontCollection
@@ -515,21 +515,21 @@ Partial Public Class Printting
 
 
             y = y + h
-            fdrr = False
+            shadeRow = False
             fd = New SolidBrush(Color.FromArgb(50, 0, 0, 0))
             For lust = ci To fDS.Rows.Count - 1
 
 
 
                 rx2 = pg.X
-                ' fdrr starts False, so shading alternates starting with the second row of each
+                ' shadeRow starts False, so shading alternates starting with the second row of each
                 ' page.
-                If fdrr = True Then
+                If shadeRow = True Then
                     R = New Rectangle(rx2, y, pg.Width, h)
                     g.FillRectangle(fd, R)
-                    fdrr = False
+                    shadeRow = False
                 Else
-                    fdrr = True
+                    shadeRow = True
                 End If
                 ' Column 2 is the amount text, which is converted back to a number before it is
                 ' added. total runs across all pages.

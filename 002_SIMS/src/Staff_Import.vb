@@ -192,7 +192,7 @@ Partial Public Class Staff_Import
             sq = String.Format(sq, Trim(snum), sch, sex, sname, Format(dob, "yyyy-MM-dd"), Trim(pob).Replace("'", "''"), ds, sex, Trim(snum), passs, "en")
 
             Dim dt As DataTable = getdatatable("SELECT id FROM sections", "", True, 0)
-            Dim ero As Boolean = False
+            Dim hasError As Boolean = False
             Using cmd As New TalneVel
                 Try
                     cmd.InitializeTransaction()
@@ -212,14 +212,14 @@ Partial Public Class Staff_Import
                         cmd.ExecuteTransaction(String.Format("INSERT IGNORE INTO section_staff (section_id, tnum) VALUES ({0}, '{1}');", dt.Rows(j).Item(0), Trim(snum)))
                     Next
                     cmd.CommitTransaction()
-                    ero = True
+                    hasError = True
                 Catch ex As Exception
                     cmd.RollbackTransaction()
                     MessageBox.Show(ex.Message, "Error save saving data")
                 End Try
             End Using
 
-            Return ero
+            Return hasError
         End If
 
         Return False
@@ -478,7 +478,7 @@ skip:
 
                     Dim worksheet As ExcelWorksheet = xlPackage.Workbook.Worksheets(sheetname + 1)
                     nTable.Rows.Clear()
-                    Dim xni As Integer
+                    Dim sheetCol As Integer
                     Dim bb As String
                     If worksheet.Dimension IsNot Nothing Then
                         Dim iColCount As Int32 = worksheet.Dimension.Columns
@@ -489,8 +489,8 @@ skip:
                             For j As Integer = 1 To nTable.Columns.Count - 1
                                 bb = ""
                                 If selCol.ContainsKey(j) Then
-                                    xni = selCol.Item(j)
-                                    bb = CStr(worksheet.Cells(i, xni + 1).Text).Trim
+                                    sheetCol = selCol.Item(j)
+                                    bb = CStr(worksheet.Cells(i, sheetCol + 1).Text).Trim
                                     bb = bb.Replace("    ", " ")
                                     bb = bb.Replace("   ", " ")
                                     bb = bb.Replace("  ", " ")

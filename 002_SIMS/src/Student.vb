@@ -842,7 +842,7 @@ Partial Public Class Student
 				im = CompressImage(im, 50)
 			End If
 			Dim view1 As New ImageCrop2
-			view1.Oim = im
+			view1.OriginalImage = im
 			
 			view1.ShowDialog()
 			im = view1.Original
@@ -877,7 +877,7 @@ Partial Public Class Student
 			Dim im As Image = wc.Im
 			Try
 				Dim view1 As New ImageCrop2
-				view1.Oim = im				
+				view1.OriginalImage = im				
 				view1.ShowDialog()
 				im = view1.Original
 				If Not view1.done Then Exit Sub

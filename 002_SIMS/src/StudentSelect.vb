@@ -1551,12 +1551,12 @@ Public Class StudentSelect
     ''' </summary>
     Private Sub GetExtremum(ByRef students As List(Of StudentRC))
         Try
-            Dim samnis As Hashtable
+            Dim examStats As Hashtable
             Dim sacIs As Hashtable
             Dim saIs As Hashtable
             Dim stIs As Hashtable
 
-            samnis = New Hashtable
+            examStats = New Hashtable
             sacIs = New Hashtable
             saIs = New Hashtable
             stIs = New Hashtable
@@ -1600,10 +1600,10 @@ Public Class StudentSelect
                     If DynamicExams Then
                         For m = 0 To exams.Rows.Count - 1
                             EId = exams.Rows(m).Item(0)
-                            If Not samnis.ContainsKey(EId) Then
-                                samnis.Add(EId, New ExamClass)
+                            If Not examStats.ContainsKey(EId) Then
+                                examStats.Add(EId, New ExamClass)
                             End If
-                            ExamObj = samnis(EId)
+                            ExamObj = examStats(EId)
 
                             If Not ExamObj.smin.ContainsKey(subjectID) Then
                                 ' 21 and -1 are sentinels outside the 0 to 20 mark range, so the
@@ -1640,11 +1640,11 @@ Public Class StudentSelect
                         'append data to each subject in subject array by sequence
 
                         For e = 1 To NumSeq
-                            If Not samnis.ContainsKey(e) Then
-                                samnis.Add(e, New ExamClass)
+                            If Not examStats.ContainsKey(e) Then
+                                examStats.Add(e, New ExamClass)
                             End If
 
-                            ExamObjAux = samnis(e)
+                            ExamObjAux = examStats(e)
 
                             If Not ExamObjAux.smin.ContainsKey(subjectID) Then
                                 ExamObjAux.smin.Add(subjectID, 21)
@@ -1763,7 +1763,7 @@ Public Class StudentSelect
                     If DynamicExams Then
                         For m = 0 To exams.Rows.Count - 1
                             EId = exams.Rows(m).Item(0)
-                            ExamObj = samnis(EId)
+                            ExamObj = examStats(EId)
                             ' A min still above 20 or a max below 0 means nobody had a mark, so
                             ' DBNull is written instead. Marks 8, 15 and blank give min 8, max 15
                             ' and a class average of 11.5.
@@ -1774,7 +1774,7 @@ Public Class StudentSelect
                         Next
                     Else
                         For x = 1 To NumSeq
-                            ExamObj = samnis(x)
+                            ExamObj = examStats(x)
                             students(i).Data.Rows(j).Item("seq" & x & "Min") = IIf(ExamObj.smin(subjectID) > 20, DBNull.Value, ExamObj.smin(subjectID))
                             students(i).Data.Rows(j).Item("seq" & x & "Max") = IIf(ExamObj.smax(subjectID) < 0, DBNull.Value, ExamObj.smax(subjectID))
 

@@ -124,7 +124,7 @@ Public Partial Class SyllabusCoverage
 			Try
 				
 				Dim com As String =", SUM(if(gender_id=1, 1, 0)) AS eboys"
-				Dim cogj As String =", SUM(if(gender_id=2, 1, 0)) AS egirls"
+				Dim girlsSum As String =", SUM(if(gender_id=2, 1, 0)) AS egirls"
 				Dim filtR As String
 				filtR = "AND subjects_id=@subj"
 				' An empty subject lists all subjects, and @subj is then not added.
@@ -138,7 +138,7 @@ Public Partial Class SyllabusCoverage
 				' PassCompare and failCompare are pasted into the SQL as text, so each must be a
 				' comparison operator followed by a value, such as ">=10". The score column is
 				' seqN, or examN when exm is set.
-				conn.SQL = "SELECT subjects_id, subject_title, classname, level, class_series_classes_id as ycls, class_series_series_id as yser, class_series_streams_id as ystrm,  count(*) as enrolment"& com & cogj &", max("& col &") as mx, min("& col &") as mn, avg("& col &") as av, " _
+				conn.SQL = "SELECT subjects_id, subject_title, classname, level, class_series_classes_id as ycls, class_series_series_id as yser, class_series_streams_id as ystrm,  count(*) as enrolment"& com & girlsSum &", max("& col &") as mx, min("& col &") as mn, avg("& col &") as av, " _
 			& " SUM(if("& col &" "& PassCompare &" AND gender_id = 2, 1, 0)) AS girls, SUM(if("& col &" "& PassCompare &" AND gender_id=1, 1, 0)) AS pb, SUM(if("& col &" "& PassCompare &" AND gender_id=2, 1, 0)) AS pg, SUM(if("& col &" "& failCompare &" AND gender_id=1, 1, 0)) AS fb, SUM(if("& col &" "& failCompare &" AND gender_id=2, 1, 0)) AS fg" _
 			& ", SUM(if("& col &" "& PassCompare &" AND gender_id = 1, 1, 0)) AS boys, SUM(if("& col &" "& failCompare &" , 1, 0)) AS tot " _
 			& " FROM results" _

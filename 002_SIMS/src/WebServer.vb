@@ -95,7 +95,7 @@ Public Class WebServer
                 Dim ReceiveBuffer As Byte() = New Byte(10024) {}
                 Dim req As String = ""
                 Dim sStream As New StringBuilder
-                Dim foundea As Boolean = False
+                Dim headersDone As Boolean = False
                 Dim ContentLength As Integer = 0
                 Dim complete As Boolean = False
                 Dim totalcount As Integer = 0
@@ -106,8 +106,8 @@ Public Class WebServer
                     Try
                         received = mySocket.Receive(ReceiveBuffer, 0, ReceiveBuffer.Length, SocketFlags.None)
                         sStream.Append(Encoding.ASCII.GetString(ReceiveBuffer, 0, received))
-                        If Not foundea AndAlso sStream.ToString.Contains(vbCrLf & vbCrLf) Then
-                            foundea = True
+                        If Not headersDone AndAlso sStream.ToString.Contains(vbCrLf & vbCrLf) Then
+                            headersDone = True
                             Dim dataHeader As String = sStream.ToString.Split({vbCrLf & vbCrLf}, StringSplitOptions.None)(0)
                             Dim lines As String() = dataHeader.Split({vbCrLf}, StringSplitOptions.None)
                             For Each line As String In lines
@@ -117,7 +117,7 @@ Public Class WebServer
                                 End If
                             Next
                         End If
-                        If foundea Then
+                        If headersDone Then
                             If sStream.Length >= ContentLength + sStream.ToString.IndexOf(vbCrLf & vbCrLf) + 4 Then
                                 complete = True
                                 Exit Do
@@ -132,7 +132,7 @@ Public Class WebServer
                         Exit Do
                     End If
                     If mySocket.Available <= 0 Then
-                        If foundea Then
+                        If headersDone Then
                             If complete Then
                                 Exit Do
                             End If
