@@ -93,7 +93,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job1_ClassDeleteIsRefusedWhileSubjectsOrStudentsExist()
+    Public Sub ClassDeleteIsRefusedWhileSubjectsOrStudentsExist()
         Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
         Dim mf As New MainForm
         mf.switch2Classes(True)
@@ -128,7 +128,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job2_CompulsorySubjectGivesResultsAndCopiesAndMergeFillsEmptyMarks()
+    Public Sub CompulsorySubjectGivesResultsAndCopiesAndMergeFillsEmptyMarks()
         Register("S1", 1) : Register("S2", 1)
         Dim a As New AddSubjects With {.cls = 1, .ser = 1, .Tag = ""}
         Save(a, Sub() Ctl(Of ComboBox)(a, "comboBox1").SelectedValue = 1)
@@ -176,7 +176,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job3_YearsAndStructureAreAddedAndLinkedRecordsBlockDeletion()
+    Public Sub YearsAndStructureAreAddedAndLinkedRecordsBlockDeletion()
         Dim y As New Academic_Year_Add
         Save(y, Sub() Ctl(Of TextBox)(y, "textBox1").Text = "2031-2032")
         Assert.Equal(1, Q("SELECT COUNT(*) FROM acadyears WHERE academic_year='2031-2032'"))
@@ -220,7 +220,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job4_StaffRightsAreReadBackAtLoginAndAWorkingDayIsKept()
+    Public Sub StaffRightsAreReadBackAtLoginAndAWorkingDayIsKept()
         Dim f As New Staff With {.WithDefaults = True}
         f.loadMonths()
         LoadCombo(f.comboBox5, "salute", "salutation_en", "id", -1)
@@ -265,7 +265,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job4_StaffImportAddsNewNamesOnlyFromTheFirstRow()
+    Public Sub StaffImportAddsNewNamesOnlyFromTheFirstRow()
         Dim xlsx As String = Path.Combine(Path.GetTempPath(), name & ".xlsx")
         Using p As New OfficeOpenXml.ExcelPackage
             Dim ws = p.Workbook.Worksheets.Add("staff")
@@ -286,7 +286,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job5_TimetableKeepsTeachersDaysAndPeriodsOff()
+    Public Sub TimetableKeepsTeachersDaysAndPeriodsOff()
         Dim p As New Add_Period With {.p = 1}
         For Each pp As String In {"P1", "P2", "P3"}
             p = New Add_Period With {.p = 1}
@@ -334,7 +334,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job6_CoverageOfAnExamIsFoundAndPassFailAreCounted()
+    Public Sub CoverageOfAnExamIsFoundAndPassFailAreCounted()
         exm = True : CurrentTerm = 2
         Register("S1", 1) : Register("S2", 1)
         Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1);" &
@@ -402,7 +402,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job7_CarteScolaireMapIsSavedAsTheClassName()
+    Public Sub CarteScolaireMapIsSavedAsTheClassName()
         Dim f As New Carte_scolaire_classMaps With {.lev = 1}
         f.map("6e A") = ""
         Save(f, Sub() Ctl(Of DataGridView)(f, "dataGridView1").Rows(0).Cells(1).Value = Classname(1, 1))
@@ -420,7 +420,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job8_TeacherLoadPicksAClassAndSaves()
+    Public Sub TeacherLoadPicksAClassAndSaves()
         Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
         Dim a As New AddTeacherSubject With {.teacher = "T0001", .acadyear = 1}
         Save(a, Sub()
@@ -433,7 +433,7 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
-    Public Sub Job9_SubjectListStoresAChangedTypeAndStatus()
+    Public Sub SubjectListStoresAChangedTypeAndStatus()
         Register("S1", 1)
         Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id, subject_type_id, subject_status_id) VALUES (1, 1, 1, 1, 1, 2)")
         Dim f As New SubjectsOffered With {.cls = "1", .ser = "1", .strm = "1"}

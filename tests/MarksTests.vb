@@ -56,7 +56,7 @@ Public Class MarksTests
         TestDb.Exec("DROP DATABASE IF EXISTS " & MarksDb.Name & "; DROP DATABASE IF EXISTS " & MarksDb.Name & "_pictures")
     End Sub
 
-    ' Job 1 and the marks rules: typed marks are saved, a mark outside 0-20 keeps the stored one, a blank clears it.
+    ' The marks rules: typed marks are saved, a mark outside 0-20 keeps the stored one, a blank clears it.
     <Fact>
     Public Sub MarksPanelSavesTypedMarks()
         Dim mf As New MainForm
@@ -194,7 +194,7 @@ Public Class MarksTests
         DBmodule.LoggedIn = False
     End Sub
 
-    ' Job 2: a new grade below the lowest one; grades and decisions are looked up by range.
+    ' A new grade below the lowest one; grades and decisions are looked up by range.
     <Fact>
     Public Sub GradesAndDecisionsByRange()
         Dim ng As New NewGrade With {.cycle = 1, .insert = True, .suprm = 10}
@@ -223,7 +223,7 @@ Public Class MarksTests
         Assert.Equal("1,2,1", MarksDb.Values("SELECT ccd1 FROM registration WHERE students_snum = '{0}'", "S1", "S2", "S3"))
     End Sub
 
-    ' Job 3: a subject is pending when none of its marks is in; each teacher is counted.
+    ' A subject is pending when none of its marks is in; each teacher is counted.
     <Fact>
     Public Sub UnsubmittedMarksPerTeacher()
         TestDb.Exec("UPDATE results SET seq1 = NULL WHERE subjects_id = 2", MarksDb.Name)
@@ -241,7 +241,7 @@ Public Class MarksTests
         Assert.Equal("0.00,11.00,0.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=2", "S1", "S2", "S3"))
     End Sub
 
-    ' Job 4: the teacher's workbook is written in the layout the import checks, and its marks come back.
+    ' The teacher's workbook is written in the layout the import checks, and its marks come back.
     <Fact>
     Public Sub WorkbookExportReadBackByImport()
         Dim fn As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_T1.xlsx")
@@ -264,7 +264,7 @@ Public Class MarksTests
         IO.File.Delete(fn)
     End Sub
 
-    ' Job 5: the terminal master sheet's averages weigh subjects by coefficient and rank the students.
+    ' The terminal master sheet's averages weigh subjects by coefficient and rank the students.
     <Fact>
     Public Sub MasterSheetAveragesAndRanks()
         TestDb.Exec("REPLACE INTO settings (id, val) VALUES (54, 1)", MarksDb.Name)   ' teachers and signatures
@@ -293,7 +293,7 @@ Public Class MarksTests
         End Using
     End Sub
 
-    ' Job 6: the results summary (terminal statistics) lists each student's coefficient-weighted averages.
+    ' The results summary (terminal statistics) lists each student's coefficient-weighted averages.
     <Fact>
     Public Sub ResultSummaryShowsAverages()
         Dim f As New StudentResultSummary
@@ -306,7 +306,7 @@ Public Class MarksTests
         Assert.EndsWith("|13.60|14.00|9.20|11.50", s1)
     End Sub
 
-    ' Job 7: the terminal class council stores its entries in registration.
+    ' The terminal class council stores its entries in registration.
     <Fact>
     Public Sub ClassCouncilSavesEntries()
         Dim cc As New ClassCouncil With {.cls = 1, .ser = 1, .strm = 1}
@@ -321,7 +321,7 @@ Public Class MarksTests
         Assert.Equal("4,1,1", MarksDb.Values("SELECT {0} FROM registration WHERE students_snum='S1'", "abs1", "warn1", "ccd1"))
     End Sub
 
-    ' Job 8: the per-subject honour roll reads the subjects of each class and their best students.
+    ' The per-subject honour roll reads the subjects of each class and their best students.
     <Fact>
     Public Sub HonourRollPerSubject()
         Using h As New PrintHonourRoll With {.Terminal = 1, .Limit = 1, .DomClass = 1}
@@ -333,7 +333,7 @@ Public Class MarksTests
         End Using
     End Sub
 
-    ' Job 9: the queue keeps numbers longer than 8 characters, sends through the modem, and retries a refused message.
+    ' The queue keeps numbers longer than 8 characters, sends through the modem, and retries a refused message.
     <Fact>
     Public Sub SmsQueueSendsThroughModem()
         Dim port As String = IO.Path.Combine(IO.Path.GetTempPath(), "marks_modem" & Process.GetCurrentProcess().Id)
@@ -358,7 +358,7 @@ Public Class MarksTests
         End Try
     End Sub
 
-    ' Job 10: the report cards' calculator gives each student's term average.
+    ' The report cards' calculator gives each student's term average.
     <Fact>
     Public Sub CalculatorTermAverages()
         Dim c As New mCalculator(1)

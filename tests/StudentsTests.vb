@@ -64,7 +64,7 @@ Public Class StudentsTests
         Return Nothing
     End Function
 
-    Private Shared Function C(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
@@ -134,11 +134,11 @@ Public Class StudentsTests
         RoleID = 2 : SecurityX = New Hashtable From {{19, 1}}  ' a user who may add students, not edit them
         Dim f As New Student With {.cls = 1, .ser = 1, .strm = 2}
         f.Show()
-        Assert.True(C(Of Button)(f, "button1").Visible)
+        Assert.True(Ctl(Of Button)(f, "button1").Visible)
         f.textBox5.Text = "NGONO ALICE"
         f.comboBox2.SelectedValue = 2
-        C(Of TextBox)(f, "textBox6").Text = "25" : C(Of ComboBox)(f, "comboBox1").SelectedValue = 3 : C(Of TextBox)(f, "textBox1").Text = "2016"
-        Dim snum As String = C(Of TextBox)(f, "textBox4").Text
+        Ctl(Of TextBox)(f, "textBox6").Text = "25" : Ctl(Of ComboBox)(f, "comboBox1").SelectedValue = 3 : Ctl(Of TextBox)(f, "textBox1").Text = "2016"
+        Dim snum As String = Ctl(Of TextBox)(f, "textBox4").Text
         answers = {"Later", "OK"}
         f.Button1Click(Nothing, Nothing)
         Assert.Equal(New Date(2016, 3, 25), Q("SELECT dob FROM students WHERE snum='" & snum & "'"))
@@ -147,7 +147,7 @@ Public Class StudentsTests
         Dim dr As New Direct_Register With {.sid = snum}
         dr.Show()
         dr.menuItemClick(New ToolStripMenuItem With {.Tag = "Form 1|1-1-1"}, Nothing)
-        C(Of CheckBox)(dr, "checkBox1").Checked = True
+        Ctl(Of CheckBox)(dr, "checkBox1").Checked = True
         dr.Button1Click(Nothing, Nothing)
         Assert.True(CBool(Q("SELECT repeater FROM registration WHERE acadyears_id=2 AND students_snum='" & snum & "'")))
     End Sub
@@ -184,7 +184,7 @@ Public Class StudentsTests
         LoadCmb(ed.comboBox2, "gender", "gender_en", "id") : LoadCmb(ed.comboBox4, "sections", "identifier", "id")
         ed.LoadStudent("S1")
         ed.Show()
-        C(Of TextBox)(ed, "textBox4").Text = "S1X"
+        Ctl(Of TextBox)(ed, "textBox4").Text = "S1X"
         answers = {"OK"}
         ed.Button1Click(Nothing, Nothing)
         Assert.Equal(1L, Q("SELECT COUNT(*) FROM " & dbName & "_pictures.students WHERE snum='S1X' AND photo IS NOT NULL"))
@@ -200,7 +200,7 @@ Public Class StudentsTests
         Assert.Equal(7, badge.PID)
         Dim kids As New Parent_childrent With {.ParentID = 7}
         kids.Show()
-        Dim grid As DataGridView = C(Of DataGridView)(kids, "dataGridView1")
+        Dim grid As DataGridView = Ctl(Of DataGridView)(kids, "dataGridView1")
         Assert.Equal("S1", grid.Rows(0).Cells(1).Value)
         ' The hovered row's menu goes on the grid (Mono opens no row menus); the header keeps the grid's own.
         kids.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, 0))
@@ -215,7 +215,7 @@ Public Class StudentsTests
         Register_student("S2", 1, 1, 1)
         Dim f As New Fee_Payment2("S2")
         f.Show()
-        Dim items = C(Of FlowLayoutPanel)(f, "flowLayoutPanel1").Controls.Cast(Of PaymentItem).ToList
+        Dim items = Ctl(Of FlowLayoutPanel)(f, "flowLayoutPanel1").Controls.Cast(Of PaymentItem).ToList
         items.First(Function(p) p.feeID = 1).Payment = 20000
         items.First(Function(p) p.feeID = 2).Payment = 5000
         Dim rec As Integer = f.SavePayment()
@@ -246,21 +246,21 @@ Public Class StudentsTests
         f.Show()
         answers = {"Add"}
         f.add()
-        C(Of Button)(f, "button3").PerformClick()
+        Ctl(Of Button)(f, "button3").PerformClick()
         Assert.Equal(108000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
         Seed("INSERT INTO payment (students_snum, amt, date, rec_id, ref, comt, fid, yr, ay, scholarship) VALUES ('S1', 30000, NOW(), 12, 'R12', '', 1, 2, 2, 0), ('S1', 1500, NOW(), 12, 'R12', '', 3, 2, 2, 0)")
         Dim ps As New payment_search
         ps.Show()
-        C(Of TextBox)(ps, "textBox1").Text = "12"
-        Assert.Equal(Money(31500), C(Of DataGridView)(ps, "dataGridView1").Rows(0).Cells(3).Value)
+        Ctl(Of TextBox)(ps, "textBox1").Text = "12"
+        Assert.Equal(Money(31500), Ctl(Of DataGridView)(ps, "dataGridView1").Rows(0).Cells(3).Value)
         ' The added charge deleted from its menu: the fees and the balance follow at once.
         Dim v As New View_Fee_Charge With {.sid = "S1"}
         v.Show()
         RemoveHandler answerer.Tick, AddressOf AnswerDialogs  ' the confirmation is typed before it is answered
-        AddHandler answerer.Tick, Sub() Application.OpenForms.OfType(Of ConfirmDelete).ToList.ForEach(Sub(d) C(Of TextBox)(d, "textBox1").Text = "Ok")
+        AddHandler answerer.Tick, Sub() Application.OpenForms.OfType(Of ConfirmDelete).ToList.ForEach(Sub(d) Ctl(Of TextBox)(d, "textBox1").Text = "Ok")
         AddHandler answerer.Tick, AddressOf AnswerDialogs
         answers = {"Delete"}
-        v.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, C(Of DataGridView)(v, "datagridview1").Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(4).Value < 1).Index))
+        v.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(1, Ctl(Of DataGridView)(v, "datagridview1").Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(4).Value < 1).Index))
         v.DeleteChargeToolStripMenuItemClick(Nothing, Nothing)
         Assert.Equal(58000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
         Assert.Equal(26500D, Q("SELECT bal FROM students WHERE snum='S1'"))
@@ -273,9 +273,9 @@ Public Class StudentsTests
              "INSERT INTO payment (students_snum, amt, rec_id, comt, fid, yr, ay, scholarship) VALUES ('S1', 40000, 1, '', 1, 2, 2, 0), ('S1', 10000, 2, 'scholarship', 1, 2, 2, 1)")
         Dim fs As New Finance_Summary
         fs.DisplaySummary(2)
-        Assert.Equal(Money(160000), C(Of TextBox)(fs, "textBox1").Text)  ' 100000 brought forward + 40000 fees + 20000 canteen
-        Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox2").Text)   ' 10000 scholarship + 70000 salaries
-        Assert.Equal(Money(80000), C(Of TextBox)(fs, "textBox3").Text)
+        Assert.Equal(Money(160000), Ctl(Of TextBox)(fs, "textBox1").Text)  ' 100000 brought forward + 40000 fees + 20000 canteen
+        Assert.Equal(Money(80000), Ctl(Of TextBox)(fs, "textBox2").Text)   ' 10000 scholarship + 70000 salaries
+        Assert.Equal(Money(80000), Ctl(Of TextBox)(fs, "textBox3").Text)
         ReadProfile() : CurrentAcadYear = 2   ' the school header the page draws
         Using rpt As New Printting.IncomeState
             rpt.PrintStatement()
@@ -294,10 +294,10 @@ Public Class StudentsTests
              "INSERT INTO in_exp (acadyears_id, budgethead_id, description, amount) VALUES (2, 2, 'March', 70000), (1, 2, 'Last year', 5000)")
         Dim f As New Annual_Budget
         f.Show()
-        Dim row As DataGridViewRow = C(Of DataGridView)(f, "dataGridView1").Rows(0)
+        Dim row As DataGridViewRow = Ctl(Of DataGridView)(f, "dataGridView1").Rows(0)
         Assert.Equal({Money(70000), Money(30000), "70.0 %"}, {row.Cells(3).Value, row.Cells(4).Value, row.Cells(5).Value})
         row.Cells(2).Value = "120000"
-        C(Of Button)(f, "button2").PerformClick()
+        Ctl(Of Button)(f, "button2").PerformClick()
         Assert.Equal(120000D, Q("SELECT amount FROM budget_limit WHERE ay=2 AND bh_id=2"))
         ReadProfile()   ' the school header the page draws
         Using p As New Printting.Annual_Budget With {.P_of = "Annual Budget", .p_from = ""}   ' its page on an A4 bitmap (printable area 0 x 0, as under Mono)
@@ -319,7 +319,7 @@ Public Class StudentsTests
         Dim f As income_Expenditure = Find(Of income_Expenditure)(mf, Function(x) True)
         Dim h As IntPtr = f.Handle ' as on screen: the heads list selects "<All Budget Heads>" when filled
         mf.BtnExpenditureClick(Nothing, Nothing)
-        Assert.Equal(1, C(Of DataGridView)(f, "dataGridView1").Rows.Count)
+        Assert.Equal(1, Ctl(Of DataGridView)(f, "dataGridView1").Rows.Count)
     End Sub
 
     ' ---- rules the jobs rest on ----
@@ -333,7 +333,7 @@ Public Class StudentsTests
         mf.Controls.Add(rc)
         rc.LoadClasses()
         rc.menuItemClick(New ToolStripMenuItem With {.Tag = "Form 1 A| AND registration.class_series_classes_id = 1 AND registration.class_series_series_id = 1 AND registration.class_series_streams_id = 1|0"}, Nothing)
-        C(Of DataGridView)(rc, "dataGridView2").Rows(0).Selected = True
+        Ctl(Of DataGridView)(rc, "dataGridView2").Rows(0).Selected = True
         rc.MoveToStreamMenu(New ToolStripMenuItem With {.Tag = 2}, Nothing)
         Assert.Equal(60000D, Q("SELECT fees FROM registration WHERE students_snum='S1' AND acadyears_id=2"))
         Assert.Equal(60000D, Q("SELECT bal FROM students WHERE snum='S1'"))
@@ -348,7 +348,7 @@ Public Class StudentsTests
         mf.Controls.Add(rc)
         rc.LoadClasses()
         rc.menuItemClick(New ToolStripMenuItem With {.Tag = "Form 1 A| AND registration.class_series_classes_id = 1 AND registration.class_series_series_id = 1 AND registration.class_series_streams_id = 1|0"}, Nothing)
-        Dim menu As ContextMenuStrip = C(Of DataGridView)(rc, "dataGridView2").ContextMenuStrip
+        Dim menu As ContextMenuStrip = Ctl(Of DataGridView)(rc, "dataGridView2").ContextMenuStrip
         Dim fees = Function() {"feeChargesToolStripMenuItem", "feePaymentToolStripMenuItem"}.Select(Function(n) menu.Items(n).Available).ToArray
         rc.ContextMenuStrip10Opening(menu, New ComponentModel.CancelEventArgs)
         Assert.Equal({True, True}, fees())
