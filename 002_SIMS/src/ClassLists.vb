@@ -317,8 +317,7 @@ Public Class ClassLists
     End Sub
     Private Sub NextClass()
         While cc < classes.Count
-            Dim st As String = classes(cc)
-            Dim items() As String = st.Split(New Char() {"-"c})
+            Dim items() As String = classes(cc).Split(New Char() {"-"c})
 
             cls = items(0)
             ser = items(1)

@@ -637,8 +637,7 @@ que:
                     Dim bytes As Byte() = TryCast(db.DataReader(0), Byte())
 
                     If bytes IsNot Nothing Then
-                        Dim stream As Stream = New MemoryStream(bytes)
-                        Return Image.FromStream(stream)
+                        Return Image.FromStream(New MemoryStream(bytes))
                     End If
                 End If
 
@@ -674,8 +673,7 @@ que:
                     Dim bytes As Byte() = TryCast(db.DataReader(0), Byte())
 
                     If bytes IsNot Nothing Then
-                        Dim stream As Stream = New MemoryStream(bytes)
-                        Return Image.FromStream(stream)
+                        Return Image.FromStream(New MemoryStream(bytes))
                     End If
                 End If
 

@@ -43,8 +43,7 @@ Namespace Eval
 
         Private Function Run(expr As String, r As Integer) As Object
             If expr Is Nothing OrElse expr.Trim() = "" Then Return Nothing
-            Dim n As Node = Parse(expr)
-            Return n.Value(Me, r)
+            Return Parse(expr).Value(Me, r)
         End Function
 
 #Region "Parser"

@@ -133,8 +133,7 @@ Public Partial Class ID_Designer
                         Try
                             Dim imageBytes() As Byte = TryCast(_db.DataReader("img"), Byte())
                             If imageBytes IsNot Nothing Then
-                                Dim stream As Stream = New MemoryStream(imageBytes)
-                                ob.img = Image.FromStream(stream)
+                                ob.img = Image.FromStream(New MemoryStream(imageBytes))
                             End If
                         Catch ex As Exception
 

@@ -482,8 +482,7 @@ Module Module1
                         Try
                             Dim byteArray As Byte() = TryCast(lnb.DataReader("img"), Byte())
                             If byteArray IsNot Nothing Then
-                                Dim stream = New MemoryStream(byteArray)
-                                i.img = Image.FromStream(stream)
+                                i.img = Image.FromStream(New MemoryStream(byteArray))
                             End If
                         Catch ex As Exception
                         End Try
@@ -550,8 +549,7 @@ Module Module1
                     Page.linecolor = System.Drawing.Color.FromArgb(CType(lnb.DataReader("linecolor"), Integer))
                     Dim byteArray As Byte() = TryCast(lnb.DataReader("im"), Byte())
                     If byteArray IsNot Nothing Then
-                        Dim stream = New MemoryStream(byteArray)
-                        Page.im = Image.FromStream(stream)
+                        Page.im = Image.FromStream(New MemoryStream(byteArray))
                     Else
                         Page.im = New Bitmap(100, 100)
                     End If

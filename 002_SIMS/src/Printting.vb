@@ -580,13 +580,13 @@ Partial Public Class Printting
                             ' Adding r only creates the row. Its first cell is overwritten on the
                             ' next line.
                             MKS.Rows.Add(r)
-                            MKS.Rows(r)(0) = DirectCast(SS.DataReader("snum"), Object).ToString
+                            MKS.Rows(r)(0) = SS.DataReader("snum").ToString
                             ' Names are cut to 28 characters.
-                            MKS.Rows(r)(1) = Left(DirectCast(SS.DataReader("sname"), Object).ToString, 28)
+                            MKS.Rows(r)(1) = Left(SS.DataReader("sname").ToString, 28)
                             ' Only the exact English text "Male" prints M, whatever the application
                             ' language. Any other value prints F.
-                            MKS.Rows(r)(2) = IIf(DirectCast(SS.DataReader("gender_en"), Object).ToString() = "Male", "M", "F")
-                            MKS.Rows(r)(3) = IIf(Conv2bool(DirectCast(SS.DataReader("repeater"), Object).ToString), "YES", "NO")
+                            MKS.Rows(r)(2) = IIf(SS.DataReader("gender_en").ToString() = "Male", "M", "F")
+                            MKS.Rows(r)(3) = IIf(Conv2bool(SS.DataReader("repeater").ToString), "YES", "NO")
                             r += 1
                         End While
                     Else

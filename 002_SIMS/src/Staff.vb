@@ -36,7 +36,7 @@ Public Partial Class Staff
         comboBox7.Items.AddRange({"en", "fr"})
         If Not Edit Then
             If WithDefaults Then
-                Dim yy As String = Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False).ToString
+                Dim yy As String = Dlookup("academic_year", "acadyears", "id=" & CurrentAcadYear, False)
                 textBox1.Text = NewStaffNum(Microsoft.VisualBasic.Right(Microsoft.VisualBasic.Left(yy, 4), 2) & "T")
                 SetDate(Date.Today, textBox6, comboBox3, textBox7)
                 comboBox4.SelectedValue = sch

@@ -158,8 +158,7 @@ Public Partial Class UnsubmittedMarks
             x.Terminal = Terminal
             x.field = field
             x.FromClass = FromClass
-            Dim r As Int32 = e.RowIndex
-            x.sid = dataGridView1.Rows(r).Cells(0).Value
+            x.sid = dataGridView1.Rows(e.RowIndex).Cells(0).Value
             ' A form shown with ShowDialog is not disposed on close, hence the explicit Dispose.
             x.ShowDialog(Me)
             x.Dispose()
