@@ -15,11 +15,11 @@ Partial Public Class DataMigration
     Dim Dbs As DatabaseSchemaClass
     ''' <summary>
     ''' Values are assigned by position, so they rely on the order LoadInputs adds inputs. For
-    ''' provider 3 the second panel has only two inputs, so cases 2 and 3 there do not run.
+    ''' SQLite the second panel has only two inputs, so cases 2 and 3 there do not run.
     ''' </summary>
     Sub CLearIns()
-        LoadInputs(flowLayoutPanel1, 4)
-        LoadInputs(flowLayoutPanel2, 3)
+        LoadInputs(flowLayoutPanel1, TalneVel.DBProvider.MySQL)
+        LoadInputs(flowLayoutPanel2, TalneVel.DBProvider.SQLite)
         For i As Integer = 0 To flowLayoutPanel1.Controls.Count - 1
             Dim fd As DatabaseInput = flowLayoutPanel1.Controls.Item(i)
             Select Case i
@@ -56,7 +56,7 @@ Partial Public Class DataMigration
         st.Columns.Add("id", GetType(Integer))
         st.Columns.Add("name")
         ' Row ids are the enum's integer values, so SelectedValue can be compared directly with
-        ' the provider numbers used in LoadInputs and ReadColumns.
+        ' the providers that LoadInputs and ReadColumns branch on.
         For Each i As Integer In CType([Enum].GetValues(GetType(TalneVel.DBProvider)), Integer())
             st.Rows.Add(i, CType(i, TalneVel.DBProvider).ToString)
         Next
@@ -65,16 +65,16 @@ Partial Public Class DataMigration
         comboBox1.DisplayMember = "name"
         ' Setting SelectedValue in code does not raise SelectionChangeCommitted, so the inputs are
         ' loaded explicitly after it.
-        comboBox1.SelectedValue = 4
-        LoadInputs(flowLayoutPanel1, 4)
+        comboBox1.SelectedValue = CInt(TalneVel.DBProvider.MySQL)
+        LoadInputs(flowLayoutPanel1, TalneVel.DBProvider.MySQL)
         ' A copy is bound so the two combo boxes do not share one CurrencyManager. With the same
         ' DataSource, selecting in one would move the other.
         Dim dt As DataTable = st.Copy
         comboBox2.DataSource = dt
         comboBox2.ValueMember = "id"
         comboBox2.DisplayMember = "name"
-        comboBox2.SelectedValue = 3
-        LoadInputs(flowLayoutPanel2, 3)
+        comboBox2.SelectedValue = CInt(TalneVel.DBProvider.SQLite)
+        LoadInputs(flowLayoutPanel2, TalneVel.DBProvider.SQLite)
     End Sub
     Public Sub ComboBox1SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
         LoadInputs(flowLayoutPanel1, comboBox1.SelectedValue)
@@ -84,14 +84,14 @@ Partial Public Class DataMigration
 
     End Sub
     ''' <summary>
-    ''' The panel is cleared first, so typed values are lost when the type changes. Providers 0 and
-    ''' 3 get a file and a password input; all others get host, database, user and password. The
+    ''' The panel is cleared first, so typed values are lost when the type changes. Access and
+    ''' SQLite get a file and a password input; all others get host, database, user and password. The
     ''' Field names must match the keys in InitializeConnStr.
     ''' </summary>
     Public Sub LoadInputs(ByRef cont As FlowLayoutPanel, dbtype As Integer)
         cont.Controls.Clear()
         Select Case dbtype
-            Case 0, 3
+            Case TalneVel.DBProvider.MsAccess, TalneVel.DBProvider.SQLite
                 Dim fd As New DatabaseInput
                 fd.Width = 290
                 fd.Field = "db"
@@ -157,11 +157,11 @@ Partial Public Class DataMigration
                 dt = ld.Connection.GetSchema("TABLES")
                 Dim dv As New DataView(dt)
                 Select Case CurrPro
-                    Case 0
-                        ' Provider 0 is read through OLE DB (see ReadColumns), and its system
+                    Case TalneVel.DBProvider.MsAccess
+                        ' Access is read through OLE DB (see ReadColumns), and its system
                         ' tables named MSys... are filtered out of the table list.
                         dv.RowFilter = "NOT (TABLE_NAME like 'MSys%')"
-                    Case 4
+                    Case TalneVel.DBProvider.MySQL
                         ' MySQL lists the tables of every database on the server.
                         dv.RowFilter = "TABLE_SCHEMA = '" & def("db") & "'"
                 End Select
@@ -255,7 +255,7 @@ Partial Public Class DataMigration
                                             Dim hx As String = ConvertByteArrayToHexString(tables.Rows(r)(c))
                                             hx = If(hx = "", "", hx.Substring(2))
                                             ' PostgreSQL reads bytea from '\x..'; MySQL and SQLite take X'..'.
-                                            Q.Append(If(comboBox2.SelectedValue = 5, "'\x" & hx & "'", "X'" & hx & "'"))
+                                            Q.Append(If(comboBox2.SelectedValue = TalneVel.DBProvider.POSTGRESQL, "'\x" & hx & "'", "X'" & hx & "'"))
                                         Case "int16", "int32", "int64", "single", "uint16", "uint32", "uint64", "decimal", "double"
                                             Q.Append(tables.Rows(r)(c).ToString)
                                         Case "datetime"
@@ -316,7 +316,7 @@ Partial Public Class DataMigration
 
                     Dim dt As New DataTable
                     Select Case type
-                        Case 0
+                        Case TalneVel.DBProvider.MsAccess
                             gdb.OpenConnection()
                             ' The restriction order is catalog, schema, table, column, so only the
                             ' current table's columns are returned.
@@ -376,7 +376,7 @@ Partial Public Class DataMigration
                                 col.PrimaryKey = True
                             Next
                             gdb.CloseConnection()
-                        Case 4 'mysql
+                        Case TalneVel.DBProvider.MySQL
                             ' Backticks inside the name are doubled so it stays one quoted MySQL
                             ' identifier.
                             gdb.SQL = "SHOW COLUMNS IN `" & Dbs.Tables(i).TableName.Replace("`", "``") & "`"
@@ -411,7 +411,7 @@ Partial Public Class DataMigration
                                 col.AutoNumber = IIf(dt.Rows(ir).Item("Extra").ToString = "auto_increment", True, False)
                                 Dbs.Tables(i).columns.Add(col)
                             Next
-                        Case 3 'sqlite
+                        Case TalneVel.DBProvider.SQLite
                             ' Single quotes are doubled because the table name is passed as a
                             ' SQLite string literal.
                             gdb.SQL = "pragma table_info('" & Dbs.Tables(i).TableName.Replace("'", "''") & "')"
@@ -436,7 +436,7 @@ Partial Public Class DataMigration
                                 Dbs.Tables(i).columns.Add(col)
                             Next
 
-                        Case 5 'postgresql
+                        Case TalneVel.DBProvider.POSTGRESQL
                             ' The columns in their order, with the key columns of the table's primary key.
                             gdb.SQL = "SELECT c.column_name, c.udt_name, c.character_maximum_length, c.numeric_precision, c.numeric_scale, c.is_nullable, c.column_default, " &
                                 "EXISTS (SELECT 1 FROM information_schema.table_constraints t JOIN information_schema.key_column_usage k ON k.constraint_name = t.constraint_name AND k.table_name = t.table_name " &
@@ -460,7 +460,7 @@ Partial Public Class DataMigration
                                 If Not col.AutoNumber Then col.DefaultValue = def
                                 Dbs.Tables(i).columns.Add(col)
                             Next
-                        Case 1, 2
+                        Case TalneVel.DBProvider.SQLExpress, TalneVel.DBProvider.SQLServer
                             gdb.SQL = ""
                             gdb.FillDataTable(dt, False)
                         Case Else

@@ -72,11 +72,11 @@ Public Class DatabaseSchemaClass
 
     ''' <summary>
     ''' The column's type for the destination engine, e.g. varchar with size "50" gives VARCHAR(50).
-    ''' PostgreSQL (5) has no tinyint, unsigned, double, datetime, blob or enum types of MySQL's.
+    ''' PostgreSQL has no tinyint, unsigned, double, datetime, blob or enum types of MySQL's.
     ''' </summary>
     Private Function TypeText(c As Column, type As Integer) As String
         Dim t As String = c.Type.ToUpper, s As String = c.size
-        If type = 5 Then
+        If type = TalneVel.DBProvider.POSTGRESQL Then
             Select Case t
                 Case "TINYINT" : t = If(s = "1", "BOOLEAN", "SMALLINT") : s = ""
                 Case "INT", "INTEGER", "MEDIUMINT", "YEAR" : t = If(c.AutoNumber, "SERIAL", "INTEGER") : s = ""
@@ -90,7 +90,7 @@ Public Class DatabaseSchemaClass
         End If
         ' From PostgreSQL: bpchar is CHAR, bytea a blob elsewhere.
         If t = "BPCHAR" Then t = "CHAR"
-        If t = "BYTEA" And type <> 5 Then t = "LONGBLOB"
+        If t = "BYTEA" And type <> TalneVel.DBProvider.POSTGRESQL Then t = "LONGBLOB"
         If s.Length > 0 Then t &= "(" & s & ")"
         Return t
     End Function
@@ -112,7 +112,7 @@ Public Class DatabaseSchemaClass
                 If c.PrimaryKey AndAlso (c.Type.ToUpper() = "INTEGER" Or c.Type.ToUpper = "INT") AndAlso NumberOfKeys(tbl) = 1 Then
                     c.AutoNumber = True
                 End If
-                If type <> 0 Then
+                If type <> TalneVel.DBProvider.MsAccess Then
                     retval.Append(TypeText(c, type))
                 End If
                 If c.Nullable Then
@@ -120,7 +120,7 @@ Public Class DatabaseSchemaClass
                     retval.Append(" NOT NULL")
                 End If
                 ' PostgreSQL numbers through its SERIAL types instead (TypeText).
-                If c.AutoNumber AndAlso type <> 3 AndAlso type <> 5 Then
+                If c.AutoNumber AndAlso type <> TalneVel.DBProvider.SQLite AndAlso type <> TalneVel.DBProvider.POSTGRESQL Then
                     retval.Append(" AUTO_INCREMENT")
                 End If
 
