@@ -869,7 +869,7 @@ Public Partial Class AcadMarksPanel
         End Try
     End Sub
     Public Sub ImportMarksToolStripMenuItemClick(ByVal sender As Object, ByVal e As EventArgs)
-        mf.ClassReport(Nothing, Nothing)
+        mf.ImportMarks(Nothing, Nothing)
     End Sub
     Public Sub ImportMarksFromExcelWorkbookToolStripMenuItemClick(ByVal sender As Object, ByVal e As EventArgs)
         mf.ImportMarksFromExcelWorkbookToolStripMenuItemClick(Nothing, Nothing)

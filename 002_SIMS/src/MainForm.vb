@@ -549,7 +549,7 @@ Public Class MainForm
     End Function
 
     ''' <summary>The marks panel's "Import marks" item: the current sequence's marks.</summary>
-    Public Sub ClassReport(sender As Object, e As EventArgs)
+    Public Sub ImportMarks(sender As Object, e As EventArgs)
         _marksControl.ImportsMarks()
     End Sub
 
