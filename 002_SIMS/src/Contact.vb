@@ -196,7 +196,7 @@ Private Sub CheckTable() 'add queries as/when
                         If .Cells(1).value.ToString.length = 0 Then
                             ' An address with no type chosen is saved as type 1, the "Mobile"
                             ' item's Tag.
-                            .Cells(1).value = CInt(1)
+                            .Cells(1).value = 1
                    
                         End If
                         ' An empty id marks a row not yet in the database, so it is inserted.

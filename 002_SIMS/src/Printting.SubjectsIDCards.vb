@@ -36,7 +36,7 @@ Partial Public Class Printting
                     L.DataReader = L.Command.ExecuteReader
 
                     i = 0
-                    prevsub = CInt(0)
+                    prevsub = 0
                     pos = 0
                     DS4R.Tables.Clear()
                     If L.DataReader.HasRows Then
