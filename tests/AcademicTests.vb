@@ -271,6 +271,7 @@ Public Class AcademicTests
             Dim ws = p.Workbook.Worksheets.Add("staff")
             ws.Cells("A1").Value = "Paul Newman" : ws.Cells("B1").Value = "M"
             ws.Cells("A2").Value = "Administrator" : ws.Cells("B2").Value = "M"
+            ws.Cells("A3").Value = "Ada Ngono\Bell" : ws.Cells("B3").Value = "F"
             p.SaveAs(New FileInfo(xlsx))
         End Using
         Dim f As New Staff_Import
@@ -283,6 +284,7 @@ Public Class AcademicTests
         File.Delete(xlsx)
         Assert.Equal(1, Q("SELECT COUNT(*) FROM staff WHERE LOWER(tname)='paul newman'"))
         Assert.Equal(1, Q("SELECT COUNT(*) FROM staff WHERE tname='Administrator'"))
+        Assert.Equal(1, Q("SELECT COUNT(*) FROM staff WHERE tname LIKE '%\\\\%'"))  ' the backslash is kept
     End Sub
 
     <Fact>

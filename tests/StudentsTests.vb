@@ -150,6 +150,16 @@ Public Class StudentsTests
         Ctl(Of CheckBox)(dr, "checkBox1").Checked = True
         dr.Button1Click(Nothing, Nothing)
         Assert.True(CBool(Q("SELECT repeater FROM registration WHERE acadyears_id=2 AND students_snum='" & snum & "'")))
+        ' The same name with a backslash is found by the duplicate check, and No keeps it out.
+        Seed("INSERT INTO students (snum, sname, gender_id, dob, sections_id) VALUES ('S9', 'ABA\\DOU', 1, '2015-01-02', 1)")
+        Dim f2 As New Student With {.cls = 1, .ser = 1, .strm = 2}
+        f2.Show()
+        f2.textBox5.Text = "ABA\DOU"
+        f2.comboBox2.SelectedValue = 1
+        Ctl(Of TextBox)(f2, "textBox6").Text = "2" : Ctl(Of ComboBox)(f2, "comboBox1").SelectedValue = 1 : Ctl(Of TextBox)(f2, "textBox1").Text = "2015"
+        answers = {"No"}
+        f2.Button1Click(Nothing, Nothing)
+        Assert.Equal(1L, Q("SELECT COUNT(*) FROM students WHERE sname LIKE 'ABA%'"))
     End Sub
 
     <Fact>

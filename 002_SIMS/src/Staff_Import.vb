@@ -1,5 +1,6 @@
 Imports System.IO
 Imports OfficeOpenXml
+Imports MySql.Data.MySqlClient
 
 Partial Public Class Staff_Import
     Public affected As Boolean = False
@@ -176,7 +177,7 @@ Partial Public Class Staff_Import
         sname = sname.Replace("  ", " ")
         sname = sname.Replace(",", "")
         sname = CapitalizeNames(sname)
-        sname = sname.Replace("'", "''")
+        sname = MySqlHelper.EscapeString(sname)
         Dim dbDup As Long = Dcount("staff", "LOWER(tname) = LOWER('" & sname & "')", "*", False, True)
         Dim res As New MsgBoxResult
         If dbDup > 0 Then
@@ -189,7 +190,7 @@ Partial Public Class Staff_Import
             Dim ds As String = Format(Date.Today, "yyyy-MM-dd")
             Dim sq As String = "INSERT INTO staff (tnum, sections_id, gender_id, tname, dob, pob, dh, allowed, del, salute_id, roles_id, uname, upassword, lang, pwr) VALUES ('{0}', {1}, {2},'{3}', '{4}', '{5}', '{6}', 1, 0, {7}, 5, '{8}', '{9}', '{10}', 1);"
             Dim passs As String = GeneratePass()
-            sq = String.Format(sq, Trim(snum), sch, sex, sname, Format(dob, "yyyy-MM-dd"), Trim(pob).Replace("'", "''"), ds, sex, Trim(snum), passs, "en")
+            sq = String.Format(sq, Trim(snum), sch, sex, sname, Format(dob, "yyyy-MM-dd"), MySqlHelper.EscapeString(Trim(pob)), ds, sex, Trim(snum), passs, "en")
 
             Dim dt As DataTable = getdatatable("SELECT id FROM sections", "", True, 0)
             Dim hasError As Boolean = False
@@ -206,7 +207,7 @@ Partial Public Class Staff_Import
                             contact = contact.Replace("-", "")
                             cnt_typ = "tel1"
                         End If
-                        cmd.ExecuteTransaction(String.Format(sq, cnt_typ, contact.Replace("'", "''"), snum))
+                        cmd.ExecuteTransaction(String.Format(sq, cnt_typ, MySqlHelper.EscapeString(contact), snum))
                     End If
                     For j As Integer = 0 To dt.Rows.Count - 1
                         cmd.ExecuteTransaction(String.Format("INSERT IGNORE INTO section_staff (section_id, tnum) VALUES ({0}, '{1}');", dt.Rows(j).Item(0), Trim(snum)))

@@ -259,7 +259,8 @@ Partial Public Class Student
 				'REM check if a student with same name is already in the database
 
 				Dim nm As String = textBox5.Text.ToLower
-				nm = nm.Replace("'", "''")
+				' Backslashes are doubled for LIKE, then the text is escaped for the SQL literal.
+				nm = MySqlHelper.EscapeString(nm.Replace("\", "\\"))
 				Dim spl() As String = {" "}
 
 				Dim parts() As String = nm.Split(spl, StringSplitOptions.RemoveEmptyEntries)
