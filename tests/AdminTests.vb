@@ -178,6 +178,9 @@ Public Class AdminTests
         ' Made by 001_Autobackup4x's own code: the daily full backup, then the hourly one.
         Autobackup_4.x.XModule.server = TestDb.Server : Autobackup_4.x.XModule.uid = TestDb.User : Autobackup_4.x.XModule.pwd = TestDb.Password
         Autobackup_4.x.XModule.Dir = dir
+        ' An account that the restore finds on the server keeps its own rights.
+        TestDb.Exec("DROP USER IF EXISTS 'admin_lim'@'localhost'; CREATE USER 'admin_lim'@'localhost' IDENTIFIED BY 'pw'; GRANT SELECT ON *.* TO 'admin_lim'@'localhost'")
+        TestDb.Exec("INSERT INTO simsuser VALUES ('localhost', 'admin_lim', 'pw')", DBmodule.db)
         Autobackup_4.x.XModule.CreateBackup(DBmodule.db)
         TestDb.Exec("INSERT INTO students VALUES ('S2','Ben')", DBmodule.db)
         Autobackup_4.x.XModule.CreateHourly(DBmodule.db)
@@ -189,6 +192,8 @@ Public Class AdminTests
         Assert.Empty(boxes)
         Assert.Equal("admin_restore_simsdb", DBmodule.db)
         Assert.Equal(2L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students", "admin_restore_simsdb")))
+        Assert.DoesNotContain("ALL PRIVILEGES", TestDb.Scalar("SHOW GRANTS FOR 'admin_lim'@'localhost'").ToString)
+        TestDb.Exec("DROP USER 'admin_lim'@'localhost'")
         Directory.Delete(dir, True)
     End Sub
 

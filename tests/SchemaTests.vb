@@ -90,8 +90,15 @@ Public Class SchemaTests
             TestDb.Exec("INSERT INTO students (snum, photo) VALUES ('S1', x'FFD8FF')", Name)
             DB_Structure.TransferPic()
             Assert.Equal("1 0", q("SELECT CONCAT_WS(' ', (SELECT COUNT(*) FROM " & Name & "_pictures.students WHERE photo IS NOT NULL), (SELECT COUNT(*) FROM students WHERE photo IS NOT NULL))"))
+            ' The next upgrade keeps a database account's stored password and its own rights.
+            TestDb.Exec("DROP USER IF EXISTS 'schema_clerk'@'localhost'; CREATE USER 'schema_clerk'@'localhost' IDENTIFIED BY 'pw1'; GRANT SELECT ON *.* TO 'schema_clerk'@'localhost'")
+            TestDb.Exec("INSERT INTO simsuser VALUES ('localhost', 'schema_clerk', 'pw1'); UPDATE profile SET version = '2.9.9'", Name)
+            DB_Structure.UPdataDB(1)
+            Assert.Equal("pw1 3.0.0", q("SELECT CONCAT_WS(' ', upass, (SELECT version FROM profile)) FROM simsuser WHERE uname = 'schema_clerk'"))
+            Assert.DoesNotContain("ALL PRIVILEGES", TestDb.Scalar("SHOW GRANTS FOR 'schema_clerk'@'localhost'").ToString)
         Finally
             t.Dispose()
+            TestDb.Exec("DROP USER IF EXISTS 'schema_clerk'@'localhost'")
             DropDatabases()
         End Try
     End Sub

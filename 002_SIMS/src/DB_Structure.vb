@@ -598,7 +598,7 @@ Module DB_Structure
                     Dim dt2 As DataTable = getdatatable("SELECT Host, User FROM mysql.user WHERE (USER = 'root' OR USER = 'pma') = False", "", True, 0)
 
                     For u As Integer = 0 To dt2.Rows.Count - 1
-                        DBSQL(String.Format("INSERT INTO simsuser(uhost, uname, upass) VALUES ('{0}', '{1}', '{2}') ON DUPLICATE KEY UPDATE upass = '{2}'", dt2.Rows(u).Item("Host").ToString.Replace("'", "''"), dt2.Rows(u).Item("User").ToString.Replace("'", "''"), "<DEFAULT_DB_USER_PASSWORD>"))
+                        DBSQL(String.Format("INSERT IGNORE INTO simsuser(uhost, uname, upass) VALUES ('{0}', '{1}', '{2}')", dt2.Rows(u).Item("Host").ToString.Replace("'", "''"), dt2.Rows(u).Item("User").ToString.Replace("'", "''"), "<DEFAULT_DB_USER_PASSWORD>"))
                     Next
 
                     dt2 = getdatatable("SELECT * FROM simsuser", "", True, 0)
@@ -617,7 +617,7 @@ Module DB_Structure
                                 Dim dt3 As DataTable = getdatatable(String.Format("SELECT Host, User FROM mysql.user WHERE Host = '{0}' AND User = '{1}'", host.Replace("'", "''"), user.Replace("'", "''")), "", True, 0)
 
                                 If dt3.Rows.Count = 0 Then LNCon.ExecuteTransaction(String.Format("CREATE USER '{0}'@'{1}' IDENTIFIED BY '{2}';", user.Replace("'", "''"), host.Replace("'", "''"), pass.Replace("'", "''")))
-                                LNCon.ExecuteTransaction(String.Format("GRANT ALL PRIVILEGES ON *.* TO '{0}'@'{1}' WITH GRANT OPTION;", user.Replace("'", "''"), host.Replace("'", "''")))
+                                If dt3.Rows.Count = 0 Then LNCon.ExecuteTransaction(String.Format("GRANT ALL PRIVILEGES ON *.* TO '{0}'@'{1}' WITH GRANT OPTION;", user.Replace("'", "''"), host.Replace("'", "''")))
                             Next
                             LNCon.CommitTransaction()
                         Catch ex As Exception

@@ -448,12 +448,12 @@ Public Class mysql_repair
 					Dim sqlUser As String = user.Replace("\", "\\").Replace("'", "''")
 					Dim sqlPass As String = pass.Replace("\", "\\").Replace("'", "''")
 					Dim exists As DataTable = getdatatable(String.Format("SELECT Host, User FROM mysql.user WHERE Host = '{0}' AND User = '{1}'", sqlHost, sqlUser), "", True, 0)
-					' Accounts are created only if missing, but privileges are granted every time;
-					' any failure rolls back the whole batch.
+					' Only accounts that are missing are created and given privileges; an existing
+					' account keeps its own. Any failure rolls back the whole batch.
 					If exists.Rows.Count = 0 Then
 						mainCon.ExecuteTransaction(String.Format("CREATE USER '{0}'@'{1}' IDENTIFIED BY '{2}';", sqlUser, sqlHost, sqlPass))
+						mainCon.ExecuteTransaction(String.Format("GRANT ALL PRIVILEGES ON *.* TO '{0}'@'{1}' WITH GRANT OPTION;", sqlUser, sqlHost))
 					End If
-					mainCon.ExecuteTransaction(String.Format("GRANT ALL PRIVILEGES ON *.* TO '{0}'@'{1}' WITH GRANT OPTION;", sqlUser, sqlHost))
 				Next
 				mainCon.CommitTransaction()
 			Catch ee As Exception
