@@ -422,6 +422,29 @@ Public Class AcademicTests
     End Sub
 
     <Fact>
+    Public Sub ProspectiveClassListTakesTheFeederClassStudentsWithoutADecision()
+        Register("S1", 1) : Register("S2", 1)
+        Exec("UPDATE registration SET ccd3 = 4 WHERE students_snum = 'S1'")  ' S1 promoted, S2 not decided yet
+        Schoolnames(0) = "GHS"
+        Dim dir As String = Path.Combine(Path.GetTempPath(), name)
+        Using t As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       Dim fb = f.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If f.Modal AndAlso fb IsNot Nothing AndAlso TypeOf fb.GetValue(f) Is FolderBrowserDialog Then CType(fb.GetValue(f), FolderBrowserDialog).SelectedPath = dir : f.DialogResult = DialogResult.OK
+                                   Next
+                               End Sub
+            t.Start()
+            Directory.CreateDirectory(dir)
+            Call New AcadClassesPanel().NextYearPropectiveClassListToolStripMenuItemClick(Nothing, Nothing)
+        End Using
+        Using p As New OfficeOpenXml.ExcelPackage(New FileInfo(Directory.GetFiles(dir, "Form 2*", SearchOption.AllDirectories)(0)))
+            Assert.Equal({"S1", "S2"}, {p.Workbook.Worksheets(1).Cells("A6").Text, p.Workbook.Worksheets(1).Cells("A7").Text})
+        End Using
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
     Public Sub TeacherLoadPicksAClassAndSaves()
         Exec("INSERT INTO subject_offers (subjects_id, classes_id, series_id, ay_id) VALUES (1, 1, 1, 1)")
         Dim a As New AddTeacherSubject With {.teacher = "T0001", .acadyear = 1}

@@ -49,7 +49,7 @@ Partial Public Class AcadClassesPanel
                 ' already in this class with ccd3 = 5 are listed.
                 If prcls.Length > 0 Then
                     Dim prc = prcls.Split("-"c)
-                    sql += String.Format(" OR (class_series_classes_id={0} AND class_series_series_id={1} AND ccd3 IN (4,7, NULL))", prc(0), prc(1))
+                    sql += String.Format(" OR (class_series_classes_id={0} AND class_series_series_id={1} AND (ccd3 IN (4,7) OR ccd3 IS NULL))", prc(0), prc(1))
                 End If
                 sql += ") ORDER BY LOWER(sname)"
                 Dim ClassData = getdatatable(sql)
