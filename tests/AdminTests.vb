@@ -339,10 +339,13 @@ Public Class AdminTests
                                               g.Rows(0).Cells(1).Value = 4
                                               g.Rows(0).Cells(3).Value = "t9@school.cm"
                                               g.Rows.Add("", "", "", "677")
+                                              g.Rows.Add("", "", "", New String("6"c, 101))  ' too long for its column: this save fails
                                               f.Button2Click(Nothing, Nothing)
+                                              g.Rows(2).Cells(3).Value = "677123456"
+                                              f.Button2Click(Nothing, Nothing)  ' saved again: the e-mail is not added twice
                                           End Sub)
         Assert.Equal("t9@school.cm", TestDb.Scalar("SELECT address FROM contacts WHERE staff_tnum = 'T9' AND contact_types_type_id = 4", DBmodule.db))
-        Assert.Equal(1L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM contacts", DBmodule.db)))
+        Assert.Equal(2L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM contacts", DBmodule.db)))
     End Sub
 
     <Fact>

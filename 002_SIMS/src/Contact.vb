@@ -212,6 +212,8 @@ Private Sub CheckTable() 'add queries as/when
                  If Q <> "" Then
                     if not DBmodule.RunQuery(Q, False, False) Then
                      success = False
+                    ElseIf dataGridView1.Rows(i).Cells(0).Value.ToString = "" Then
+                     dataGridView1.Rows(i).Cells(0).Value = DMax("contacts", "id") ' the new row's id, so a second save updates it
                     End if
                 end if
             Next
