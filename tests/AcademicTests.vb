@@ -214,6 +214,7 @@ Public Class AcademicTests
         Dim cyc = Function(f As T_Reference) CType(Ctl(Of Panel)(f, "panel1").Controls(0), ExamClasses)
         Dim tr As New T_Reference
         Save(tr, Sub() cyc(tr).comboBox2.SelectedIndex = 2, "button2")
+        CustomRCX("True")  ' a setting of its own
         Dim tr2 As New T_Reference
         Quietly(Sub() tr2.Show())
         Assert.Equal(3, CInt(cyc(tr2).comboBox2.SelectedValue))

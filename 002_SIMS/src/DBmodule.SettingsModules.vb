@@ -240,7 +240,7 @@ Partial Module DBmodule
 
     Public Function CustomRCX(Optional ByVal val As String = "") As Boolean
         Dim rslt As Boolean = False
-        Dim sid As Integer = 68
+        Dim sid As Integer = 66
         If val <> "" Then val = SettingBoolLiteral(val)
         If val = "" Then
             Dim fig As String = Dlookup("val", "settings", "id=" & sid, False).ToString
