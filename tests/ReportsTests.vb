@@ -330,6 +330,52 @@ Public Class ReportsTests
             GC.KeepAlive(page)
         End Using
         Directory.SetCurrentDirectory(cwd)
+        ' An exported design comes back with its text alignment.
+        Dim pg As New IDPage(320, 200) With {.IAR = New ArrayList From {New DataLabel(10, 10, 100, 20) With {.txtalign = ContentAlignment.MiddleCenter}}}
+        Dim icdx As String = Path.Combine(dir, "card.icdx")
+        File.WriteAllText(icdx, "ID design" & vbCrLf & pg.ID2String())
+        closer.Stop()
+        Using d As New ID_Designer, answer As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                            Dim fd = f.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                            If Not f.Modal OrElse fd Is Nothing OrElse TypeOf fd.GetValue(f) IsNot OpenFileDialog Then Continue For
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fd.GetValue(f)), ComboBox).Text = icdx
+                                            GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(fd.GetValue(f), {Nothing, EventArgs.Empty})
+                                        Next
+                                    End Sub
+            d.Show()
+            answer.Start()
+            d.ImportToolStripMenuItemClick(Nothing, Nothing)
+            Assert.Equal(ContentAlignment.MiddleCenter, CType(d.AR(0), Iitem).txtalign)
+        End Using
+        closer.Start()
+        ' The card back of template 1 draws the principal's signature in its own proportions.
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "theme"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "theme", "trans.png"), Path.Combine(Application.StartupPath, "theme", "trans.png"), True)
+        Dim sign As New Bitmap(200, 100)
+        Graphics.FromImage(sign).Clear(Color.Red)
+        IDTemplate = 1 : psign = sign : stamp = New Bitmap(10, 10) : principal = ""
+        Using back As Bitmap = CType(ID_Image.IDCardBack("S1"), Bitmap)
+            Assert.InRange(Enumerable.Range(0, 950).Count(Function(x) back.GetPixel(x, 690).R > 200 AndAlso back.GetPixel(x, 690).G < 60), 430, 450)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportCardDesignerUndoReturnsToTheStateBeforeTheEdit()
+        Using d As New RCDesigner
+            Dim report As New RCStructure
+            GetType(RCDesigner).GetField("Report", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(d, report)
+            GetType(RCDesigner).GetField("Drawings", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(d, report.Drawings)
+            d.Store()  ' as the designer does before it adds a shape
+            report.Drawings.Add(New LineShape)
+            Dim sw = Stopwatch.StartNew()
+            While sw.ElapsedMilliseconds < 1500  ' the snapshot is pushed one second after the edit
+                Application.DoEvents()
+            End While
+            d.Button12Click(Nothing, Nothing)
+            Assert.Empty(CType(GetType(RCDesigner).GetField("Drawings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), List(Of Shape)))
+        End Using
     End Sub
 
     <Fact>

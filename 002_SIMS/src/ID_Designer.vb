@@ -1067,7 +1067,7 @@ Public Partial Class ID_Designer
                                 ob.RenderAs = CType(GetVal(15, proparts), Iitem.ImageMode)
                                 ob.TextData = CType(GetVal(16, proparts), Iitem.DField)
                                 ob.txt = Base642String(GetVal(17, proparts))
-                                ob.txtalign = CType(GetVal(15, proparts), ContentAlignment)
+                                ob.txtalign = CType(GetVal(18, proparts), ContentAlignment)
                             Catch ex As Exception
                                 MessageBox.Show(ex.Message + vbNewLine + ex.StackTrace, "Error parsing Shapes")
                             End Try

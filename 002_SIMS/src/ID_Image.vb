@@ -579,7 +579,7 @@ Public Module ID_Image
                     End If
 
                     champfont = New Font("Arial", 20)
-                    rect.Width = (rotimg.Width * rect.Height) / rotimg.Width
+                    rect.Width = (rotimg.Width * rect.Height) / rotimg.Height
                     rect.X += (Convert.ToInt32(graf.MeasureString(principal, champfont).Width) - rect.Width) / 2
                     graf.DrawImage(rotimg, rect)
 

@@ -60,6 +60,7 @@ Public Class RCDesigner
     ''' </summary>
     Private UndoStack As New CustomStack(10)
     Private RedoStack As New Stack(Of RCStructure)
+    Private pending As RCStructure
     Private saving As Boolean = False
     Private stored As Boolean = False
     Private changesMade As Boolean = False
@@ -71,7 +72,8 @@ Public Class RCDesigner
     Public Sub New()
         InitializeComponent()
         ' stackTimer debounces undo snapshots. Store restarts a 1 s countdown, so a burst of
-        ' nudges or edits becomes one snapshot taken one second after the last of them.
+        ' nudges or edits becomes one snapshot, of the state before the first of them, pushed one
+        ' second after the last of them.
         stackTimer.Interval = 1000
         AddHandler stackTimer.Tick, AddressOf Undo_timer_tick
     End Sub
@@ -81,6 +83,8 @@ Public Class RCDesigner
     ''' second passes without another call.
     ''' </summary>
     Public Sub Store()
+        ' Store is called before each edit; the first call of a burst keeps the state to return to.
+        If Not stackTimer.Enabled Then Report.Drawings = Drawings : pending = Report.Clone()
         stackTimer.Stop()
         stackTimer.Interval = 1000
         stackTimer.Start()
@@ -90,10 +94,10 @@ Public Class RCDesigner
     Sub Undo_timer_tick(ByVal sender As Object, ByVal e As EventArgs)
         stackTimer.Enabled = False
         Try
-            ' Drawings is the working list the designer edits. It is written back into Report
-            ' first so that the clone contains the current shapes.
+            ' Drawings is the working list the designer edits. It is written back into Report;
+            ' the snapshot pushed is the one Store took before the edits.
             Report.Drawings = Drawings
-            Dim rstruc As RCStructure = Report.Clone()
+            Dim rstruc As RCStructure = pending
             ' changesMade is raised only here, when a snapshot is taken. This means the close
             ' prompt appears only after an edit has survived the one second debounce.
             changesMade = True
