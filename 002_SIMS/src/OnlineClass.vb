@@ -111,7 +111,7 @@ Public Class OnlineClass
                     myUploadMarks()
                     Thread.Sleep(5000)
                     Dim uploadAll As Boolean = False
-                    If cnt = TriState.True Then uploadAll = True
+                    If cnt = 0 Then uploadAll = True
                     ' With uploadAll, the parent and attendance uploads send full tables with
                     ' purge headers, instead of only the rows with upd set.
                     UploadParents(uploadAll)
