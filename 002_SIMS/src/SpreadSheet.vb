@@ -64,6 +64,7 @@ Public Class SpreadSheet
 
         ' PaperSize dimensions are in hundredths of an inch.
         printDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("A4", 830, 1150)
+        RemoveHandler printDocument1.PrintPage, AddressOf SpreadSheets
         AddHandler printDocument1.PrintPage, AddressOf SpreadSheets
         printDocument1.DocumentName = Dlookup("academic_year", "acadyears", "id=" & AcadYear) & " - Broadsheet " & Classname(cls, ser, strm)
         If printDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -334,8 +335,7 @@ Public Class SpreadSheet
     'Dispose() method needed to implement IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not disposedValue Then
-            ' The handler is added on each PrintSpreadSheet call, and this removes one
-            ' registration.
+            ' PrintSpreadSheet keeps one registration of the handler, and this removes it.
             RemoveHandler printDocument1.PrintPage, AddressOf SpreadSheets
         End If
         disposedValue = True
