@@ -218,6 +218,12 @@ Public Class AcademicTests
         Dim tr2 As New T_Reference
         Quietly(Sub() tr2.Show())
         Assert.Equal(3, CInt(cyc(tr2).comboBox2.SelectedValue))
+        ' A stream moved to another class takes its students' marks along, not those of the class's other stream.
+        Exec("INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2); INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES ('S1', 1, 1, 1, 1), ('S2', 1, 1, 1, 2);" &
+             "INSERT INTO results (registration_students_snum, registration_acadyears_id, subjects_id, classes_id) VALUES ('S1', 1, 1, 1), ('S2', 1, 1, 1)")
+        Dim ac As New AddClass With {.Edit = True, .cls = 1, .ser = 1, .sec = 2, .max = 40, .teacher = ""}
+        Save(ac, Sub() ac.ComboBox2.SelectedValue = 2, "Button1")
+        Assert.Equal("S1:1,S2:2", TestDb.Scalar("SELECT GROUP_CONCAT(registration_students_snum, ':', classes_id ORDER BY 1) FROM results", name))
     End Sub
 
     <Fact>

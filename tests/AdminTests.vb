@@ -132,7 +132,22 @@ Public Class AdminTests
         Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(0).Value) = "admin_clerk")
         l.DataGridView1CellMouseEnter(Nothing, New DataGridViewCellEventArgs(0, 0))  ' a hovered row puts its menu on the grid (Mono opens no row menus)
         Assert.Contains(Ctl(Of DataGridView)(l, "dataGridView1").ContextMenuStrip.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Delete User")
-        TestDb.Exec("DROP USER 'admin_clerk'@'%'")
+        ' Renaming the user to a name already taken fails and leaves the user and its row as they were.
+        TestDb.Exec("DROP USER IF EXISTS 'admin_clerk2'@'%'; CREATE USER 'admin_clerk2'@'%' IDENTIFIED BY 'x'")
+        Dim ed As New Database_user With {.edit = True, .username = "admin_clerk", .userhost = "%"}
+        WithDialogs(AddressOf CloseBoxes, Sub()
+                                              ed.Show()
+                                              Ctl(Of TextBox)(ed, "textBox1").Text = "admin_clerk2"
+                                              Ctl(Of TextBox)(ed, "textBox3").Text = "pw2"
+                                              Ctl(Of TextBox)(ed, "textBox4").Text = "pw2"
+                                              ed.Button1Click(Nothing, Nothing)
+                                          End Sub)
+        Assert.False(ed.OK)
+        Using c As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;uid=admin_clerk;pwd=pw1;database=admin_users_simsdb")
+            c.Open()
+        End Using
+        Assert.Equal("admin_clerk:pw1", TestDb.Scalar("SELECT GROUP_CONCAT(uname, ':', upass) FROM simsuser", "admin_users_simsdb"))
+        TestDb.Exec("DROP USER 'admin_clerk'@'%'; DROP USER 'admin_clerk2'@'%'")
     End Sub
 
     <Fact>
@@ -318,6 +333,15 @@ Public Class AdminTests
                 Assert.StartsWith("[ { ""snum"" : ""S7"", ""photo"" : ""/9j/", answer)
             End Using
             Assert.Equal(1L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM students WHERE snum = 'S7' AND photo IS NOT NULL", "admin_net_simsdb_pictures")))
+            ' A value holding a quote and a backslash comes back as JSON that reads back whole.
+            Using c As New TcpClient("127.0.0.1", 51041), s As NetworkStream = c.GetStream()
+                Dim sql As String = "SELECT 'say ""hi"" \\' AS q", q As Byte() = Text.Encoding.UTF8.GetBytes(sql.Length.ToString("0000") & sql)
+                s.Write(Text.Encoding.UTF8.GetBytes(q.Length.ToString("00000000")).Concat(q).ToArray(), 0, 8 + q.Length)
+                Dim buf(4095) As Byte
+                s.ReadTimeout = 10000
+                Dim rows As List(Of Object) = New JSON3().Decode(Text.Encoding.UTF8.GetString(buf, 0, s.Read(buf, 0, buf.Length)))
+                Assert.Equal("say ""hi"" \", rows(0)("q"))
+            End Using
         Finally
             AbortReceivingPhotos()
         End Try

@@ -86,6 +86,10 @@ Public Class MarksTests
         mf.Controls.Add(p)
         mf.Show()
         p.AcadMarksPanelLoad(Nothing, Nothing)
+        ' Dan, in the class's other stream, keeps his sequence 2 mark when stream A's is cleared.
+        TestDb.Exec("INSERT INTO streams (id, name) VALUES (2, 'B'); INSERT INTO class_series (classes_id, series_id, streams_id) VALUES (1, 1, 2); INSERT INTO students (snum, sname) VALUES ('S4', 'Dan');" &
+                    "INSERT INTO registration (acadyears_id, students_snum, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES (1, 'S4', 1, 1, 2);" &
+                    "INSERT INTO results (registration_acadyears_id, registration_students_snum, subjects_id, classes_id, coef, seq2) VALUES (1, 'S4', 1, 1, 3, 7)", MarksDb.Name)
         mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", False)
         DBmodule.AutoSave = True
         Dim g As DataGridView = CType(p.Controls.Find("MS2", True)(0), DataGridView)
@@ -114,7 +118,7 @@ Public Class MarksTests
         Assert.Equal("12.00,8.00,14.00", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3"))
         edit(3)
         p.ForThisExamToolStripMenuItemClick(Nothing, Nothing) ' sequence 2 cleared
-        Assert.Equal("12.00,8.00,14.00|0", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3") & "|" & MarksDb.Value("SELECT COUNT(seq2) FROM results"))
+        Assert.Equal("12.00,8.00,14.00|1", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3") & "|" & MarksDb.Value("SELECT COUNT(seq2) FROM results"))
         TestDb.Exec("INSERT INTO competency (ay, cls, ser, subj, term, corder, description, weight) VALUES (1, 1, 1, 1, 1, 1, 'Oral', 1), (1, 1, 1, 1, 1, 2, 'Written', 1);" &
                     "INSERT INTO result_competency (c_ay, c_snum, c_subj, c_term, c_order, c_weight, c_mk) VALUES (1, 'S1', 1, 1, 1, 1, 11), (1, 'S2', 1, 1, 1, 1, 9), (1, 'S2', 1, 1, 2, 1, 13)", MarksDb.Name)
         mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", True)
@@ -123,6 +127,14 @@ Public Class MarksTests
         answer.Dispose()
         Assert.Equal("2:13.00", MarksDb.Values("SELECT GROUP_CONCAT(c_order, ':', c_mk) FROM result_competency WHERE c_snum='{0}'", "S2"))
         Assert.Equal(2, asked.Count) ' the two questions, no error box
+        ' The report cards' competency check writes the average where the term's mark is still empty.
+        TestDb.Exec("UPDATE results SET exam1 = NULL WHERE registration_students_snum = 'S2' AND subjects_id = 1", MarksDb.Name)
+        DBmodule.checkCBA(New List(Of Integer) From {1, 1, 1})
+        Dim sw = Stopwatch.StartNew()
+        While IsDBNull(MarksDb.Value("SELECT exam1 FROM results WHERE registration_students_snum = 'S2' AND subjects_id = 1")) AndAlso sw.Elapsed.TotalSeconds < 10
+            Threading.Thread.Sleep(100)
+        End While
+        Assert.Equal("13.00", MarksDb.Value("SELECT exam1 FROM results WHERE registration_students_snum = 'S2' AND subjects_id = 1").ToString)
         mf.Close()
     End Sub
 
@@ -290,7 +302,23 @@ Public Class MarksTests
                 If Not more Then Assert.True(e.Graphics.Transform.IsIdentity)
             End While
             Assert.Equal(1, pages)
+            ' The class counts no subjects passed: that column has no width, the total coefficient beside it keeps its own.
+            Dim www As List(Of Integer) = CType(MarksDb.Field(ms, "www"), List(Of Integer))
+            Assert.Equal({0, True}, {CObj(www(n - 3)), CObj(www(n - 4) > 0)})
         End Using
+    End Sub
+
+    ' The broadsheet asks before another period replaces marks typed and not saved, and saves them on Yes.
+    <Fact>
+    Public Sub BroadsheetSavesTypedMarksBeforeAnotherPeriod()
+        Dim b As New Broadsheet With {.cls = 1, .spec = 1, .strm = 1, .clsname = "Form 1"}
+        b.Show()
+        Dim g As DataGridView = CType(MarksDb.Field(b, "dataGridView1"), DataGridView)
+        g.Rows(0).Cells(0).Value = "15"   ' Alice
+        b.DataGridView1CellEndEdit(g, New DataGridViewCellEventArgs(0, 0))
+        Assert.Contains("Changes were made without saving. Save changes?", TestDb.WithDialogs(Sub() b.CMSItemClick(New ToolStripMenuItem("seq2"), Nothing), DialogResult.Yes))
+        Assert.Equal("15.00", MarksDb.Value("SELECT seq1 FROM results WHERE registration_students_snum = 'S1' AND subjects_id = " & g.Columns(0).HeaderText).ToString)
+        b.Close()
     End Sub
 
     ' The results summary (terminal statistics) lists each student's coefficient-weighted averages.

@@ -171,6 +171,7 @@ Public Class OnlineTests
         Register(expires:="2000-01-01")
         started = New OnlineClass(School)
         started.Start()
+        started.Start()   ' a second start leaves the running threads alone
         WaitFor(Function() started.myOnlineExpired, 20)
         Assert.False(started.myWebConnected)
         Assert.Contains("expired", OnlineStatus("error").ToString)

@@ -58,7 +58,7 @@ Public Class ReportsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         closer.Dispose()
-        TestDb.Exec("DROP DATABASE IF EXISTS " & DbName)
+        TestDb.Exec("DROP DATABASE IF EXISTS " & DbName & "; DROP DATABASE IF EXISTS " & DbName & "_pictures")
     End Sub
 
     ''' <summary>Runs a PrintPage handler page after page on an A4 bitmap, as ImgPrintDocument does.</summary>
@@ -201,6 +201,13 @@ Public Class ReportsTests
         Assert.Equal(13L, CLng(TestDb.Scalar("SELECT COUNT(*) FROM reportcarddesign WHERE id BETWEEN 13 AND 24 OR id = 1002", DbName)))
         Assert.True(SaveReportCardDesign(16, New RCStructure().ReportToString()))
         Assert.StartsWith("MelreTra", LoadReportCardDesign(16))
+        ' A new template saved after the newest one was deleted gets the design slots of its own id.
+        TestDb.Exec("INSERT INTO reportcardtemplates (id, tname) VALUES (3, 'Gone'); DELETE FROM reportcardtemplates WHERE id = 3", DbName)
+        Using t As New ReportTemplate
+            t.textBox1.Text = "Third"
+            t.Button2Click(Nothing, Nothing)
+        End Using
+        Assert.Equal("4:37", TestDb.Scalar("SELECT CONCAT(t.id, ':', MIN(rid)) FROM reportcardtemplates t INNER JOIN reportcardtemplatereports ON (tid = t.id) WHERE tname = 'Third'", DbName))
     End Sub
 
     <Fact>
@@ -359,6 +366,14 @@ Public Class ReportsTests
         Using back As Bitmap = CType(ID_Image.IDCardBack("S1"), Bitmap)
             Assert.InRange(Enumerable.Range(0, 950).Count(Function(x) back.GetPixel(x, 690).R > 200 AndAlso back.GetPixel(x, 690).G < 60), 430, 450)
         End Using
+        ' A card's student whose photo is only in the school database gets it, not the photo of the card before.
+        Dim hex = Function(w As Integer) "x'" & BitConverter.ToString(CType(New ImageConverter().ConvertTo(New Bitmap(w, w), GetType(Byte())), Byte())).Replace("-", "") & "'"
+        TestDb.Exec("CREATE DATABASE IF NOT EXISTS " & DbName & "_pictures; CREATE TABLE IF NOT EXISTS " & DbName & "_pictures.students (snum VARCHAR(20) PRIMARY KEY, photo MEDIUMBLOB); INSERT INTO " & DbName & "_pictures.students (snum, photo) VALUES ('S1', " & hex(5) & ");" &
+                    "UPDATE " & DbName & ".students SET photo = " & hex(7) & " WHERE snum = 'S2'")
+        Pics_in_schoolDB = False
+        ID_Image.readData("S1")
+        ID_Image.readData("S2")
+        Assert.Equal(7, CType(GetType(ID_Image).GetField("im", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Image).Width)
     End Sub
 
     <Fact>
@@ -385,7 +400,11 @@ Public Class ReportsTests
             Assert.Equal(3, Pages(AddressOf bc.Cover).Count)
             Assert.Equal(3, Pages(AddressOf bc.Cover).Count) ' printed again after the preview
         End Using
+        ' Two students of one name, with two contacts each, are listed one after the other.
+        TestDb.Exec("INSERT INTO students (snum, sname, gender_id) VALUES ('S4', 'DAN', 1), ('S5', 'DAN', 1); INSERT INTO registration (students_snum, acadyears_id, class_series_classes_id, class_series_series_id, class_series_streams_id) VALUES ('S4', 1, 1, 1, 1), ('S5', 1, 1, 1, 1);" &
+                    "INSERT INTO parent (id, pname, email) VALUES (91, 'P1', ''), (92, 'P2', ''), (93, 'P3', ''), (94, 'P4', ''); INSERT INTO student_parent (parent_id, students_snum, relationship) VALUES (91, 'S4', 1), (92, 'S5', 1), (93, 'S4', 1), (94, 'S5', 1)", DbName)
         Using pc As New PrintStudentContacts
+            Assert.Equal("S4,S4,S5,S5", String.Join(",", pc.GetContacts().Rows.Cast(Of DataRow).Where(Function(r) r(1).ToString = "DAN").Select(Function(r) r(0))))
             pc.GetType().GetField("DT", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(pc, pc.GetContacts())
             Dim png = Function() CType(New ImageConverter().ConvertTo(Pages(AddressOf pc.ContactsReport)(0), GetType(Byte())), Byte())
             Assert.Equal(png(), png()) ' the contacts list keeps its header when printed again

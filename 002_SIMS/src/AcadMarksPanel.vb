@@ -1563,8 +1563,8 @@ Public Partial Class AcadMarksPanel
             Dim upassword As String = Dlookup("upassword", "staff", "tnum = '" & CurrUserNum & "'", False)
             If String.Compare(loginas, upassword) <> 0 Then MsgBox("Invalid password") : Exit Sub
 
-            Dim qry As String = "SELECT students_snum FROM registration INNER JOIN results ON (registration.students_snum = results.registration_students_snum AND registration.acadyears_id = results.registration_acadyears_id) WHERE subjects_id={0} AND acadyears_id={1} AND class_series_classes_id={2} AND class_series_series_id={3}"
-            Dim studentss As DataTable = getdatatable(String.Format(qry, subj, CurrentAcadYear, cls, ser), "", True, 0)
+            Dim qry As String = "SELECT students_snum FROM registration INNER JOIN results ON (registration.students_snum = results.registration_students_snum AND registration.acadyears_id = results.registration_acadyears_id) WHERE subjects_id={0} AND acadyears_id={1} AND class_series_classes_id={2} AND class_series_series_id={3} AND class_series_streams_id={4}"
+            Dim studentss As DataTable = getdatatable(String.Format(qry, subj, CurrentAcadYear, cls, ser, strm), "", True, 0)
             Dim ay As List(Of String) = New List(Of String)
             For i = 0 To studentss.Rows.Count - 1
                 If CompetencyBased Then

@@ -152,9 +152,9 @@ Public Partial Class AddClass
 							lnx.ExecuteTransaction(String.Format ("UPDATE sub_subject_offers SET cls={0}, ser={1} WHERE cls={2} AND ser={3}",cls,ser,Me.cls,Me.ser))
 							lnx.ExecuteTransaction (String.Format ("UPDATE concurrent_subjects SET cls={0}, ser={1}, strm={2} WHERE cls={3} AND ser={4} AND strm={5}",cls,ser,sct,Me.cls,Me.ser,Me.sec))
 							lnx.ExecuteTransaction ("UPDATE registration SET class_series_series_id=" & ser & ", class_series_classes_id=" & cls & ", class_series_streams_id=" & sct & " WHERE class_series_series_id=" & Me.ser & " AND class_series_classes_id=" & Me.cls & " AND class_series_streams_id=" & Me.sec)
-							' Results are matched on class only, so series and stream changes do
-							' not reach them.
-							lnx.ExecuteTransaction (String.Format ("UPDATE results SET classes_id={0} WHERE registration_acadyears_id={1} AND classes_id={2}",cls,CurrentAcadYear,Me.cls))
+							' Results carry the class only, so they move with the students registered
+							' above in the edited series and stream, not the class's other ones.
+							lnx.ExecuteTransaction (String.Format ("UPDATE results SET classes_id={0} WHERE registration_acadyears_id={1} AND classes_id={2} AND registration_students_snum IN (SELECT students_snum FROM registration WHERE acadyears_id={1} AND class_series_classes_id={0} AND class_series_series_id={3} AND class_series_streams_id={4})",cls,CurrentAcadYear,Me.cls,ser,sct))
 							lnx.ExecuteTransaction (String.Format ("UPDATE competency SET cls={0}, ser={1} WHERE ay={2} AND cls={3} AND ser={4}",cls,ser,CurrentAcadYear,Me.cls,Me.ser))
 							lnx.ExecuteTransaction (String.Format ("UPDATE subject_test SET st_cls={0}, st_ser={1} WHERE st_cls={2} AND st_ser={3}",cls,ser,Me.cls,Me.ser))
                             lnx.ExecuteTransaction (String.Format ("UPDATE fee_setup SET class_series_classes_id={0}, class_series_series_id={1}, class_series_streams_id={2} WHERE acadyears_id={3} AND class_series_classes_id={4} AND class_series_series_id={5} AND class_series_streams_id={6}", cls, ser, sct, CurrentAcadYear, Me.cls,Me.ser,Me.sec))

@@ -395,6 +395,15 @@ Public Partial Class Broadsheet
 	
 	Sub CMSItemClick(sender As Object, e As EventArgs)
 		Dim mi As ToolStripItem = sender	
+		' Unsaved marks are saved, dropped or kept on screen before another period is loaded, as
+		' when the form closes.
+		If savePending = TRUE Then
+			Dim res As DialogResult = MessageBox.Show("Changes were made without saving. Save changes?","Save Prompt",MessageBoxButtons.YesNoCancel)
+			If res = DialogResult.Cancel Then Exit Sub
+			If res = DialogResult.Yes Then Button2Click(Nothing,Nothing)
+			If savePending = TRUE And res = DialogResult.Yes Then Exit Sub
+			savePending = FALSE
+		End If
 		' The item text is used directly as the results column name in the queries and in the save
 		' mapping.
 		seq = mi.Text

@@ -28,6 +28,8 @@ Public Class ClientHandler
                 Dim buf(1024) As Byte
                 ' Reading First 8 Bytes - Going to try string like:  "TOTALLEN"
                 Dim len As Integer = networkStream.Read(buf, 0, 8)
+                ' A read of nothing means the phone closed the connection.
+                If len = 0 Then Exit While
                 Dim totallen As Integer = 0
                 Int32.TryParse(System.Text.Encoding.UTF8.GetString(buf, 0, 8), totallen)
                 len = networkStream.Read(buf, 0,
@@ -106,6 +108,7 @@ Public Class ClientHandler
                     responseStream = New MemoryStream
                     Dim bIndex As Integer = totalDataLen + 4
                     responseStream.Write(data, bIndex, b.Count - bIndex)
+                    responseStream.Position = 0
                     strResponse = SavePhoto(signature, responseStream)
                     If strResponse = "success" Then
                         strResponse = NetworkSQL("SELECT snum, photo FROM students WHERE snum = '" & MySqlHelper.EscapeString(signature) & "'")
@@ -118,6 +121,7 @@ Public Class ClientHandler
             End Try
             System.Threading.Thread.Sleep(20)
         End While
+        clientSocket.Close()
     End Sub
 
 
@@ -227,7 +231,7 @@ Public Class ClientHandler
                             End Using
                         End If
                     Else
-                        k = datum.Rows(itr)(itc).ToString
+                        k = datum.Rows(itr)(itc).ToString.Replace("\", "\\").Replace("""", "\""")
                     End If
 
                     s.Append("""" & datum.Columns(itc).ColumnName & """ : """ & k & """")

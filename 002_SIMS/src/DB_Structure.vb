@@ -395,15 +395,18 @@ Module DB_Structure
                                         str = "ALTER TABLE {0} DEFAULT CHARACTER SET utf8 COLLATE utf8_bin;"
                                         str = String.Format(str, dt1.Rows(i).Item(0))
                                         LNCon.ExecuteTransaction(str)
-                                        Dim SQL2 As String = "SELECT COLUMN_NAME, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH FROM(INFORMATION_SCHEMA.COLUMNS) WHERE TABLE_SCHEMA = '{0}' AND TABLE_NAME = '{1}' AND NOT COLLATION_NAME IS NULL;"
+                                        Dim SQL2 As String = "SELECT COLUMN_NAME, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, COLUMN_TYPE, IS_NULLABLE, COLUMN_DEFAULT FROM(INFORMATION_SCHEMA.COLUMNS) WHERE TABLE_SCHEMA = '{0}' AND TABLE_NAME = '{1}' AND NOT COLLATION_NAME IS NULL;"
                                         SQL2 = String.Format(SQL2, db, dt1.Rows(i).Item(0))
                                         Dim dt3 As DataTable = getdatatable(SQL2, "", True, 0)
                                         For j As Integer = 0 To dt3.Rows.Count - 1
-                                            Dim colstr As String = "ALTER TABLE {0} MODIFY {1} {2}({3}) CHARACTER SET utf8 COLLATE utf8_bin;"
+                                            ' The full column type (enum values, char length), NOT NULL and the
+                                            ' default (quoted by MariaDB) are restated, as MODIFY replaces them all.
+                                            Dim colstr As String = "ALTER TABLE {0} MODIFY {1} {2}({3}) CHARACTER SET utf8 COLLATE utf8_bin{5}{6};"
                                             If dt3.Rows(j).Item(1).ToString.ToLower <> "varchar" Then
-                                                colstr = "ALTER TABLE {0} MODIFY {1} {2} CHARACTER SET utf8 COLLATE utf8_bin;"
+                                                colstr = "ALTER TABLE {0} MODIFY {1} {4} CHARACTER SET utf8 COLLATE utf8_bin{5}{6};"
                                             End If
-                                            colstr = String.Format(colstr, dt1.Rows(i).Item(0), dt3.Rows(j).Item(0), dt3.Rows(j).Item(1), dt3.Rows(j).Item(2))
+                                            colstr = String.Format(colstr, dt1.Rows(i).Item(0), dt3.Rows(j).Item(0), dt3.Rows(j).Item(1), dt3.Rows(j).Item(2), dt3.Rows(j).Item(3),
+                                                                   If(dt3.Rows(j).Item(4).ToString = "NO", " NOT NULL", ""), If(IsDBNull(dt3.Rows(j).Item(5)), "", " DEFAULT " & dt3.Rows(j).Item(5).ToString))
                                             LNCon.ExecuteTransaction(colstr)
                                         Next
                                         _upgradeDone += 1

@@ -470,7 +470,7 @@ Partial Module DBmodule
         ' The divisor adds a weight only where a mark exists, so a missing mark neither counts nor
         ' pulls the average down. For example, weights 2, 1, 1 with marks 12, 15 and NULL give (24
         ' + 15) / 3 = 13.00. If every mark is NULL the divisor is 0, MySQL returns NULL, and the
-        ' <> test below then leaves that row untouched.
+        ' <> test below then leaves a stored mark untouched.
         sb.AppendLine("        ROUND(SUM(rc.c_weight * rc.c_mk) / SUM(IF(rc.c_mk IS NULL, 0, rc.c_weight)), 2) AS weighted_avg")
         sb.AppendLine("    FROM result_competency rc")
         sb.AppendLine("    JOIN registration sub_reg ON rc.c_snum = sub_reg.students_snum")
@@ -494,8 +494,8 @@ Partial Module DBmodule
         ' The target column is exam1, exam2 or exam3, picked by CurrentTerm.
         sb.AppendLine("SET r.exam" & CurrentTerm & " = sub.weighted_avg")
 
-        ' Only rows whose stored mark differs from the computed average are written.
-        sb.AppendLine("WHERE r.registration_acadyears_id = " & CurrentAcadYear & " AND r.exam" & CurrentTerm & " <> sub.weighted_avg")
+        ' Only rows whose stored mark is missing or differs from the computed average are written.
+        sb.AppendLine("WHERE r.registration_acadyears_id = " & CurrentAcadYear & " AND (r.exam" & CurrentTerm & " IS NULL OR r.exam" & CurrentTerm & " <> sub.weighted_avg)")
         If cls(0) > 0 Then
             sb.AppendLine("      AND reg.class_series_classes_id = " & cls(0))
         End If

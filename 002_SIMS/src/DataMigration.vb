@@ -203,6 +203,7 @@ Partial Public Class DataMigration
                             ldf.SQL = "SELECT * FROM " & tn
                             ldf.FillDataTable(tables, False)
                         Catch ex As Exception
+                            Throw
                         End Try
                     End Using
                     ' One multi-row statement is built per table, for example "INSERT INTO t (a,
@@ -297,6 +298,7 @@ Partial Public Class DataMigration
             Catch ex As Exception
                 mg.RollbackTransaction()
                 MessageBox.Show(ex.Message, "Error Reading Source Database")
+                Exit Sub
             End Try
         End Using
         MsgBox(dt.Rows.Count)

@@ -74,15 +74,18 @@ Partial Public Class Database_user
            Dim password As String = Me.textBox3.Text
 	
            Dim finished As Boolean = False
+           ' User statements commit at once, so a renamed account is created before the old one is
+           ' dropped, and simsuser is written last: a failed step leaves the old account and its row.
+           Dim renamed As Boolean = edit AndAlso (newUsername <> username OrElse newUserhost <> userhost)
            Using db As TalneVel = New TalneVel
                Try
                    db.InitializeTransaction
-                   db.ExecuteTransaction(String.Format("INSERT INTO simsuser(uhost, uname, upass) VALUES ('{0}', '{1}', '{2}') ON DUPLICATE KEY UPDATE upass = '{2}'", MySqlHelper.EscapeString(newUserhost), MySqlHelper.EscapeString(newUsername), MySqlHelper.EscapeString(password)))
                    Dim cmd as String = ""
                    If edit Then
                        cmd  = "DROP USER '" & MySqlHelper.EscapeString(username) & "'@'" & MySqlHelper.EscapeString(userhost) & "';"
-                       db.ExecuteTransaction(cmd)
+                       If Not renamed Then db.ExecuteTransaction(cmd)
                    End If
+                   Dim dropOld As String = cmd
 	
                    cmd  = "CREATE USER '" & MySqlHelper.EscapeString(Me.textBox1.Text) & "'@'" & MySqlHelper.EscapeString(Me.textBox2.Text) & "' IDENTIFIED BY '" & MySqlHelper.EscapeString(Me.textBox3.Text) & "';"
                    db.Command.CommandText = cmd
@@ -114,6 +117,8 @@ Partial Public Class Database_user
 	                End If
 	
 	            End If
+                   If renamed Then db.ExecuteTransaction(dropOld)
+                   db.ExecuteTransaction(String.Format("INSERT INTO simsuser(uhost, uname, upass) VALUES ('{0}', '{1}', '{2}') ON DUPLICATE KEY UPDATE upass = '{2}'", MySqlHelper.EscapeString(newUserhost), MySqlHelper.EscapeString(newUsername), MySqlHelper.EscapeString(password)))
                    db.ExecuteTransaction("FLUSH PRIVILEGES;")
 	            db.CommitTransaction
                    finished = true

@@ -658,7 +658,7 @@ Public Module ID_Image
                     Try
                         ' With Pics_in_schoolDB the main database photo is used first and the
                         ' pictures database is the fallback; otherwise the order is reversed, and
-                        ' the main database is tried only while im is Nothing.
+                        ' the main database is tried when the pictures database has no row.
                         If Pics_in_schoolDB Then
                             Dim ph As Byte() = TryCast(LN.DataReader("photo"), Byte())
 
@@ -669,12 +669,15 @@ Public Module ID_Image
                                 ReadPic(sid)
                             End If
                         Else
+                            im = Nothing
                             ReadPic(sid)
                             If im Is Nothing Then
                                 Dim ph As Byte() = TryCast(LN.DataReader("photo"), Byte())
 
                                 If ph IsNot Nothing Then
                                     im = Image.FromStream(New MemoryStream(ph))
+                                Else
+                                    im = New Bitmap(100, 100)
                                 End If
                             End If
                         End If

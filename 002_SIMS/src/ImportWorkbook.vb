@@ -401,7 +401,8 @@ Public Partial Class ImportWorkbook
                 Try
                     Dim dgv as DataGridview = tabControl1.TabPages(j).Controls.Item("dgv" & j) 
                     For i = 0 To dgv.Rows.Count - 1 Step 1
-                        save(dgv,i)
+                        ' The grid belongs to the form's thread, so its rows are written there.
+                        Me.Invoke(Sub() save(dgv,i))
                         ' This uses the same progress scale as the validation pass, so the last
                         ' report stays below 100 for M above 1.
                         Dim percentDone As Integer = CInt(n * 100 / M)
@@ -467,6 +468,8 @@ Public Partial Class ImportWorkbook
                     Try
                         sc = False
                         Dim cm As String = ""
+                        ' The row's cells are read and marked on the form's thread, which owns the grid.
+                        Me.Invoke(Sub()
                         With dgv.Rows(r)
                             Try
                                 ' A blank registration number is looked up from the name. If none
@@ -599,6 +602,7 @@ mknull:
                                 MessageBox.Show (Ex.Message,"Find Err error")
                             End Try
                         End With
+                        End Sub)
                     Catch Ec As Exception
                         msgbox(EC.Message,MsgBoxStyle.Information,"Error Process Data")
                     End Try

@@ -176,7 +176,12 @@ Public Class MasterSheet
                         If ImgList Is Nothing Then
                             printDocument1.Print()
                         Else
-                            CType(printDocument1, pdfPrintDocument).print()
+                            ' printDocument1 is a plain PrintDocument: a pdfPrintDocument takes its
+                            ' settings and page handler.
+                            Dim pdf As New pdfPrintDocument
+                            AddHandler pdf.PrintPage, AddressOf pd_PrintPage
+                            pdf.PrinterSettings = printDocument1.PrinterSettings
+                            pdf.print()
                         End If
 
                     End If
@@ -245,7 +250,7 @@ Public Class MasterSheet
                 www(col) = (g.MeasureString("000.00", font).Width)
             End If
         Next
-        If SubjectCount = False Then www(DT.Columns.Count - 4) = 0
+        If SubjectCount = False Then www(DT.Columns.Count - 3) = 0
         If mock = True And withAvgs = False Then
             www(DT.Columns.Count - 1) = 0
             www(DT.Columns.Count - 2) = 0

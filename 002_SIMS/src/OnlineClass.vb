@@ -68,15 +68,20 @@ Public Class OnlineClass
                 End If
             Next
         End Using
-        ' A new thread object is created only when there is none or the previous one has ended.
-        If th2 Is Nothing OrElse Not th2.IsAlive Then th2 = New Thread(AddressOf CheckConnection)
-        th2.SetApartmentState(ApartmentState.MTA)
-        th2.IsBackground = True
-        th2.Start()
-        If th Is Nothing OrElse Not th.IsAlive Then th = New Thread(AddressOf OnlineThread)
-        th.SetApartmentState(ApartmentState.MTA)
-        th.IsBackground = True
-        th.Start()
+        ' A thread is created and started only when there is none or the previous one has ended;
+        ' one still running is left as it is.
+        If th2 Is Nothing OrElse Not th2.IsAlive Then
+            th2 = New Thread(AddressOf CheckConnection)
+            th2.SetApartmentState(ApartmentState.MTA)
+            th2.IsBackground = True
+            th2.Start()
+        End If
+        If th Is Nothing OrElse Not th.IsAlive Then
+            th = New Thread(AddressOf OnlineThread)
+            th.SetApartmentState(ApartmentState.MTA)
+            th.IsBackground = True
+            th.Start()
+        End If
     End Sub
     Public Sub OnlineThread()
         ' en-US fixes number and date conversion on this thread, where marks, coefficients and
@@ -1144,7 +1149,7 @@ Public Class OnlineClass
                                             If photoBytes Is Nothing Then Throw New FormatException("Unrecognized photo data for student " & snum)
                                             ' Photos are kept in a separate database whose name is
                                             ' db with a _pictures suffix.
-                                            Dim pConnStr As String = "server=" & server & ";uid=" & uid & ";pwd=" & pwd & ";database=" & db & "_pictures;"
+                                            Dim pConnStr As String = "server=" & server & ";uid=" & uid & ";pwd=" & pwd & ";database=" & myDB & "_pictures;"
                                             SaveStudentPhoto(pConnStr, snum, photoBytes, False)
                                         End If
                                     End If

@@ -172,7 +172,7 @@ Public Class PrintStudentContacts
         Using DB As New TalneVel
             Try
                 Dim SQL As String = "SELECT snum, sname, pname, email, telelephone1, telelephone2, relation_en, relation_fr FROM students INNER JOIN registration ON (snum=students_snum) LEFT JOIN (student_parent INNER JOIN parent ON (parent.id=parent_id) INNER JOIN relationships ON (relationships.id=relationship)) ON (snum=student_parent.students_snum)" _
-                        & " WHERE acadyears_id=" & CurrentAcadYear & cond & " ORDER BY LOWER(sname)"
+                        & " WHERE acadyears_id=" & CurrentAcadYear & cond & " ORDER BY LOWER(sname), snum"
                 DB.SQL = SQL
                 Dim DT As New DataTable
                 DB.FillDataTable(DT, False)

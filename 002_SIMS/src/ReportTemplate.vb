@@ -43,10 +43,10 @@ Public Partial Class ReportTemplate
                 If ID > 0 Then
                     Base.ExecuteTransaction("UPDATE reportcardtemplates SET tname='" + escslashes(textbox1.Text) + "' WHERE id=" & ID)
                 Else
-                    ' The new ID is the highest existing id plus one, read before the insert. The
-                    ' design slot numbers below rely on it matching the row the insert creates.
-                    ID = Val(DMax("reportcardtemplates", "id", "", False).ToString) + 1
+                    ' The new ID is the one the insert creates; the design slot numbers below rest
+                    ' on it.
                     Base.ExecuteTransaction("INSERT INTO reportcardtemplates (tname) VALUES ('" + escslashes(textbox1.Text) + "')")
+                    ID = Base.Command.LastInsertedId
                 End If
                 If DynamicExams OrElse renaming Then
                 Else

@@ -27,7 +27,7 @@ Public Class SpreadSheet
         Ydata = 0
         Xcount = 1
         page = 0
-        Dim OfferTbl As DataTable = getdatatable(String.Format("SELECT * FROM subject_offers WHERE classes_id={0} AND series_id={1} AND ay_id={2} LIMIT 1", cls, ser, CurrentAcadYear))
+        Dim OfferTbl As DataTable = getdatatable(String.Format("SELECT * FROM subject_offers WHERE classes_id={0} AND series_id={1} AND ay_id={2} LIMIT 1", cls, ser, AcadYear))
         sh = ""
         Dim xxx As String
         Dim j As Integer
@@ -186,7 +186,7 @@ Public Class SpreadSheet
 
         For i = Xdata To Xlim
             s0 = Dlookup("subject_title", "subjects", "id=" & subjTable.Columns(i).ColumnName) & " ("
-            s0 = s0 & Dlookup("coef", "subject_offers", "ay_id= " & CurrentAcadYear & " AND subjects_id=" & subjTable.Columns(i).ColumnName & " and classes_id=" & cls & " and series_id=" & ser) & ")"
+            s0 = s0 & Dlookup("coef", "subject_offers", "ay_id= " & AcadYear & " AND subjects_id=" & subjTable.Columns(i).ColumnName & " and classes_id=" & cls & " and series_id=" & ser) & ")"
 
 
             ' Each subject title spans col cells of width mw.

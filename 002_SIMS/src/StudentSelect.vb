@@ -210,7 +210,7 @@ Public Class StudentSelect
             SessionSelect()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error Loading Class")
         End Try
     End Sub
 
@@ -1506,6 +1506,8 @@ Public Class StudentSelect
             n = GenAvg.Rows.Count
 
             For c = 0 To students.Count - 1
+                ' A student's general rank is one more than the number of averages above his own.
+                Dim own As DataRow = GenAvg.Select("snum='" & Replace(students(c).ID, "'", "''") & "'").FirstOrDefault()
                 For d = 0 To GenAvg.Rows.Count - 1
 
                     For i = 1 To NumTerm 'dynamic
@@ -1519,6 +1521,7 @@ Public Class StudentSelect
 
                         If GenAvg.Rows.Item(d).Item("t" & i) IsNot DBNull.Value Then
                             students(c).GenSat(s) += 1
+                            If own IsNot Nothing AndAlso own("t" & i) IsNot DBNull.Value AndAlso GenAvg.Rows.Item(d).Item("t" & i) > own("t" & i) Then students(c).GenRanks(s) += 1
                         End If
                     Next
 
@@ -1532,12 +1535,13 @@ Public Class StudentSelect
 
                     If GenAvg.Rows.Item(d).Item("ann") IsNot DBNull.Value Then
                         students(c).GenSat(s1) += 1
+                        If own IsNot Nothing AndAlso own("ann") IsNot DBNull.Value AndAlso GenAvg.Rows.Item(d).Item("ann") > own("ann") Then students(c).GenRanks(s1) += 1
                     End If
                 Next
                 For v = 1 To NumTerm 'dynamic
-                    ' Term entries of GenRanks go up by one per call. annualAvg is left as it was.
                     students(c).GenRanks("term" & v & "Avg") += 1
                 Next
+                students(c).GenRanks(s1) += 1
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & ex.StackTrace, "Error Getting General Ranks")
