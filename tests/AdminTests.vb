@@ -216,26 +216,29 @@ Public Class AdminTests
     Public Sub MigratesASchoolDatabaseToPostgreSQL()
         UseDb("admin_mig_simsdb", "CREATE TABLE classes (id INT(11) NOT NULL AUTO_INCREMENT PRIMARY KEY, cname VARCHAR(45) DEFAULT 'new', fee DECIMAL(10,2), active TINYINT(1) NOT NULL DEFAULT 1, opened DATE, logo LONGBLOB);" &
               "INSERT INTO classes VALUES (1, 'Form 1', 1500.50, 1, '2024-09-02', X'FFD8'), (2, 'O''Level', NULL, 0, NULL, NULL)")
-        Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
-            c.Open()
-            For Each q As String In {"DROP DATABASE IF EXISTS admin_mig", "CREATE DATABASE admin_mig"}
-                Using cmd As New Npgsql.NpgsqlCommand(q, c) : cmd.ExecuteNonQuery() : End Using
-            Next
-        End Using
-        Dim m As New DataMigration
-        Dim host As New Form
-        host.Controls.Add(m)
-        host.Show()
-        Ctl(Of ComboBox)(m, "comboBox2").SelectedValue = 5
-        m.ComboBox2SelectionChangeCommitted(Nothing, Nothing)
-        For Each p As FlowLayoutPanel In {Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel1"), Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel2")}
-            Dim v As String() = If(p.Name = "flowLayoutPanel1", {"127.0.0.1", "admin_mig_simsdb", "sims", "sims"}, {"127.0.0.1", "admin_mig", "sims", "sims"})
-            For i As Integer = 0 To 3
-                CType(p.Controls(i), DatabaseInput).Input = v(i)
-            Next
-        Next
-        WithDialogs(AddressOf CloseBoxes, Sub() m.Button2Click(Nothing, Nothing))
-        host.Dispose()
+        Dim migrate = Sub()
+                          Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
+                              c.Open()
+                              For Each q As String In {"DROP DATABASE IF EXISTS admin_mig", "CREATE DATABASE admin_mig"}
+                                  Using cmd As New Npgsql.NpgsqlCommand(q, c) : cmd.ExecuteNonQuery() : End Using
+                              Next
+                          End Using
+                          Dim m As New DataMigration
+                          Dim host As New Form
+                          host.Controls.Add(m)
+                          host.Show()
+                          Ctl(Of ComboBox)(m, "comboBox2").SelectedValue = 5
+                          m.ComboBox2SelectionChangeCommitted(Nothing, Nothing)
+                          For Each p As FlowLayoutPanel In {Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel1"), Ctl(Of FlowLayoutPanel)(m, "flowLayoutPanel2")}
+                              Dim v As String() = If(p.Name = "flowLayoutPanel1", {"127.0.0.1", "admin_mig_simsdb", "sims", "sims"}, {"127.0.0.1", "admin_mig", "sims", "sims"})
+                              For i As Integer = 0 To 3
+                                  CType(p.Controls(i), DatabaseInput).Input = v(i)
+                              Next
+                          Next
+                          WithDialogs(AddressOf CloseBoxes, Sub() m.Button2Click(Nothing, Nothing))
+                          host.Dispose()
+                      End Sub
+        migrate()
         Assert.Equal({"1", "Complete"}, boxes.Select(Function(b) b.Trim()).ToArray())
         Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=admin_mig;User Id=sims;Password=sims")
             c.Open()
@@ -248,6 +251,12 @@ Public Class AdminTests
             Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
             Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
         End Using
+        ' A table whose rows cannot be read stops the migration with its error; it is not reported complete.
+        TestDb.Exec("CREATE TABLE `div` (id INT); INSERT INTO `div` VALUES (1)", "admin_mig_simsdb")   ' DIV is an operator: SELECT * FROM div fails
+        Npgsql.NpgsqlConnection.ClearAllPools()
+        boxes.Clear()
+        migrate()
+        Assert.DoesNotContain("Complete", boxes.Select(Function(b) b.Trim()))
         Npgsql.NpgsqlConnection.ClearAllPools()
         Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
             c.Open()
