@@ -303,7 +303,7 @@ Partial Public Class RegistrationControl
                 Dim sql = "SELECT snum, sname, pname, email, telelephone1, telelephone2, relation_en, relation_fr FROM students" & _
                     " INNER JOIN registration ON (snum=students_snum) LEFT JOIN (student_parent" & _
                     " INNER JOIN parent ON (parent.id=parent_id) INNER JOIN relationships ON (relationships.id=relationship))" & _
-                    " ON (snum=student_parent.students_snum) WHERE acadyears_id=" & CurrentAcadYear & cond & " ORDER BY LOWER(sname)"
+                    " ON (snum=student_parent.students_snum) WHERE acadyears_id=" & CurrentAcadYear & cond & " ORDER BY LOWER(sname), snum"
 
                 db.SQL = sql
                 Dim dt As New DataTable
