@@ -215,7 +215,8 @@ Public Class AdminTests
     <Fact>
     Public Sub MigratesASchoolDatabaseToPostgreSQL()
         UseDb("admin_mig_simsdb", "CREATE TABLE classes (id INT(11) NOT NULL AUTO_INCREMENT PRIMARY KEY, cname VARCHAR(45) DEFAULT 'new', fee DECIMAL(10,2), active TINYINT(1) NOT NULL DEFAULT 1, opened DATE, logo LONGBLOB);" &
-              "INSERT INTO classes VALUES (1, 'Form 1', 1500.50, 1, '2024-09-02', X'FFD8'), (2, 'O''Level', NULL, 0, NULL, NULL)")
+              "INSERT INTO classes VALUES (1, 'Form 1', 1500.50, 1, '2024-09-02', X'FFD8'), (2, 'O''Level', NULL, 0, NULL, NULL);" &
+              "CREATE TABLE `class list` (`order` INT, `user` VARCHAR(20)); INSERT INTO `class list` VALUES (1, 'admin')")
         Dim migrate = Sub()
                           Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=postgres;User Id=sims;Password=sims")
                               c.Open()
@@ -239,7 +240,7 @@ Public Class AdminTests
                           host.Dispose()
                       End Sub
         migrate()
-        Assert.Equal({"1", "Complete"}, boxes.Select(Function(b) b.Trim()).ToArray())
+        Assert.Equal({"2", "Complete"}, boxes.Select(Function(b) b.Trim()).ToArray())
         Using c As New Npgsql.NpgsqlConnection("Server=127.0.0.1;Database=admin_mig;User Id=sims;Password=sims")
             c.Open()
             Dim t As New DataTable
@@ -250,9 +251,10 @@ Public Class AdminTests
             Assert.Equal(True, t.Rows(0)("active"))
             Assert.Equal(New Date(2024, 9, 2), t.Rows(0)("opened"))
             Assert.Equal(New Byte() {&HFF, &HD8}, t.Rows(0)("logo"))
+            Using cmd As New Npgsql.NpgsqlCommand("SELECT ""order"" || ""user"" FROM ""class list""", c) : Assert.Equal("1admin", cmd.ExecuteScalar()) : End Using
         End Using
-        ' A table whose rows cannot be read stops the migration with its error; it is not reported complete.
-        TestDb.Exec("CREATE TABLE `div` (id INT); INSERT INTO `div` VALUES (1)", "admin_mig_simsdb")   ' DIV is an operator: SELECT * FROM div fails
+        ' A table whose rows cannot be read (a zero date) stops the migration with its error; it is not reported complete.
+        TestDb.Exec("SET SESSION sql_mode = ''; CREATE TABLE zero (d DATE); INSERT INTO zero VALUES ('0000-00-00')", "admin_mig_simsdb")
         Npgsql.NpgsqlConnection.ClearAllPools()
         boxes.Clear()
         migrate()

@@ -119,14 +119,19 @@ Public Class MarksTests
         edit(3)
         p.ForThisExamToolStripMenuItemClick(Nothing, Nothing) ' sequence 2 cleared
         Assert.Equal("12.00,8.00,14.00|1", MarksDb.Values("SELECT seq1 FROM results WHERE registration_students_snum='{0}' AND subjects_id=1", "S1", "S2", "S3") & "|" & MarksDb.Value("SELECT COUNT(seq2) FROM results"))
-        TestDb.Exec("INSERT INTO competency (ay, cls, ser, subj, term, corder, description, weight) VALUES (1, 1, 1, 1, 1, 1, 'Oral', 1), (1, 1, 1, 1, 1, 2, 'Written', 1);" &
-                    "INSERT INTO result_competency (c_ay, c_snum, c_subj, c_term, c_order, c_weight, c_mk) VALUES (1, 'S1', 1, 1, 1, 1, 11), (1, 'S2', 1, 1, 1, 1, 9), (1, 'S2', 1, 1, 2, 1, 13)", MarksDb.Name)
+        TestDb.Exec("INSERT INTO competency (ay, cls, ser, subj, term, corder, description, weight) VALUES (1, 1, 1, 1, 1, 1, 'Oral', 1.5), (1, 1, 1, 1, 1, 2, 'Written', 1);" &
+                    "INSERT INTO result_competency (c_ay, c_snum, c_subj, c_term, c_order, c_weight, c_mk) VALUES (1, 'S1', 1, 1, 1, 1.5, 11), (1, 'S2', 1, 1, 1, 1.5, 9), (1, 'S2', 1, 1, 2, 1, 13)", MarksDb.Name)
         mf.switch2Marks(1, 1, 1, "Form 1", 1, "Mathematics", 3, "Core", True)
+        edit(1)
+        p.AdvancedMarksEntryToolStripMenuItemClick(Nothing, Nothing) ' the mouse last on a name: the last competency (Written), Carl 14
+        Assert.Equal("14.00", MarksDb.Value("SELECT c_mk FROM result_competency WHERE c_snum='S3' AND c_order=2").ToString)
         edit(2)
+        p.CopyMarksFromSequenceToolStripMenuItemClick(Nothing, Nothing) ' sequence 1 into Oral, weighing 1.5
+        Assert.Equal("12.00x1.50,8.00x1.50,14.00x1.50", MarksDb.Value("SELECT GROUP_CONCAT(c_mk, 'x', c_weight ORDER BY c_snum) FROM result_competency WHERE c_order=1").ToString)
         p.DeleteCompetencyToolStripMenuItemClick(Nothing, Nothing) ' the competency under the mouse (Oral) and its marks go
         answer.Dispose()
         Assert.Equal("2:13.00", MarksDb.Values("SELECT GROUP_CONCAT(c_order, ':', c_mk) FROM result_competency WHERE c_snum='{0}'", "S2"))
-        Assert.Equal(2, asked.Count) ' the two questions, no error box
+        Assert.Equal(3, asked.Count) ' the three questions, no error box
         ' The report cards' competency check writes the average where the term's mark is still empty.
         TestDb.Exec("UPDATE results SET exam1 = NULL WHERE registration_students_snum = 'S2' AND subjects_id = 1", MarksDb.Name)
         DBmodule.checkCBA(New List(Of Integer) From {1, 1, 1})

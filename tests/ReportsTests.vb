@@ -104,6 +104,9 @@ Public Class ReportsTests
             ' Ties share the lower place: English averages 11, 12, 10 rank 11 second.
             Assert.Equal(Position(2), rc.SubjRank2("11", 2))
         End Using
+        Using s As New StudentSelect(False)
+            s.ResetFontSettingsToolStripMenuItemClick(Nothing, Nothing) ' no font was ever chosen
+        End Using
     End Sub
 
     <Fact>

@@ -890,7 +890,7 @@ Public Partial Class AcadMarksPanel
         ame.CompetencyBased = CompetencyBased
         ame.seqname = MS2.Columns(excol).HeaderText.Replace(vbCrLf & "/20", "")
         If CompetencyBased Then
-            ame.comp_params = MS2.Columns(cellpos.ColumnIndex).Tag.ToString
+            ame.comp_params = MS2.Columns(excol).Tag.ToString
         Else
             ame.Where = " WHERE subjects_id = " & subj & " AND registration_acadyears_id = " & CurrentAcadYear & _
                                       " AND registration_students_snum = '"
@@ -1514,7 +1514,7 @@ Public Partial Class AcadMarksPanel
             Dim colTag As String = MS2.Columns(cellpos.ColumnIndex).Tag.ToString
             Dim col_info As String() = colTag.Split(":")
             Dim c_order As Integer = col_info(0)
-            Dim coef As Integer = col_info(1)
+            Dim coef As String = col_info(1)
             Dim seqname As String = "seq" & c_order
             'Select seq to copy from
             If c_order < 4 Then
@@ -1527,7 +1527,7 @@ Public Partial Class AcadMarksPanel
             End If
         End If
     End Sub
-    Public Function copyFromSeq(ByVal seqname As String, ByVal corder As Integer, ByVal coef As Integer) As Boolean
+    Public Function copyFromSeq(ByVal seqname As String, ByVal corder As Integer, ByVal coef As String) As Boolean
         Dim qry As String = "SELECT {0} as mk, students_snum FROM registration INNER JOIN results ON (registration.students_snum = results.registration_students_snum AND registration.acadyears_id = results.registration_acadyears_id) WHERE {0} IS NOT NULL AND subjects_id={1} AND acadyears_id={2} AND class_series_classes_id={3} AND class_series_series_id={4}"
         Dim students As DataTable = getdatatable(String.Format(qry, seqname, subj, CurrentAcadYear, cls, ser), "", True, 0)
         If students.Rows.Count = 0 Then

@@ -200,7 +200,7 @@ Partial Public Class DataMigration
                     ' same input values as the schema pass.
                     Using ldf As New TalneVel2(def("server"), def("db"), def("uid"), def("pwd"), comboBox1.SelectedValue)
                         Try
-                            ldf.SQL = "SELECT * FROM " & tn
+                            ldf.SQL = "SELECT * FROM " & DatabaseSchemaClass.QuoteName(tn, CurrPro)
                             ldf.FillDataTable(tables, False)
                         Catch ex As Exception
                             Throw
@@ -210,12 +210,12 @@ Partial Public Class DataMigration
                     ' b) VALUES" followed by "(1, 'x')," and "(2, 'y');" on the lines after it.
                     ' Column order follows the DataTable filled from SELECT *.
                     Dim Q = New Text.StringBuilder()
-                    Q.Append("INSERT INTO " & tn & " (")
+                    Q.Append("INSERT INTO " & DatabaseSchemaClass.QuoteName(tn, comboBox2.SelectedValue) & " (")
                     For c = 0 To tables.Columns.Count - 1
                         If (c > 0) Then
                             Q.Append(", ")
                         End If
-                        Q.Append(tables.Columns(c).ColumnName)
+                        Q.Append(DatabaseSchemaClass.QuoteName(tables.Columns(c).ColumnName, comboBox2.SelectedValue))
                     Next
                     Q.Append(") VALUES ")
                     Q.AppendLine()

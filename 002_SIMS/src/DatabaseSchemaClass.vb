@@ -62,6 +62,20 @@ Public Class DatabaseSchemaClass
         Return retval.ToString
     End Function
 
+    ''' <summary>
+    ''' A table or column name quoted for the engine, so names with spaces or reserved words such
+    ''' as "order" stay one name: `a b` for MySQL, [a b] for Access and SQL Server, "a b" otherwise.
+    ''' PostgreSQL's are lower-cased, as it folds the names unquoted.
+    ''' </summary>
+    Public Shared Function QuoteName(name As String, type As Integer) As String
+        Select Case type
+            Case TalneVel.DBProvider.MySQL : Return "`" & name.Replace("`", "``") & "`"
+            Case TalneVel.DBProvider.MsAccess, TalneVel.DBProvider.SQLExpress, TalneVel.DBProvider.SQLServer : Return "[" & name.Replace("]", "]]") & "]"
+            Case TalneVel.DBProvider.POSTGRESQL : Return """" & name.ToLower.Replace("""", """""") & """"
+            Case Else : Return """" & name.Replace("""", """""") & """"
+        End Select
+    End Function
+
     Public Function NumberOfKeys(t As table) As Integer
         Dim retval As Integer = 0
         For i As Integer = 0 To t.columns.Count - 1
@@ -98,7 +112,7 @@ Public Class DatabaseSchemaClass
     Public Function GetTableSchema(tbl As table, Optional type As Integer = 4) As String
         Dim retval As New StringBuilder
         Dim keys As String = ""
-        retval.AppendLine("CREATE TABLE " & tbl.TableName & "(")
+        retval.AppendLine("CREATE TABLE " & QuoteName(tbl.TableName, type) & "(")
         For i As Integer = 0 To tbl.columns.Count - 1
             Try
 
@@ -106,7 +120,7 @@ Public Class DatabaseSchemaClass
                     retval.AppendLine(", ")
                 End If
                 Dim c As Column = tbl.columns(i)
-                retval.Append("   " & c.ColumnName & " ")
+                retval.Append("   " & QuoteName(c.ColumnName, type) & " ")
                 ' A lone INT or INTEGER key becomes auto-numbered. This sets the flag on the
                 ' column object itself, so it stays set after the call.
                 If c.PrimaryKey AndAlso (c.Type.ToUpper() = "INTEGER" Or c.Type.ToUpper = "INT") AndAlso NumberOfKeys(tbl) = 1 Then
@@ -132,7 +146,7 @@ Public Class DatabaseSchemaClass
                     If keys.Length > 0 Then
                         keys += ", "
                     End If
-                    keys += c.ColumnName
+                    keys += QuoteName(c.ColumnName, type)
                 End If
                 ' The default is added as written, so text defaults must carry their own quotes.
                 If c.DefaultValue.Length > 0 Then

@@ -877,7 +877,7 @@ Public Class StudentSelect
 
     Public Sub ResetFontSettingsToolStripMenuItemClick(sender As Object, e As EventArgs)
 
-        Dfont("|" & datafont.Size & "|" & datafont.Bold & "|" & datafont.Italic)
+        If datafont IsNot Nothing Then Dfont("|" & datafont.Size & "|" & datafont.Bold & "|" & datafont.Italic)
         fontname = ""
 
     End Sub
